@@ -1,0 +1,6 @@
+''' <summary>
+''' An empty class with no members.
+''' </summary>
+Public Class Class1
+
+End Class

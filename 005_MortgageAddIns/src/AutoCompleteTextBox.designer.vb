@@ -1,0 +1,4 @@
+Partial Class AutoCompleteTextbox
+    Inherits System.Windows.Forms.TextBox
+
+End Class
