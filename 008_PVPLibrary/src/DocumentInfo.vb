@@ -1,0 +1,18 @@
+''' <summary>
+''' One source document (file) of the engagement, appended through Engagement.AddDocumentInfo.
+''' </summary>
+<Serializable()> _
+Public Class DocumentInfo
+
+    Private strFileName As String
+    Public ReadOnly Property FileName() As String
+        Get
+            Return strFileName
+        End Get
+    End Property
+
+    Public Sub New(ByVal strFileName As String)
+        Me.strFileName = strFileName
+    End Sub
+
+End Class
