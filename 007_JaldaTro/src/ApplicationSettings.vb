@@ -72,6 +72,13 @@ Public Class ApplicationSettings
         Return Self
     End Function
 
+    ''' <summary>
+    ''' The saved web service type (WSType), which AddInsSupport.GetInstance takes as its url type.
+    ''' </summary>
+    Public Shared Function LoadWSUrl() As String
+        Return GetInstance().WSType
+    End Function
+
     Public Function AddOrUpdateGridViewSetting(gridName As String, grid As RadGridView) As RadGridViewSetting
         If Not Me.CurrentUserSetting Is Nothing Then
             Return Me.CurrentUserSetting.AddOrUpdateGridViewSetting(gridName, grid)
