@@ -25,11 +25,17 @@ Public Class FaxForm
     Public Enum IsModifiedState
         Normal = 1
         Modified = 2
+        Copy = 3
+        Original = Normal
+        ModifiedRowYes = Modified
     End Enum
 
     Public Enum IsModifiedYrEnum
         Inserted = 1
         Modified = 2
+        Copy = 3
+        Move = 4
+        ModifiedYes = Modified
     End Enum
 
     ''' <summary>
@@ -39,6 +45,14 @@ Public Class FaxForm
     Public Enum TaxYearTypeEnum
         CY = 1
         PY = 2
+        ' Other names the views use for the same two years: the prior-year tab lists ModifiedYr,
+        ' and each of the others picks the ".CY" cells.
+        CurrentYear = CY
+        PreviousYear = PY
+        ModifiedYr = PY
+        Original = CY
+        Preparer_year = CY
+        CurrentTaxYear = CY
     End Enum
 
     Public Enum GroupTypeEnum

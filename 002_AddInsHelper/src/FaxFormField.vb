@@ -24,11 +24,17 @@ Public Class FaxFormField
     Public Enum IsModifiedState
         normal = 1
         Modified = 2
+        Copy = 3
+        Original = normal
+        ModifiedRowYes = Modified
     End Enum
 
     Public Enum IsModifiedYrEnum
         Inserted = 1
         Modified = 2
+        Copy = 3
+        Move = 4
+        ModifiedYes = Modified
     End Enum
     Public Enum TaxYearTypeEnum
         CY = 1
