@@ -64,14 +64,14 @@ Module RegisterAddins
             End If
 
             If bit64 And OfficeVer = 32 Then
-                regAsmFilePath = RuntimeEnvironment.GetRuntimeDirectory() & "regasm.exe"
+                regAsmFilePath = Path.Combine(RuntimeEnvironment.GetRuntimeDirectory(), "regasm.exe")
                 ' GetRuntimeDirectory points at the runtime this process runs on, which is under
                 ' Framework64 when it runs as 64-bit. Swapping in Framework picks the 32-bit
                 ' regasm, so 32-bit Excel finds the registration. If the path already uses
                 ' Framework, nothing changes.
                 regAsmFilePath = regAsmFilePath.Replace("Framework64", "Framework")
             Else
-                regAsmFilePath = RuntimeEnvironment.GetRuntimeDirectory() & "regasm.exe"
+                regAsmFilePath = Path.Combine(RuntimeEnvironment.GetRuntimeDirectory(), "regasm.exe")
             End If
 
             Dim RegAddins As New Process
