@@ -17,6 +17,10 @@
         UltraTax
         ProSeries
         GlobalFx
+        ProFX
+        None
+        OntacDWP
+        TaxWiseCS
     End Enum
 
     Public Enum ProcessingTypeEnum
@@ -29,6 +33,10 @@
         Type1040Binder
         Type1041
         Type1041Binder
+        pbf
+        SocialSecurity
+        INetVB11
+        EFDT
     End Enum
 
     ''' <summary>
@@ -52,6 +60,9 @@
         InCorrection = 10
         ReadyForReview = 14
         Complete = 15
+        InRENVIVAN_ServiceCenter
+        InRENVIVAN_ReRoute
+        RENVIVAN_ReRoute_ServiceCenter
     End Enum
 
     Public Enum CustomerStatusEnum

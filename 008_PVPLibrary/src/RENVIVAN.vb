@@ -24,10 +24,22 @@ Public Class RENVIVANReference : Implements IComparable
         Inserted = 2
         Modified = 3
         Deleted = 4
+        Completed
+        Dirty
+        DoNotUpdate
+        Manual
+        Supervised
+        SystemUpdate
+        Write_append
+        RENVIVANAdd_Update
+        eFax
+        eKeepOriginal
+        Rescan
+        UnVerified
     End Enum
 
     ''' <summary>
-    ''' Only Amount is numbered explicitly and the rest follow by one, so Percent is 2 and
+    ''' Only Amount and SN are numbered explicitly and the rest follow by one, so Percent is 2 and
     ''' Telephone is 15. Inserting a member in the middle shifts every later value. Zero is not
     ''' a member, and the field holds 0 until a constructor sets it.
     ''' </summary>
@@ -47,11 +59,32 @@ Public Class RENVIVANReference : Implements IComparable
         Quantity
         SSNorEIN
         Telephone
+        TextWithDropDown
+        ' 17 and 18 are RENVIVANTemplateField's DropDownWithSearch and MICR, which a reference
+        ' takes over unchanged from its template field.
+        SN = 19
+        Footer
     End Enum
 
     Public Enum ReferenceTypeEnum As Integer
         HighLight = 1
         StickyNote = 2
+        Comment
+        Informational
+        NoRule
+        OCRConstant
+        SummaryReference
+    End Enum
+
+    ''' <summary>
+    ''' The rule types held in the RuleType1 to RuleType10 strings, checked in this order.
+    ''' </summary>
+    Public Enum OCRRuleEnum As Integer
+        Comparison = 1
+        List
+        Range
+        Required
+        RegEx
     End Enum
 
     ''' <summary>
@@ -887,8 +920,8 @@ Public Class RENVIVANReference : Implements IComparable
                     ByVal strOverrideValue As String, ByVal intDataEntryDone As Integer, _
                     ByVal strPSIdentifier As String, ByVal intLengthBeforeDecimal As Integer, _
                     ByVal intLengthAfterDecimal As Integer, ByVal intMaxLength As Integer, _
-                    ByVal blnAcceptVarious As Boolean, ByVal enmRefType As ReferenceTypeEnum, _
-                    ByVal strSNoteAddedBy As String)
+                    ByVal blnAcceptVarious As Boolean, Optional ByVal enmRefType As ReferenceTypeEnum = ReferenceTypeEnum.HighLight, _
+                    Optional ByVal strSNoteAddedBy As String = "")
 
         Try
             Me.intID = intID

@@ -24,6 +24,7 @@
     Private blnIsSuperseded As Boolean
     Private intRDCJobID As Integer
     Private intOCRTemplateVariationID As Integer
+    Private intRENVIVANReferencePageID As Integer
 
     ''' <summary>
     ''' These deletion flags are strings, not Booleans. The constructor never sets them, so both
@@ -326,6 +327,19 @@
         End Set
     End Property
 
+    ''' <summary>
+    ''' The group verification set (RENVIVANReference.GVSetId) whose references this page holds;
+    ''' ModifyRefValue_OnGVSetID finds the pages of a set by it.
+    ''' </summary>
+    Public Property RENVIVANReferencePageID() As Integer
+        Get
+            Return intRENVIVANReferencePageID
+        End Get
+        Set(ByVal Value As Integer)
+            intRENVIVANReferencePageID = Value
+        End Set
+    End Property
+
     Public Property IsDeleted() As String
         ' Returns  : String
         ' History  : Tue Nov 09 2004 - Function added
@@ -596,6 +610,7 @@
         Normal = 0
         Referencing = 1
         DataEntry = 2
+        ModfiedForDataEntry = 3
     End Enum
 
     ''' <summary>

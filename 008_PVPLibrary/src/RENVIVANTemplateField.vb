@@ -687,7 +687,18 @@ Option Explicit On
         Quantity = 13
         SSNorEIN = 14
         Telephone = 15
+        TextWithDropDown = 16
+        DropDownWithSearch = 17
+        MICR = 18
 
+    End Enum
+
+    ''' <summary>
+    ''' RuleTypeN values of a field; RG_V is the list of values (OCRRuleEnum.List) that fills a
+    ''' drop-down.
+    ''' </summary>
+    Public Enum RuleTypeEnum
+        RG_V = RENVIVANReference.OCRRuleEnum.List
     End Enum
 
 End Class

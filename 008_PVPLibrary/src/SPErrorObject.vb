@@ -20,6 +20,7 @@ Public Class SPErrorObject
         InvalidSession = 2
         SessionTimeOut = 3
         InternalError = 4
+        Exiterrors = 5
     End Enum
 
     ''' <summary>
