@@ -48,27 +48,27 @@ Partial Public Class FrmView
                                 ' matching annotation.
                                 If field.checked Then
 
-                                    If Not Globals.ThisAddIn.Application(fName.Name).Value Is Nothing Then
+                                    If Not Globals.ThisAddIn.Application.Range(fName.Name).Value Is Nothing Then
                                         Try
 
                                             ' The addition throws when the cell holds text that
                                             ' is not numeric. Control then goes to the catch,
                                             ' which appends the amount as text instead of adding
                                             ' it.
-                                            Dim tmpDecVal As Decimal = field.amount + Globals.ThisAddIn.Application(fName.Name).Value
-                                            Globals.ThisAddIn.Application(fName.Name).Value += field.amount
+                                            Dim tmpDecVal As Decimal = field.amount + Globals.ThisAddIn.Application.Range(fName.Name).Value
+                                            Globals.ThisAddIn.Application.Range(fName.Name).Value += field.amount
 
                                         Catch ex As Exception
                                             ' This is a text append with no separator. For
                                             ' example, a cell holding abc with an amount of 250
                                             ' becomes abc250.
-                                            Globals.ThisAddIn.Application(fName.Name).Value &= field.amount
+                                            Globals.ThisAddIn.Application.Range(fName.Name).Value &= field.amount
                                         End Try
                                     Else
 
                                         ' An empty cell reads as Nothing through interop, so
                                         ' it simply takes the amount.
-                                        Globals.ThisAddIn.Application(fName.Name).Value = field.amount
+                                        Globals.ThisAddIn.Application.Range(fName.Name).Value = field.amount
                                     End If
 
 
@@ -91,12 +91,12 @@ Partial Public Class FrmView
                                     ' dropped when the comment is split, so an empty Namerange
                                     ' would leave a three-line block.
                                     Dim tmpcomment As String = "Value: " & field.amount & ControlChars.NewLine & "File: " & ArrTemp(0)("FileName").ToString() & ", PageNo: " & field.FilePageNo & ControlChars.NewLine & "Form Type: " & Arrform(1) & ControlChars.NewLine & field.Namerange
-                                    If Not Globals.ThisAddIn.Application(fName.Name).Comment Is Nothing Then
+                                    If Not Globals.ThisAddIn.Application.Range(fName.Name).Comment Is Nothing Then
                                         Dim tmpCiriticalVal2 As Double
 
                                         tmpCiriticalVal2 = field.amount + 2
 
-                                        Dim tmpComment1 As Microsoft.Office.Interop.Excel.Comment = Globals.ThisAddIn.Application(fName.Name).Comment
+                                        Dim tmpComment1 As Microsoft.Office.Interop.Excel.Comment = Globals.ThisAddIn.Application.Range(fName.Name).Comment
                                         ' This turns a RefersTo such as ='Sheet 1'!$B$4 into
                                         ' Sheet 1!B4 before it is passed to the helper.
                                         Dim refers As String = fName.RefersTo.ToString().Replace("=", "").Replace("'", "").Replace("$", "")
@@ -116,15 +116,15 @@ Partial Public Class FrmView
                                                 ' cell already has a comment. The existing comment
                                                 ' is deleted first and then written again with the
                                                 ' extra lines.
-                                                Globals.ThisAddIn.Application(fName.Name).Comment.Delete()
+                                                Globals.ThisAddIn.Application.Range(fName.Name).Comment.Delete()
                                                 If actflg <> "" Then
-                                                    Globals.ThisAddIn.Application(fName.Name).AddComment(stringcontent & ControlChars.NewLine & actflg & ControlChars.NewLine & tmpcomment)
+                                                    Globals.ThisAddIn.Application.Range(fName.Name).AddComment(stringcontent & ControlChars.NewLine & actflg & ControlChars.NewLine & tmpcomment)
                                                 Else
-                                                    Globals.ThisAddIn.Application(fName.Name).AddComment(stringcontent & ControlChars.NewLine & tmpcomment)
+                                                    Globals.ThisAddIn.Application.Range(fName.Name).AddComment(stringcontent & ControlChars.NewLine & tmpcomment)
                                                 End If
                                             Catch
-                                                Globals.ThisAddIn.Application(fName.Name).Comment.Delete()
-                                                Globals.ThisAddIn.Application(fName.Name).AddComment(tmpcomment)
+                                                Globals.ThisAddIn.Application.Range(fName.Name).Comment.Delete()
+                                                Globals.ThisAddIn.Application.Range(fName.Name).AddComment(tmpcomment)
                                             End Try
 
                                         Else
@@ -148,8 +148,8 @@ Partial Public Class FrmView
                                                     Dim dataModified As String = String.Join(Environment.NewLine, targetArray)
 
                                                     Dim aciFlg As String = FirstLineOfComment(dataModified, field.amount)
-                                                    Globals.ThisAddIn.Application(fName.Name).Comment.Delete()
-                                                    Globals.ThisAddIn.Application(fName.Name).AddComment(aciFlg & ControlChars.NewLine & dataModified & ControlChars.NewLine & tmpcomment)
+                                                    Globals.ThisAddIn.Application.Range(fName.Name).Comment.Delete()
+                                                    Globals.ThisAddIn.Application.Range(fName.Name).AddComment(aciFlg & ControlChars.NewLine & dataModified & ControlChars.NewLine & tmpcomment)
 
                                                 Else
                                                     Dim targetArray As String()
@@ -158,12 +158,12 @@ Partial Public Class FrmView
                                                     Dim dataModified As String = String.Join(Environment.NewLine, targetArray)
 
                                                     Dim aciFlg As String = FirstLineOfComment(dataModified, field.amount)
-                                                    Globals.ThisAddIn.Application(fName.Name).Comment.Delete()
-                                                    Globals.ThisAddIn.Application(fName.Name).AddComment(aciFlg & ControlChars.NewLine & dataModified & ControlChars.NewLine & tmpcomment)
+                                                    Globals.ThisAddIn.Application.Range(fName.Name).Comment.Delete()
+                                                    Globals.ThisAddIn.Application.Range(fName.Name).AddComment(aciFlg & ControlChars.NewLine & dataModified & ControlChars.NewLine & tmpcomment)
                                                 End If
                                             Catch ex As Exception
-                                                Globals.ThisAddIn.Application(fName.Name).Comment.Delete()
-                                                Globals.ThisAddIn.Application(fName.Name).AddComment(tmpcomment)
+                                                Globals.ThisAddIn.Application.Range(fName.Name).Comment.Delete()
+                                                Globals.ThisAddIn.Application.Range(fName.Name).AddComment(tmpcomment)
                                             End Try
                                         End If
 
@@ -174,19 +174,19 @@ Partial Public Class FrmView
                                             tmpCiriticalVal1 = field.amount + 2
                                             Dim aciFlg As String = FirstLineOfComment(tmpcomment)
                                             If aciFlg <> "" Then
-                                                Globals.ThisAddIn.Application(fName.Name).AddComment(aciFlg & ControlChars.NewLine & tmpcomment)
+                                                Globals.ThisAddIn.Application.Range(fName.Name).AddComment(aciFlg & ControlChars.NewLine & tmpcomment)
                                             Else
-                                                Globals.ThisAddIn.Application(fName.Name).AddComment(tmpcomment)
+                                                Globals.ThisAddIn.Application.Range(fName.Name).AddComment(tmpcomment)
                                             End If
                                         Catch
-                                            Globals.ThisAddIn.Application(fName.Name).AddComment(tmpcomment)
+                                            Globals.ThisAddIn.Application.Range(fName.Name).AddComment(tmpcomment)
                                         End Try
 
                                     End If
 
                                     ''start comment font adjustment
-                                    If Not Globals.ThisAddIn.Application(fName.Name).Comment Is Nothing Then
-                                        Dim tempComment As Microsoft.Office.Interop.Excel.Comment = Globals.ThisAddIn.Application(fName.Name).Comment
+                                    If Not Globals.ThisAddIn.Application.Range(fName.Name).Comment Is Nothing Then
+                                        Dim tempComment As Microsoft.Office.Interop.Excel.Comment = Globals.ThisAddIn.Application.Range(fName.Name).Comment
                                         ' The rebuilt comment gets one uniform font, because
                                         ' AddComment uses Excel's default comment formatting.
                                         With tempComment.Shape.TextFrame.Characters.Font
@@ -217,14 +217,14 @@ Partial Public Class FrmView
                                         ' A cell holding non-numeric text makes this throw, so
                                         ' the amount's text is removed from the string instead
                                         ' of being subtracted.
-                                        Dim tmpDecVal As Decimal = field.amount + Globals.ThisAddIn.Application(fName.Name).Value
-                                        Globals.ThisAddIn.Application(fName.Name).Value -= field.amount
+                                        Dim tmpDecVal As Decimal = field.amount + Globals.ThisAddIn.Application.Range(fName.Name).Value
+                                        Globals.ThisAddIn.Application.Range(fName.Name).Value -= field.amount
 
                                     Catch
                                         ' Replace removes every occurrence of the amount's
                                         ' text, not just the last one appended. For example,
                                         ' removing 5 from 5;15 gives ;1.
-                                        Globals.ThisAddIn.Application(fName.Name).Value = Globals.ThisAddIn.Application(fName.Name).Value.ToString().Replace(field.amount, "")
+                                        Globals.ThisAddIn.Application.Range(fName.Name).Value = Globals.ThisAddIn.Application.Range(fName.Name).Value.ToString().Replace(field.amount, "")
 
                                     End Try
 
@@ -239,13 +239,13 @@ Partial Public Class FrmView
                                     ' both copies in sync.
                                     Dim tmpcomment As String = "Value: " & field.amount & ControlChars.NewLine & "File: " & ArrTemp(0)("FileName").ToString() & ", PageNo: " & field.FilePageNo & ControlChars.NewLine & "Form Type: " & Arrform(1) & ControlChars.NewLine & field.Namerange
 
-                                    If Not Globals.ThisAddIn.Application(fName.Name).Comment Is Nothing Then
+                                    If Not Globals.ThisAddIn.Application.Range(fName.Name).Comment Is Nothing Then
                                         Dim tmpCiriticalVal2 As Double
                                         Try
                                             tmpCiriticalVal2 = field.amount + 2
 
                                             Dim separators As Char() = {vbLf, vbCr}
-                                            Dim tempComment As Microsoft.Office.Interop.Excel.Comment = Globals.ThisAddIn.Application(fName.Name).Comment
+                                            Dim tempComment As Microsoft.Office.Interop.Excel.Comment = Globals.ThisAddIn.Application.Range(fName.Name).Comment
                                             Dim refers As String = fName.RefersTo.ToString().Replace("=", "").Replace("'", "").Replace("$", "")
 
                                             Dim fiscomment As String = GetNonUserDefinedComment(tempComment.Text, refers, True)
@@ -335,12 +335,12 @@ Partial Public Class FrmView
 
                                                 End If
 
-                                                Globals.ThisAddIn.Application(fName.Name).Comment.Delete()
+                                                Globals.ThisAddIn.Application.Range(fName.Name).Comment.Delete()
 
                                                 ' When no annotation lines remain, the cell is left
                                                 ' without any comment.
                                                 If Not arrData1 Is Nothing AndAlso arrData1 <> "" Then
-                                                    Globals.ThisAddIn.Application(fName.Name).AddComment(arrData1)
+                                                    Globals.ThisAddIn.Application.Range(fName.Name).AddComment(arrData1)
                                                 End If
 
                                             Else
@@ -403,10 +403,10 @@ Partial Public Class FrmView
 
                                                 End If
 
-                                                Globals.ThisAddIn.Application(fName.Name).Comment.Delete()
+                                                Globals.ThisAddIn.Application.Range(fName.Name).Comment.Delete()
 
                                                 If Not arrData1 Is Nothing AndAlso arrData1 <> "" Then
-                                                    Globals.ThisAddIn.Application(fName.Name).AddComment(arrData1)
+                                                    Globals.ThisAddIn.Application.Range(fName.Name).AddComment(arrData1)
                                                 End If
 
                                             End If
@@ -415,13 +415,13 @@ Partial Public Class FrmView
 
                                             ' Any failure while rebuilding removes the comment
                                             ' entirely rather than leaving a partial one.
-                                            Globals.ThisAddIn.Application(fName.Name).Comment.Delete()
+                                            Globals.ThisAddIn.Application.Range(fName.Name).Comment.Delete()
                                         End Try
 
                                     End If
-                                    If Not Globals.ThisAddIn.Application(fName.Name).Comment Is Nothing Then
+                                    If Not Globals.ThisAddIn.Application.Range(fName.Name).Comment Is Nothing Then
 
-                                        Dim tempComment As Microsoft.Office.Interop.Excel.Comment = Globals.ThisAddIn.Application(fName.Name).Comment
+                                        Dim tempComment As Microsoft.Office.Interop.Excel.Comment = Globals.ThisAddIn.Application.Range(fName.Name).Comment
 
                                         With tempComment.Shape.TextFrame.Characters.Font
                                             .Name = "Calibri"

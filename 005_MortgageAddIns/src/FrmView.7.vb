@@ -81,7 +81,7 @@ Partial Public Class FrmView
                                         AndAlso Globals.ThisAddIn.Application.Range(nm.Name).NumberFormat.ToString().Contains("%") Then
                                             strData = GetDataComment(objFaxFormFlds.ApplicationFileID, objFaxFormFlds.amount, objFaxFormFlds.FilePageNo, strArrayName(1), objFaxFormFlds.Namerange, True)
                                         Else
-                                            strData = GetDataComment(objFaxFormFlds.ApplicationFileID, objFaxFormFlds.amount, objFaxFormFlds.FilePageNo, strArrayName(1), objFaxFormFlds.Namerange)
+                                            strData = GetDataComment(objFaxFormFlds.ApplicationFileID, objFaxFormFlds.amount, objFaxFormFlds.FilePageNo, strArrayName(1), objFaxFormFlds.Namerange, False)
                                         End If
 
                                         'If data exist then add data to comment
@@ -96,7 +96,7 @@ Partial Public Class FrmView
                                             ' 1!B4".
                                             Dim strCellName As String = nm.RefersTo.ToString.Replace("=", "").Replace("'", "").Replace("$", "")
 
-                                            Dim Ext_Temp1 As String = GetNonUserDefinedComment(objcomment.Text, strCellName)
+                                            Dim Ext_Temp1 As String = GetNonUserDefinedComment(objcomment.Text, strCellName, True)
                                             Dim strFullCmt As String = objcomment.Text()
 
                                             ' No part was extracted, so the full existing text is
@@ -246,7 +246,7 @@ Partial Public Class FrmView
                                         AndAlso Globals.ThisAddIn.Application.Range(nm.Name).NumberFormat.ToString().Contains("%") Then
                                             strData = GetDataComment(objFaxFormFlds.ApplicationFileID, objFaxFormFlds.amount, objFaxFormFlds.FilePageNo, strArrayName(1), objFaxFormFlds.Namerange, True)
                                         Else
-                                            strData = GetDataComment(objFaxFormFlds.ApplicationFileID, objFaxFormFlds.amount, objFaxFormFlds.FilePageNo, strArrayName(1), objFaxFormFlds.Namerange)
+                                            strData = GetDataComment(objFaxFormFlds.ApplicationFileID, objFaxFormFlds.amount, objFaxFormFlds.FilePageNo, strArrayName(1), objFaxFormFlds.Namerange, False)
                                         End If
 
                                         'If data exist then add data to comment

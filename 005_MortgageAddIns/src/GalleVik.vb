@@ -276,6 +276,7 @@ Partial Public Class GalleVik
         End If
 
         Try
+            objSaveTemplateData = AddInsSupport.GetInstance(ApplicationSettings.LoadWSUrl())
 
             ' The design toggle's click handler runs as if the button were checked, and the toggle
             ' is then restored to unchecked.

@@ -142,11 +142,11 @@ Public NotInheritable Class ThisAddIn
 
     Dim timerRefresh As New System.Windows.Forms.Timer()
     Dim timerDisplay As New System.Windows.Forms.Timer()
-    Dim dctFileSubmissionQueue As New Dictionary(Of String, Integer)
+    Friend dctFileSubmissionQueue As New Dictionary(Of String, Integer)
     Dim dctRefeshstatus_2013 As New Dictionary(Of String, String)
     Dim dctTaskPane_2013 As New Dictionary(Of String, Microsoft.Office.Tools.CustomTaskPane)
-    Dim dctFileUpdatedSubmissionQueue As New Dictionary(Of String, Integer)
-    Dim dctFileRefreshStatus As New Dictionary(Of String, Integer)
+    Friend dctFileUpdatedSubmissionQueue As New Dictionary(Of String, Integer)
+    Friend dctFileRefreshStatus As New Dictionary(Of String, Integer)
     Dim CommonFnct As New CommonFunction
     Private isApplicationClosed As Boolean = False
     Private intervalWorker As System.ComponentModel.BackgroundWorker = Nothing
@@ -1268,7 +1268,7 @@ Public NotInheritable Class ThisAddIn
 
     End Function
 
-    Dim dragTriggered As Boolean
+    Friend dragTriggered As Boolean
 
     Private Sub Application_SheetChange(ByVal Sh As Object, ByVal Target As Microsoft.Office.Interop.Excel.Range) Handles Application.SheetChange
         'Avoid infinite loop
