@@ -433,7 +433,7 @@ ByVal intMaxTreeId As Integer, ByVal intParentTreeId As Integer) As System.Data.
             wsSPService.Url = GetPathURL("spdatabaseservice.asmx")
             SetCookieToWebService(wsSPService)
             objWsRet = objDorleVikMarshal.UnpackByte_WSReturn(wsSPService.WSAddNewFormSave_1(Guid, intEngagementID, intuserId, intTaxSoftwareID, intAssociatedID, strFormIdentifierDescription, strFormIdentifierValue, strFormIdentifierFormFieldID, strFormIdenGroupFieldID, strIdenProformadDataID, strMandatoryFieldDesc, strMandatoryFieldValue, strMandatoryFormFieldID, strMandatoryGroupFieldID, strManProformadDataID, intParentFormID, intFormTypeID, intTaxFormID, intMaxTreeId, intParentTreeId))
-            If objWsRet.ErrorType <> SPErrorObject.TypeofError.None Then
+            If objWsRet.ErrorType <> SPErrorObject.TypeofError.NoError Then
                 'Error occured in WS Call
                 ErrorOccured = True
                 ShowErrorLogForm(False, True, True, objWsRet.IsAdminLogin, objWsRet.ErrorType, objWsRet.ErrorDescription, , objWsRet.ErrorObject)
@@ -498,7 +498,7 @@ ByVal strEngFormMandatoryFormFieldID As String, ByVal intTaxFormID As Integer)
             wsSPService.Url = GetPathURL("spdatabaseservice.asmx")
             SetCookieToWebService(wsSPService)
             objWsRet = objDorleVikMarshal.UnpackByte_WSReturn(wsSPService.GetTaxSoftwareForms(Guid, intEngagementID, intFormTypeID))
-            If objWsRet.ErrorType <> SPErrorObject.TypeofError.None Then
+            If objWsRet.ErrorType <> SPErrorObject.TypeofError.NoError Then
                 'Error occured in WS Call
                 ErrorOccured = True
                 ShowErrorLogForm(False, True, True, objWsRet.IsAdminLogin, objWsRet.ErrorType, objWsRet.ErrorDescription, , objWsRet.ErrorObject)
@@ -533,7 +533,7 @@ ByVal strEngFormMandatoryFormFieldID As String, ByVal intTaxFormID As Integer)
     Public Sub PopulateWsReturnErrorObject(ByVal objWsRet As WSReturn, ByVal intErrorNum As Integer, ByVal ex As Object)
         objWsRet.ErrorDescription = ex.Message
         objWsRet.ErrorNumber = 1
-        objWsRet.ErrorType = SPErrorObject.TypeofError.Internal
+        objWsRet.ErrorType = SPErrorObject.TypeofError.InternalError
         objWsRet.ErrorObject = ex
         ErrorOccured = True
     End Sub
@@ -566,7 +566,7 @@ ByVal strEngFormMandatoryFormFieldID As String, ByVal intTaxFormID As Integer)
             ' CompareGUID goes out on the same proxy and cookie before the data request.
             blnValue = wsSPService.CompareGUID(Guid)
             objWsRet = objDorleVikMarshal.UnpackByte_WSReturn(wsSPService.GetData(Guid, intEngagementID, intFormTypeID, intEngagementFormID, intTaxFormID, intParentFormId))
-            If objWsRet.ErrorType <> SPErrorObject.TypeofError.None Then
+            If objWsRet.ErrorType <> SPErrorObject.TypeofError.NoError Then
                 'Error occured in WS Call
                 ErrorOccured = True
                 ShowErrorLogForm(False, True, True, objWsRet.IsAdminLogin, objWsRet.ErrorType, objWsRet.ErrorDescription, , objWsRet.ErrorObject)
@@ -607,7 +607,7 @@ ByVal strEngFormMandatoryFormFieldID As String, ByVal intTaxFormID As Integer)
             SetCookieToWebService(wsSPService)
             blnValue = wsSPService.CompareGUID(Guid)
             objWsRet = objDorleVikMarshal.UnpackByte_WSReturn(wsSPService.GetParentAttachmentCode(Guid, intFormFieldID, intParentFormTypeId, intEngTypeID, intTaxSoftwareID, intTaxYear))
-            If objWsRet.ErrorType <> SPErrorObject.TypeofError.None Then
+            If objWsRet.ErrorType <> SPErrorObject.TypeofError.NoError Then
                 'Error occured in WS Call
                 ErrorOccured = True
                 ShowErrorLogForm(False, True, True, objWsRet.IsAdminLogin, objWsRet.ErrorType, objWsRet.ErrorDescription, , objWsRet.ErrorObject)
@@ -646,7 +646,7 @@ ByVal strEngFormMandatoryFormFieldID As String, ByVal intTaxFormID As Integer)
             SetCookieToWebService(wsSPService)
             blnValue = wsSPService.CompareGUID(Guid)
             objWsRet = objDorleVikMarshal.UnpackByte_WSReturn(wsSPService.GetEngFormNonRefFields(Guid, intEngagementID, intEngagementFormID))
-            If objWsRet.ErrorType <> SPErrorObject.TypeofError.None Then
+            If objWsRet.ErrorType <> SPErrorObject.TypeofError.NoError Then
                 'Error occured in WS Call
                 ErrorOccured = True
                 ShowErrorLogForm(False, True, True, objWsRet.IsAdminLogin, objWsRet.ErrorType, objWsRet.ErrorDescription, , objWsRet.ErrorObject)
@@ -688,7 +688,7 @@ ByVal strEngFormMandatoryFormFieldID As String, ByVal intTaxFormID As Integer)
             SetCookieToWebService(wsSPService)
             byArr = wsSPService.AddOrganizer(Guid, intEngID, intFormTypeID, intEngagementTypeID, intTaxSoftwareID, intUserID, intParentFormId, intTaxYear)
             objWsRet = objLocalWsMarshal.UnpackByte_WSReturn(byArr)
-            If objWsRet.ErrorType <> SPErrorObject.TypeofError.None Then
+            If objWsRet.ErrorType <> SPErrorObject.TypeofError.NoError Then
                 'Error occured in WS Call
                 ErrorOccured = True
                 ShowErrorLogForm(False, True, True, objWsRet.IsAdminLogin, objWsRet.ErrorType, objWsRet.ErrorDescription)
@@ -1087,21 +1087,21 @@ ByVal strEngFormMandatoryFormFieldID As String, ByVal intTaxFormID As Integer)
     End Function
 
     ''' <summary>
-    ''' Maps the enum to the IDs the service uses: ProFX 1, GoSystem_RS 2, UltraTax_CS 3, None 4,
-    ''' ProSystem_FX_Tax 5. Any other enum value returns 0.
+    ''' Maps the enum to the IDs the service uses: ProFX 1, GoSystem 2, UltraTax 3, None 4,
+    ''' ProSystem 5. Any other enum value returns 0.
     ''' </summary>
     Private Function GetTaxSoftwareID(ByVal TaxSoftware As PVPLibrary.Engagement.TaxSoftwareEnum) As Integer
         Dim strReturnText As Integer
         Select Case TaxSoftware
             Case Engagement.TaxSoftwareEnum.ProFX
                 strReturnText = 1
-            Case Engagement.TaxSoftwareEnum.GoSystem_RS
+            Case Engagement.TaxSoftwareEnum.GoSystem
                 strReturnText = 2
-            Case Engagement.TaxSoftwareEnum.UltraTax_CS
+            Case Engagement.TaxSoftwareEnum.UltraTax
                 strReturnText = 3
             Case Engagement.TaxSoftwareEnum.None
                 strReturnText = 4
-            Case Engagement.TaxSoftwareEnum.ProSystem_FX_Tax
+            Case Engagement.TaxSoftwareEnum.ProSystem
                 strReturnText = 5
         End Select
         Return strReturnText
@@ -1350,7 +1350,7 @@ ByVal strEngFormMandatoryFormFieldID As String, ByVal intTaxFormID As Integer)
                     If intErrCt = 3 Then
                         objWsRet = New WSReturn
                         PopulateWsReturnErrorObject(objWsRet, Err.Number, ex)
-                        ShowErrorLogForm(False, True, True, objWsRet.IsAdminLogin, SPErrorObject.TypeofError.Internal, objWsRet.ErrorDescription, , ex)
+                        ShowErrorLogForm(False, True, True, objWsRet.IsAdminLogin, SPErrorObject.TypeofError.InternalError, objWsRet.ErrorDescription, , ex)
                         If Cancel = True Then
                             intErrCt = 0
                             Exit While

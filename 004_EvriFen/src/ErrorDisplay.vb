@@ -161,7 +161,7 @@ Public Class ErrorDisplay
         Dim path As String
         Dim w As IO.StreamWriter
         Try
-            path = AppDomain.CurrentDomain.BaseDirectory & "\ServerError.txt"
+            path = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ServerError.txt")
             Try
                 If Not IO.File.Exists(path) Then
                     w = IO.File.CreateText(path)

@@ -123,7 +123,7 @@ Public Class SPCommonClass
     ''' ShowDialog blocks until the dialog closes. This overload hands ex to ShowButtons; the next
     ''' one hands it the detail text instead.
     ''' </summary>
-    Public Sub ShowErrorLogForm(ByVal ShowLogOff As Boolean, ByVal ShowRetry As Boolean, ByVal ShowCancel As Boolean, ByVal IsAdminLogin As Boolean, ByVal strErrorHeading As String, ByVal strErrorDetail As String, ByVal intImage As Integer, ByVal ex As Object)
+    Public Sub ShowErrorLogForm(ByVal ShowLogOff As Boolean, ByVal ShowRetry As Boolean, ByVal ShowCancel As Boolean, ByVal IsAdminLogin As Boolean, ByVal strErrorHeading As String, ByVal strErrorDetail As String, Optional ByVal intImage As Integer = 0, Optional ByVal ex As Object = Nothing)
         Dim ED As New ErrorDisplay
         ED.ShowButtons(ShowLogOff, ShowRetry, ShowCancel, IsAdminLogin, ex)
         ED.ResetHeading(strErrorHeading)

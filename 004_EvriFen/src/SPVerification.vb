@@ -182,7 +182,7 @@ Public Class SPVerification
         Dim j As Integer = 1
         Try
             For i = 1 To UBound(arrOldReferences)
-                If arrOldReferences(i).Operation <> PVPLibrary.RENVIVANReference.OperationEnum.eDelete And arrOldReferences(i).DeleteFlag = PVPLibrary.RENVIVANReference.DeletedEnum.eNotDeleted Then
+                If arrOldReferences(i).Operation <> PVPLibrary.RENVIVANReference.OperationEnum.Deleted And arrOldReferences(i).DeleteFlag = PVPLibrary.RENVIVANReference.DeletedEnum.NotDeleted Then
                     ReplaceReference(arrOldReferences(i), arrNewReferences(j))
                     j = j + 1
                 End If
@@ -265,10 +265,10 @@ Public Class SPVerification
         Dim arrOutput(0) As PVPLibrary.RENVIVANReference
         If IsNothing(SinglePage.arrRENVIVANReference) = False Then
             For i = 1 To UBound(SinglePage.arrRENVIVANReference)
-                If SinglePage.arrRENVIVANReference(i).DeleteFlag = PVPLibrary.RENVIVANReference.DeletedEnum.eNotDeleted Then
+                If SinglePage.arrRENVIVANReference(i).DeleteFlag = PVPLibrary.RENVIVANReference.DeletedEnum.NotDeleted Then
                     ' A reference marked for deletion is still sent when its duplicate operation
                     ' is eKeepOriginal.
-                    If SinglePage.arrRENVIVANReference(i).Operation <> PVPLibrary.RENVIVANReference.OperationEnum.eDelete Or SinglePage.arrRENVIVANReference(i).DupOperation = PVPLibrary.RENVIVANReference.OperationEnum.eKeepOriginal Then
+                    If SinglePage.arrRENVIVANReference(i).Operation <> PVPLibrary.RENVIVANReference.OperationEnum.Deleted Or SinglePage.arrRENVIVANReference(i).DupOperation = PVPLibrary.RENVIVANReference.OperationEnum.eKeepOriginal Then
                         ReDim Preserve arrOutput(UBound(arrOutput) + 1)
                         arrOutput(UBound(arrOutput)) = SinglePage.arrRENVIVANReference(i)
                     End If

@@ -5,10 +5,13 @@
 Public Class DocumentInfo
 
     Private strFileName As String
-    Public ReadOnly Property FileName() As String
+    Public Property FileName() As String
         Get
             Return strFileName
         End Get
+        Set(ByVal Value As String)
+            strFileName = Value
+        End Set
     End Property
 
     Public Sub New(ByVal strFileName As String)

@@ -325,6 +325,12 @@ Namespace AddImages
         End Property
     End Class
 
+    ''' <summary>
+    ''' Callback signature used when UploadFile finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub UploadFileCompletedEventHandler(ByVal sender As Object, ByVal e As UploadFileCompletedEventArgs)
+
     '''<remarks/>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -347,6 +353,12 @@ Namespace AddImages
             End Get
         End Property
     End Class
+
+    ''' <summary>
+    ''' Callback signature used when UpdateBinderfileDetails finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub UpdateBinderfileDetailsCompletedEventHandler(ByVal sender As Object, ByVal e As UpdateBinderfileDetailsCompletedEventArgs)
 
     '''<remarks/>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
@@ -372,6 +384,12 @@ Namespace AddImages
             End Get
         End Property
     End Class
+
+    ''' <summary>
+    ''' Callback signature used when UpdateFile finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub UpdateFileCompletedEventHandler(ByVal sender As Object, ByVal e As UpdateFileCompletedEventArgs)
 
     '''<remarks/>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _

@@ -69,7 +69,7 @@ Namespace AddImages
         ''' </summary>
         Public Sub New()
             MyBase.New
-            Me.Url = My.MySettings.Default.ValdaTia_AddImages_AddImages
+            Me.Url = My.MySettings.Default.DORLEVIKClasses_AddImages_AddImages
             If (Me.IsLocalFileSystemWebService(Me.Url) = true) Then
                 ' The property setter called here sets the explicit flag to True, so the next line
                 ' must follow it. Clearing the flag afterward marks this choice as automatic, and

@@ -11,6 +11,12 @@ Imports System.Xml.Serialization
 Namespace ImageManager
     
     ''' <summary>
+    ''' Callback signature used when GetDomainEngagement finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetDomainEngagementCompletedEventHandler(ByVal sender As Object, ByVal e As GetDomainEngagementCompletedEventArgs)
+
+    ''' <summary>
     ''' These holders are generated from the web reference and are rebuilt on regeneration, so hand
     ''' edits are lost. The debugger steps over them.
     ''' </summary>
@@ -49,6 +55,12 @@ Namespace ImageManager
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when GetEngagementImages finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetEngagementImagesCompletedEventHandler(ByVal sender As Object, ByVal e As GetEngagementImagesCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -70,6 +82,12 @@ Namespace ImageManager
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when CheckURL finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub CheckURLCompletedEventHandler(ByVal sender As Object, ByVal e As CheckURLCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -92,6 +110,12 @@ Namespace ImageManager
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when CheckEngagementImages finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub CheckEngagementImagesCompletedEventHandler(ByVal sender As Object, ByVal e As CheckEngagementImagesCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -115,6 +139,12 @@ Namespace ImageManager
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when GetVersions finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetVersionsCompletedEventHandler(ByVal sender As Object, ByVal e As GetVersionsCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -138,6 +168,12 @@ Namespace ImageManager
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when ConvertFileInBytes finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub ConvertFileInBytesCompletedEventHandler(ByVal sender As Object, ByVal e As ConvertFileInBytesCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -159,6 +195,12 @@ Namespace ImageManager
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when SetSession finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub SetSessionCompletedEventHandler(ByVal sender As Object, ByVal e As SetSessionCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -182,6 +224,12 @@ Namespace ImageManager
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when CompareGUID finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub CompareGUIDCompletedEventHandler(ByVal sender As Object, ByVal e As CompareGUIDCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _

@@ -12,6 +12,12 @@ Imports System.Xml.Serialization
 Namespace Other
     
     ''' <summary>
+    ''' Callback signature used when GetVersionsFromServer finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetVersionsFromServerCompletedEventHandler(ByVal sender As Object, ByVal e As GetVersionsFromServerCompletedEventArgs)
+
+    ''' <summary>
     ''' Completion data for the GetVersionsFromServer asynchronous call. The debugger steps over its
     ''' members, and the class is marked as tool-generated, so hand edits are lost when the web
     ''' reference is regenerated.
@@ -58,6 +64,12 @@ Namespace Other
     End Class
     
     ''' <summary>
+    ''' Callback signature used when GetExcelVersionInfo finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetExcelVersionInfoCompletedEventHandler(ByVal sender As Object, ByVal e As GetExcelVersionInfoCompletedEventArgs)
+
+    ''' <summary>
     ''' Completion data for GetExcelVersionInfo, whose result is a DataSet read from element 0.
     ''' </summary>
     <System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -83,6 +95,12 @@ Namespace Other
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when InsertExcelSheets finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub InsertExcelSheetsCompletedEventHandler(ByVal sender As Object, ByVal e As InsertExcelSheetsCompletedEventArgs)
+
     ''' <summary>
     ''' Completion data for InsertExcelSheets, with a Boolean result.
     ''' </summary>
@@ -111,6 +129,12 @@ Namespace Other
     End Class
     
     ''' <summary>
+    ''' Callback signature used when UpdateNoOfpages finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub UpdateNoOfpagesCompletedEventHandler(ByVal sender As Object, ByVal e As UpdateNoOfpagesCompletedEventArgs)
+
+    ''' <summary>
     ''' Completion data for UpdateNoOfpages, with an Integer result.
     ''' </summary>
     <System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -137,6 +161,12 @@ Namespace Other
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when GetExcelFile finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetExcelFileCompletedEventHandler(ByVal sender As Object, ByVal e As GetExcelFileCompletedEventArgs)
+
     ''' <summary>
     ''' Completion data for GetExcelFile, whose result is a byte array.
     ''' </summary>
@@ -165,6 +195,12 @@ Namespace Other
     End Class
     
     ''' <summary>
+    ''' Callback signature used when UpdateExcelFile finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub UpdateExcelFileCompletedEventHandler(ByVal sender As Object, ByVal e As UpdateExcelFileCompletedEventArgs)
+
+    ''' <summary>
     ''' Completion data for UpdateExcelFile, with a Boolean result.
     ''' </summary>
     <System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -188,6 +224,12 @@ Namespace Other
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when GetConfigDataFromServer finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetConfigDataFromServerCompletedEventHandler(ByVal sender As Object, ByVal e As GetConfigDataFromServerCompletedEventArgs)
+
     ''' <summary>
     ''' Completion data for GetConfigDataFromServer, whose result is a string array.
     ''' </summary>
@@ -215,6 +257,12 @@ Namespace Other
     End Class
     
     ''' <summary>
+    ''' Callback signature used when UpdateConfigFile finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub UpdateConfigFileCompletedEventHandler(ByVal sender As Object, ByVal e As UpdateConfigFileCompletedEventArgs)
+
+    ''' <summary>
     ''' Completion data for UpdateConfigFile, with a String result.
     ''' </summary>
     <System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -241,6 +289,12 @@ Namespace Other
     End Class
     
     ''' <summary>
+    ''' Callback signature used when ConvertFileInBytes finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub ConvertFileInBytesCompletedEventHandler(ByVal sender As Object, ByVal e As ConvertFileInBytesCompletedEventArgs)
+
+    ''' <summary>
     ''' Completion data for ConvertFileInBytes, whose result is a byte array.
     ''' </summary>
     <System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -264,6 +318,12 @@ Namespace Other
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when ConvertLeadsheetInBytes finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub ConvertLeadsheetInBytesCompletedEventHandler(ByVal sender As Object, ByVal e As ConvertLeadsheetInBytesCompletedEventArgs)
+
     ''' <summary>
     ''' Completion data for ConvertLeadsheetInBytes, whose result is a byte array.
     ''' </summary>
@@ -289,6 +349,12 @@ Namespace Other
     End Class
     
     ''' <summary>
+    ''' Callback signature used when Login finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub LoginCompletedEventHandler(ByVal sender As Object, ByVal e As LoginCompletedEventArgs)
+
+    ''' <summary>
     ''' Completion data for the Login call, with a Boolean result. A Nothing element reads as False.
     ''' </summary>
     <System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -312,6 +378,12 @@ Namespace Other
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when HelloWorld finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub HelloWorldCompletedEventHandler(ByVal sender As Object, ByVal e As HelloWorldCompletedEventArgs)
+
     ''' <summary>
     ''' Completion data for HelloWorld, with a String result.
     ''' </summary>
@@ -337,6 +409,12 @@ Namespace Other
     End Class
     
     ''' <summary>
+    ''' Callback signature used when CalculateOCR finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub CalculateOCRCompletedEventHandler(ByVal sender As Object, ByVal e As CalculateOCRCompletedEventArgs)
+
+    ''' <summary>
     ''' Completion data for CalculateOCR, whose result is a byte array.
     ''' </summary>
     <System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -360,6 +438,12 @@ Namespace Other
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when ValidPrint finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub ValidPrintCompletedEventHandler(ByVal sender As Object, ByVal e As ValidPrintCompletedEventArgs)
+
     ''' <summary>
     ''' Completion data for ValidPrint, with a String result.
     ''' </summary>
@@ -385,6 +469,12 @@ Namespace Other
     End Class
     
     ''' <summary>
+    ''' Callback signature used when AutoSave finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub AutoSaveCompletedEventHandler(ByVal sender As Object, ByVal e As AutoSaveCompletedEventArgs)
+
+    ''' <summary>
     ''' Completion data for AutoSave, with a Boolean result.
     ''' </summary>
     <System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -408,6 +498,12 @@ Namespace Other
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when PopulateLSDMTDataCaching finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub PopulateLSDMTDataCachingCompletedEventHandler(ByVal sender As Object, ByVal e As PopulateLSDMTDataCachingCompletedEventArgs)
+
     ''' <summary>
     ''' Completion data for PopulateLSDMTDataCaching, whose result is a DataSet.
     ''' </summary>
@@ -433,6 +529,12 @@ Namespace Other
     End Class
     
     ''' <summary>
+    ''' Callback signature used when GetWordVersionInfo finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetWordVersionInfoCompletedEventHandler(ByVal sender As Object, ByVal e As GetWordVersionInfoCompletedEventArgs)
+
+    ''' <summary>
     ''' Completion data for GetWordVersionInfo, whose result is a DataSet.
     ''' </summary>
     <System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -456,6 +558,12 @@ Namespace Other
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when DownloadFilesFromServer finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub DownloadFilesFromServerCompletedEventHandler(ByVal sender As Object, ByVal e As DownloadFilesFromServerCompletedEventArgs)
+
     ''' <summary>
     ''' Completion data for DownloadFilesFromServer, whose result is a byte array.
     ''' </summary>
@@ -481,6 +589,12 @@ Namespace Other
     End Class
     
     ''' <summary>
+    ''' Callback signature used when IsCompensationImportRequired finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub IsCompensationImportRequiredCompletedEventHandler(ByVal sender As Object, ByVal e As IsCompensationImportRequiredCompletedEventArgs)
+
+    ''' <summary>
     ''' Completion data for IsCompensationImportRequired, with a Boolean result.
     ''' </summary>
     <System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -504,6 +618,12 @@ Namespace Other
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when IsTaxFormExist finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub IsTaxFormExistCompletedEventHandler(ByVal sender As Object, ByVal e As IsTaxFormExistCompletedEventArgs)
+
     ''' <summary>
     ''' Completion data for IsTaxFormExist, with an Integer result.
     ''' </summary>
@@ -531,6 +651,12 @@ Namespace Other
     End Class
     
     ''' <summary>
+    ''' Callback signature used when InsertCompensationDataInFormField finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub InsertCompensationDataInFormFieldCompletedEventHandler(ByVal sender As Object, ByVal e As InsertCompensationDataInFormFieldCompletedEventArgs)
+
+    ''' <summary>
     ''' Completion data for InsertCompensationDataInFormField, with a Boolean result.
     ''' </summary>
     <System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -555,6 +681,12 @@ Namespace Other
     End Class
     
     ''' <summary>
+    ''' Callback signature used when UpdateDorbeNorEngagementMasterDataStatus finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub UpdateDorbeNorEngagementMasterDataStatusCompletedEventHandler(ByVal sender As Object, ByVal e As UpdateDorbeNorEngagementMasterDataStatusCompletedEventArgs)
+
+    ''' <summary>
     ''' Completion data for UpdateDorbeNorEngagementMasterDataStatus, with a Boolean result.
     ''' </summary>
     <System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -578,6 +710,12 @@ Namespace Other
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when GetDorbeNorEngagementEIN finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetDorbeNorEngagementEINCompletedEventHandler(ByVal sender As Object, ByVal e As GetDorbeNorEngagementEINCompletedEventArgs)
+
     ''' <summary>
     ''' Completion data for GetDorbeNorEngagementEIN, whose result is a byte array.
     ''' </summary>
@@ -605,6 +743,12 @@ Namespace Other
     End Class
     
     ''' <summary>
+    ''' Callback signature used when GetDorbeNorEngagementSSN finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetDorbeNorEngagementSSNCompletedEventHandler(ByVal sender As Object, ByVal e As GetDorbeNorEngagementSSNCompletedEventArgs)
+
+    ''' <summary>
     ''' Completion data for GetDorbeNorEngagementSSN, whose result is a byte array.
     ''' </summary>
     <System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -631,6 +775,12 @@ Namespace Other
     End Class
     
     ''' <summary>
+    ''' Callback signature used when UpdateEngagementDorbeNorWorkPaper finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub UpdateEngagementDorbeNorWorkPaperCompletedEventHandler(ByVal sender As Object, ByVal e As UpdateEngagementDorbeNorWorkPaperCompletedEventArgs)
+
+    ''' <summary>
     ''' Completion data for UpdateEngagementDorbeNorWorkPaper, with a Boolean result.
     ''' </summary>
     <System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -654,6 +804,12 @@ Namespace Other
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when UpdateEngagementDorbeNorWorkPaperWithNewForm finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub UpdateEngagementDorbeNorWorkPaperWithNewFormCompletedEventHandler(ByVal sender As Object, ByVal e As UpdateEngagementDorbeNorWorkPaperWithNewFormCompletedEventArgs)
+
     ''' <summary>
     ''' Completion data for UpdateEngagementDorbeNorWorkPaperWithNewForm, with a Boolean result.
     ''' </summary>

@@ -10,6 +10,12 @@ Imports System.Xml.Serialization
 
 Namespace RDC
     
+    ''' <summary>
+    ''' Callback signature used when SendFormForOCRAndSubmitRDCEngagement finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub SendFormForOCRAndSubmitRDCEngagementCompletedEventHandler(ByVal sender As Object, ByVal e As SendFormForOCRAndSubmitRDCEngagementCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.ComponentModel.DesignerCategoryAttribute("code"),  _
      System.Diagnostics.DebuggerStepThroughAttribute()>  _
@@ -41,6 +47,12 @@ Namespace RDC
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when CheckFormTypeForSendForOCR finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub CheckFormTypeForSendForOCRCompletedEventHandler(ByVal sender As Object, ByVal e As CheckFormTypeForSendForOCRCompletedEventArgs)
+
     '''<remarks/>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -66,6 +78,12 @@ Namespace RDC
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when GetImage finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetImageCompletedEventHandler(ByVal sender As Object, ByVal e As GetImageCompletedEventArgs)
+
     '''<remarks/>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.ComponentModel.DesignerCategoryAttribute("code"),  _

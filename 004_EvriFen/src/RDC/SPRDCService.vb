@@ -351,6 +351,12 @@ Namespace RDC
     End Class
     
     ''' <summary>
+    ''' Callback signature used when PopulateEngagementRDC finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub PopulateEngagementRDCCompletedEventHandler(ByVal sender As Object, ByVal e As PopulateEngagementRDCCompletedEventArgs)
+
+    ''' <summary>
     ''' Carries the reply of one background PopulateEngagementRDC call. Result can be read only
     ''' after a completion that neither failed nor was cancelled.
     ''' </summary>
@@ -382,6 +388,12 @@ Namespace RDC
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when SaveRDCEngagement finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub SaveRDCEngagementCompletedEventHandler(ByVal sender As Object, ByVal e As SaveRDCEngagementCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -403,6 +415,12 @@ Namespace RDC
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when CompareGUID finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub CompareGUIDCompletedEventHandler(ByVal sender As Object, ByVal e As CompareGUIDCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _

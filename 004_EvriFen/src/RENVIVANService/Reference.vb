@@ -5,6 +5,12 @@ Imports System.Xml.Serialization
 
 Namespace RENVIVANService
 
+    ''' <summary>
+    ''' Callback signature used when PopulateAll finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub PopulateAllCompletedEventHandler(ByVal sender As Object, ByVal e As PopulateAllCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -44,6 +50,12 @@ Namespace RENVIVANService
         End Property
     End Class
 
+    ''' <summary>
+    ''' Callback signature used when PopulateTemplate finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub PopulateTemplateCompletedEventHandler(ByVal sender As Object, ByVal e As PopulateTemplateCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -69,6 +81,12 @@ Namespace RENVIVANService
             End Get
         End Property
     End Class
+
+    ''' <summary>
+    ''' Callback signature used when WriteRENVIVANChacingData finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub WriteRENVIVANChacingDataCompletedEventHandler(ByVal sender As Object, ByVal e As WriteRENVIVANChacingDataCompletedEventArgs)
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -96,6 +114,12 @@ Namespace RENVIVANService
         End Property
     End Class
 
+    ''' <summary>
+    ''' Callback signature used when PopulateDropDown finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub PopulateDropDownCompletedEventHandler(ByVal sender As Object, ByVal e As PopulateDropDownCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -122,6 +146,12 @@ Namespace RENVIVANService
         End Property
     End Class
 
+    ''' <summary>
+    ''' Callback signature used when GetProforma finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetProformaCompletedEventHandler(ByVal sender As Object, ByVal e As GetProformaCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -146,6 +176,12 @@ Namespace RENVIVANService
             End Get
         End Property
     End Class
+
+    ''' <summary>
+    ''' Callback signature used when GetForeignTax finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetForeignTaxCompletedEventHandler(ByVal sender As Object, ByVal e As GetForeignTaxCompletedEventArgs)
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -173,6 +209,12 @@ Namespace RENVIVANService
         End Property
     End Class
 
+    ''' <summary>
+    ''' Callback signature used when SaveEngagement finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub SaveEngagementCompletedEventHandler(ByVal sender As Object, ByVal e As SaveEngagementCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -198,6 +240,12 @@ Namespace RENVIVANService
         End Property
     End Class
 
+    ''' <summary>
+    ''' Callback signature used when GetImage finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetImageCompletedEventHandler(ByVal sender As Object, ByVal e As GetImageCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -222,6 +270,12 @@ Namespace RENVIVANService
             End Get
         End Property
     End Class
+
+    ''' <summary>
+    ''' Callback signature used when GetWizardURL finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetWizardURLCompletedEventHandler(ByVal sender As Object, ByVal e As GetWizardURLCompletedEventArgs)
 
     '''<summary>
     '''Provides data for the GetWizardURLCompleted event.
@@ -251,6 +305,12 @@ Namespace RENVIVANService
             End Get
         End Property
     End Class
+
+    ''' <summary>
+    ''' Callback signature used when GetFaxFormFieldName finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetFaxFormFieldNameCompletedEventHandler(ByVal sender As Object, ByVal e As GetFaxFormFieldNameCompletedEventArgs)
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _

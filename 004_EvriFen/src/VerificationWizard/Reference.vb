@@ -6,6 +6,12 @@ Imports System.Xml.Serialization
 Namespace VerificationWizard
 
     ''' <summary>
+    ''' Callback signature used when PopulateDropDownData finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub PopulateDropDownDataCompletedEventHandler(ByVal sender As Object, ByVal e As PopulateDropDownDataCompletedEventArgs)
+
+    ''' <summary>
     ''' Completion arguments for the asynchronous PopulateDropDownData call, typed as a DataSet.
     ''' DebuggerStepThroughAttribute makes the debugger step over these members, so set breakpoints
     ''' in the handler instead. DesignerCategoryAttribute("code") opens the file in code view.
@@ -47,6 +53,12 @@ Namespace VerificationWizard
     End Class
 
     ''' <summary>
+    ''' Callback signature used when SaveDuplicateData finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub SaveDuplicateDataCompletedEventHandler(ByVal sender As Object, ByVal e As SaveDuplicateDataCompletedEventArgs)
+
+    ''' <summary>
     ''' Completion arguments for SaveDuplicateData. The reply is exposed as an untyped Object.
     ''' </summary>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"), _
@@ -71,6 +83,12 @@ Namespace VerificationWizard
             End Get
         End Property
     End Class
+
+    ''' <summary>
+    ''' Callback signature used when UpdateTaxExempt finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub UpdateTaxExemptCompletedEventHandler(ByVal sender As Object, ByVal e As UpdateTaxExemptCompletedEventArgs)
 
     ''' <summary>
     ''' Completion arguments for UpdateTaxExempt, typed as Integer. A null reply reads as 0.
@@ -100,6 +118,12 @@ Namespace VerificationWizard
     End Class
 
     ''' <summary>
+    ''' Callback signature used when AddStateTaxableRecords finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub AddStateTaxableRecordsCompletedEventHandler(ByVal sender As Object, ByVal e As AddStateTaxableRecordsCompletedEventArgs)
+
+    ''' <summary>
     ''' Completion arguments for AddStateTaxableRecords, typed as Integer. A null reply reads as 0.
     ''' </summary>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"), _
@@ -124,6 +148,12 @@ Namespace VerificationWizard
     End Class
 
     ''' <summary>
+    ''' Callback signature used when DeleteTaxExemptData finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub DeleteTaxExemptDataCompletedEventHandler(ByVal sender As Object, ByVal e As DeleteTaxExemptDataCompletedEventArgs)
+
+    ''' <summary>
     ''' Completion arguments for DeleteTaxExemptData, typed as Integer. A null reply reads as 0.
     ''' </summary>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"), _
@@ -146,6 +176,12 @@ Namespace VerificationWizard
             End Get
         End Property
     End Class
+
+    ''' <summary>
+    ''' Callback signature used when GetResidentState finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetResidentStateCompletedEventHandler(ByVal sender As Object, ByVal e As GetResidentStateCompletedEventArgs)
 
     ''' <summary>
     ''' Completion arguments for GetResidentState, typed as String. A null reply stays Nothing.
@@ -174,6 +210,12 @@ Namespace VerificationWizard
     End Class
 
     ''' <summary>
+    ''' Callback signature used when GetFilingStatus finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetFilingStatusCompletedEventHandler(ByVal sender As Object, ByVal e As GetFilingStatusCompletedEventArgs)
+
+    ''' <summary>
     ''' Completion arguments for GetFilingStatus, typed as String. A null reply stays Nothing.
     ''' </summary>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"), _
@@ -196,6 +238,12 @@ Namespace VerificationWizard
             End Get
         End Property
     End Class
+
+    ''' <summary>
+    ''' Callback signature used when UpdateWizardData finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub UpdateWizardDataCompletedEventHandler(ByVal sender As Object, ByVal e As UpdateWizardDataCompletedEventArgs)
 
     ''' <summary>
     ''' Completion arguments for UpdateWizardData. The reply is exposed as an untyped Object.
@@ -222,6 +270,12 @@ Namespace VerificationWizard
     End Class
 
     ''' <summary>
+    ''' Callback signature used when InsertAuditTrail finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub InsertAuditTrailCompletedEventHandler(ByVal sender As Object, ByVal e As InsertAuditTrailCompletedEventArgs)
+
+    ''' <summary>
     ''' Completion arguments for InsertAuditTrail. The reply is exposed as an untyped Object.
     ''' </summary>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"), _
@@ -244,6 +298,12 @@ Namespace VerificationWizard
             End Get
         End Property
     End Class
+
+    ''' <summary>
+    ''' Callback signature used when GetMuniBondMasterData finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetMuniBondMasterDataCompletedEventHandler(ByVal sender As Object, ByVal e As GetMuniBondMasterDataCompletedEventArgs)
 
     ''' <summary>
     ''' Completion arguments for GetMuniBondMasterData, typed as a byte array that may be Nothing.
@@ -273,6 +333,12 @@ Namespace VerificationWizard
     End Class
 
     ''' <summary>
+    ''' Callback signature used when GetTaxExemptMuniCodes finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetTaxExemptMuniCodesCompletedEventHandler(ByVal sender As Object, ByVal e As GetTaxExemptMuniCodesCompletedEventArgs)
+
+    ''' <summary>
     ''' Completion arguments for GetTaxExemptMuniCodes, typed as a byte array that may be Nothing.
     ''' </summary>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"), _
@@ -295,6 +361,12 @@ Namespace VerificationWizard
             End Get
         End Property
     End Class
+
+    ''' <summary>
+    ''' Callback signature used when GetImage finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetImageCompletedEventHandler(ByVal sender As Object, ByVal e As GetImageCompletedEventArgs)
 
     ''' <summary>
     ''' Completion arguments for GetImage, typed as a byte array that may be Nothing.
@@ -321,6 +393,12 @@ Namespace VerificationWizard
     End Class
 
     ''' <summary>
+    ''' Callback signature used when GetDataVolumeTesting finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetDataVolumeTestingCompletedEventHandler(ByVal sender As Object, ByVal e As GetDataVolumeTestingCompletedEventArgs)
+
+    ''' <summary>
     ''' Completion arguments for GetDataVolumeTesting, typed as a byte array that may be Nothing.
     ''' </summary>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"), _
@@ -343,6 +421,12 @@ Namespace VerificationWizard
             End Get
         End Property
     End Class
+
+    ''' <summary>
+    ''' Callback signature used when GetPrimaryFaxFormFields_2011 finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetPrimaryFaxFormFields_2011CompletedEventHandler(ByVal sender As Object, ByVal e As GetPrimaryFaxFormFields_2011CompletedEventArgs)
 
     ''' <summary>
     ''' Completion arguments for GetPrimaryFaxFormFields_2011, typed as a byte array. This class is
@@ -370,6 +454,12 @@ Namespace VerificationWizard
     End Class
 
     ''' <summary>
+    ''' Callback signature used when GetTaxFormFields_2011 finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetTaxFormFields_2011CompletedEventHandler(ByVal sender As Object, ByVal e As GetTaxFormFields_2011CompletedEventArgs)
+
+    ''' <summary>
     ''' Completion arguments for GetTaxFormFields_2011, typed as a byte array that may be Nothing.
     ''' </summary>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"), _
@@ -392,6 +482,12 @@ Namespace VerificationWizard
             End Get
         End Property
     End Class
+
+    ''' <summary>
+    ''' Callback signature used when GetAllCFAIdentifiers_2011 finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetAllCFAIdentifiers_2011CompletedEventHandler(ByVal sender As Object, ByVal e As GetAllCFAIdentifiers_2011CompletedEventArgs)
 
     ''' <summary>
     ''' Completion arguments for GetAllCFAIdentifiers_2011, typed as a byte array that may be
@@ -419,6 +515,12 @@ Namespace VerificationWizard
     End Class
 
     ''' <summary>
+    ''' Callback signature used when GetAlreadyAssociatedForm_2011 finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetAlreadyAssociatedForm_2011CompletedEventHandler(ByVal sender As Object, ByVal e As GetAlreadyAssociatedForm_2011CompletedEventArgs)
+
+    ''' <summary>
     ''' Completion arguments for GetAlreadyAssociatedForm_2011, typed as a byte array that may be
     ''' Nothing.
     ''' </summary>
@@ -444,6 +546,12 @@ Namespace VerificationWizard
     End Class
 
     ''' <summary>
+    ''' Callback signature used when AddUpdateNewForm_2011 finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub AddUpdateNewForm_2011CompletedEventHandler(ByVal sender As Object, ByVal e As AddUpdateNewForm_2011CompletedEventArgs)
+
+    ''' <summary>
     ''' Completion arguments for AddUpdateNewForm_2011, typed as Integer. A null reply reads as 0.
     ''' </summary>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"), _
@@ -466,6 +574,12 @@ Namespace VerificationWizard
             End Get
         End Property
     End Class
+
+    ''' <summary>
+    ''' Callback signature used when UpdateParentAssociationItem_2011 finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub UpdateParentAssociationItem_2011CompletedEventHandler(ByVal sender As Object, ByVal e As UpdateParentAssociationItem_2011CompletedEventArgs)
 
     ''' <summary>
     ''' Completion arguments for UpdateParentAssociationItem_2011, typed as a byte array. This class
@@ -493,6 +607,12 @@ Namespace VerificationWizard
     End Class
 
     ''' <summary>
+    ''' Callback signature used when GetSelfParentFaxForm_2011 finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetSelfParentFaxForm_2011CompletedEventHandler(ByVal sender As Object, ByVal e As GetSelfParentFaxForm_2011CompletedEventArgs)
+
+    ''' <summary>
     ''' Completion arguments for GetSelfParentFaxForm_2011, typed as a byte array that may be
     ''' Nothing.
     ''' </summary>
@@ -516,6 +636,12 @@ Namespace VerificationWizard
             End Get
         End Property
     End Class
+
+    ''' <summary>
+    ''' Callback signature used when EvaluateUnAssociatedMapping finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub EvaluateUnAssociatedMappingCompletedEventHandler(ByVal sender As Object, ByVal e As EvaluateUnAssociatedMappingCompletedEventArgs)
 
     ''' <summary>
     ''' Completion arguments for EvaluateUnAssociatedMapping, typed as a byte array that may be
@@ -543,6 +669,12 @@ Namespace VerificationWizard
     End Class
 
     ''' <summary>
+    ''' Callback signature used when GetData finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetDataCompletedEventHandler(ByVal sender As Object, ByVal e As GetDataCompletedEventArgs)
+
+    ''' <summary>
     ''' Completion arguments for GetData, typed as a byte array that may be Nothing.
     ''' </summary>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"), _
@@ -565,6 +697,12 @@ Namespace VerificationWizard
             End Get
         End Property
     End Class
+
+    ''' <summary>
+    ''' Callback signature used when UpdateVerifiedItem finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub UpdateVerifiedItemCompletedEventHandler(ByVal sender As Object, ByVal e As UpdateVerifiedItemCompletedEventArgs)
 
     ''' <summary>
     ''' Completion arguments for UpdateVerifiedItem, typed as a byte array that may be Nothing.
@@ -591,6 +729,12 @@ Namespace VerificationWizard
     End Class
 
     ''' <summary>
+    ''' Callback signature used when UpdateCorrectedItem finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub UpdateCorrectedItemCompletedEventHandler(ByVal sender As Object, ByVal e As UpdateCorrectedItemCompletedEventArgs)
+
+    ''' <summary>
     ''' Completion arguments for UpdateCorrectedItem, typed as a byte array that may be Nothing.
     ''' </summary>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"), _
@@ -613,6 +757,12 @@ Namespace VerificationWizard
             End Get
         End Property
     End Class
+
+    ''' <summary>
+    ''' Callback signature used when CheckSteps finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub CheckStepsCompletedEventHandler(ByVal sender As Object, ByVal e As CheckStepsCompletedEventArgs)
 
     ''' <summary>
     ''' Completion arguments for CheckSteps, typed as Integer. A null reply reads as 0.
@@ -639,6 +789,12 @@ Namespace VerificationWizard
     End Class
 
     ''' <summary>
+    ''' Callback signature used when GetPrimaryFaxFormFields finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetPrimaryFaxFormFieldsCompletedEventHandler(ByVal sender As Object, ByVal e As GetPrimaryFaxFormFieldsCompletedEventArgs)
+
+    ''' <summary>
     ''' Completion arguments for GetPrimaryFaxFormFields, typed as a byte array that may be Nothing.
     ''' </summary>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"), _
@@ -661,6 +817,12 @@ Namespace VerificationWizard
             End Get
         End Property
     End Class
+
+    ''' <summary>
+    ''' Callback signature used when UpdateParentAssociationItem finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub UpdateParentAssociationItemCompletedEventHandler(ByVal sender As Object, ByVal e As UpdateParentAssociationItemCompletedEventArgs)
 
     ''' <summary>
     ''' Completion arguments for UpdateParentAssociationItem, typed as a byte array that may be
@@ -688,6 +850,12 @@ Namespace VerificationWizard
     End Class
 
     ''' <summary>
+    ''' Callback signature used when UpdateProformaAssociationItem finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub UpdateProformaAssociationItemCompletedEventHandler(ByVal sender As Object, ByVal e As UpdateProformaAssociationItemCompletedEventArgs)
+
+    ''' <summary>
     ''' Completion arguments for UpdateProformaAssociationItem, typed as a byte array that may be
     ''' Nothing.
     ''' </summary>
@@ -711,6 +879,12 @@ Namespace VerificationWizard
             End Get
         End Property
     End Class
+
+    ''' <summary>
+    ''' Callback signature used when UpdateTaxParentAssociationItem finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub UpdateTaxParentAssociationItemCompletedEventHandler(ByVal sender As Object, ByVal e As UpdateTaxParentAssociationItemCompletedEventArgs)
 
     ''' <summary>
     ''' Completion arguments for UpdateTaxParentAssociationItem, typed as a byte array that may be
@@ -738,6 +912,12 @@ Namespace VerificationWizard
     End Class
 
     ''' <summary>
+    ''' Callback signature used when UpdateSupercededItem finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub UpdateSupercededItemCompletedEventHandler(ByVal sender As Object, ByVal e As UpdateSupercededItemCompletedEventArgs)
+
+    ''' <summary>
     ''' Completion arguments for UpdateSupercededItem, typed as a byte array that may be Nothing.
     ''' </summary>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"), _
@@ -760,6 +940,12 @@ Namespace VerificationWizard
             End Get
         End Property
     End Class
+
+    ''' <summary>
+    ''' Callback signature used when UpdateDuplicateItem finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub UpdateDuplicateItemCompletedEventHandler(ByVal sender As Object, ByVal e As UpdateDuplicateItemCompletedEventArgs)
 
     ''' <summary>
     ''' Completion arguments for UpdateDuplicateItem, typed as a byte array that may be Nothing.
@@ -786,6 +972,12 @@ Namespace VerificationWizard
     End Class
 
     ''' <summary>
+    ''' Callback signature used when GetEngFormEdit finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetEngFormEditCompletedEventHandler(ByVal sender As Object, ByVal e As GetEngFormEditCompletedEventArgs)
+
+    ''' <summary>
     ''' Completion arguments for GetEngFormEdit, typed as a byte array that may be Nothing.
     ''' </summary>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"), _
@@ -808,6 +1000,12 @@ Namespace VerificationWizard
             End Get
         End Property
     End Class
+
+    ''' <summary>
+    ''' Callback signature used when UpdateEngFormEdit finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub UpdateEngFormEditCompletedEventHandler(ByVal sender As Object, ByVal e As UpdateEngFormEditCompletedEventArgs)
 
     ''' <summary>
     ''' Completion arguments for UpdateEngFormEdit, typed as String. A null reply stays Nothing.
@@ -834,6 +1032,12 @@ Namespace VerificationWizard
     End Class
 
     ''' <summary>
+    ''' Callback signature used when GetTaxSoftwareForms finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetTaxSoftwareFormsCompletedEventHandler(ByVal sender As Object, ByVal e As GetTaxSoftwareFormsCompletedEventArgs)
+
+    ''' <summary>
     ''' Completion arguments for GetTaxSoftwareForms, typed as a byte array that may be Nothing.
     ''' </summary>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"), _
@@ -856,6 +1060,12 @@ Namespace VerificationWizard
             End Get
         End Property
     End Class
+
+    ''' <summary>
+    ''' Callback signature used when GetEngFormAdd finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetEngFormAddCompletedEventHandler(ByVal sender As Object, ByVal e As GetEngFormAddCompletedEventArgs)
 
     ''' <summary>
     ''' Completion arguments for GetEngFormAdd, typed as a byte array that may be Nothing.
@@ -882,6 +1092,12 @@ Namespace VerificationWizard
     End Class
 
     ''' <summary>
+    ''' Callback signature used when UpdateEngFormAdd finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub UpdateEngFormAddCompletedEventHandler(ByVal sender As Object, ByVal e As UpdateEngFormAddCompletedEventArgs)
+
+    ''' <summary>
     ''' Completion arguments for UpdateEngFormAdd, typed as a DataSet. A null reply stays Nothing.
     ''' </summary>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"), _
@@ -904,6 +1120,12 @@ Namespace VerificationWizard
             End Get
         End Property
     End Class
+
+    ''' <summary>
+    ''' Callback signature used when DeleteEngForm finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub DeleteEngFormCompletedEventHandler(ByVal sender As Object, ByVal e As DeleteEngFormCompletedEventArgs)
 
     ''' <summary>
     ''' Completion arguments for DeleteEngForm, typed as String. A null reply stays Nothing.
@@ -930,6 +1152,12 @@ Namespace VerificationWizard
     End Class
 
     ''' <summary>
+    ''' Callback signature used when UpdateVerificationOption finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub UpdateVerificationOptionCompletedEventHandler(ByVal sender As Object, ByVal e As UpdateVerificationOptionCompletedEventArgs)
+
+    ''' <summary>
     ''' Completion arguments for UpdateVerificationOption, typed as String. A null reply stays
     ''' Nothing.
     ''' </summary>
@@ -953,6 +1181,12 @@ Namespace VerificationWizard
             End Get
         End Property
     End Class
+
+    ''' <summary>
+    ''' Callback signature used when GetCurrentEngagementStatus finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetCurrentEngagementStatusCompletedEventHandler(ByVal sender As Object, ByVal e As GetCurrentEngagementStatusCompletedEventArgs)
 
     ''' <summary>
     ''' Completion arguments for GetCurrentEngagementStatus, typed as String. A null reply stays

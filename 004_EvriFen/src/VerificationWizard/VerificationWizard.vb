@@ -1962,4 +1962,22 @@ Namespace VerificationWizard
         End Function
     End Class
     
+
+    ''' <summary>
+    ''' Callback signature used when ModifyPage finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub ModifyPageCompletedEventHandler(ByVal sender As Object, ByVal e As System.ComponentModel.AsyncCompletedEventArgs)
+
+    ''' <summary>
+    ''' Callback signature used when GenerateDiagnostics finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GenerateDiagnosticsCompletedEventHandler(ByVal sender As Object, ByVal e As System.ComponentModel.AsyncCompletedEventArgs)
+
+    ''' <summary>
+    ''' Callback signature used when SaveDuplicateData_New finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub SaveDuplicateData_NewCompletedEventHandler(ByVal sender As Object, ByVal e As System.ComponentModel.AsyncCompletedEventArgs)
 End Namespace

@@ -12,6 +12,12 @@ Imports System.Xml.Serialization
 
 Namespace development
     
+    ''' <summary>
+    ''' Callback signature used when WriteCachingData finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub WriteCachingDataCompletedEventHandler(ByVal sender As Object, ByVal e As WriteCachingDataCompletedEventArgs)
+
     '''<remarks/>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -55,6 +61,12 @@ Namespace development
     End Class
     
     
+    ''' <summary>
+    ''' Callback signature used when PopulateDropDown finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub PopulateDropDownCompletedEventHandler(ByVal sender As Object, ByVal e As PopulateDropDownCompletedEventArgs)
+
     '''<remarks/>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -84,6 +96,12 @@ Namespace development
     End Class
     
     
+    ''' <summary>
+    ''' Callback signature used when PopulateLSDMTDataCaching finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub PopulateLSDMTDataCachingCompletedEventHandler(ByVal sender As Object, ByVal e As PopulateLSDMTDataCachingCompletedEventArgs)
+
     '''<remarks/>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -110,6 +128,12 @@ Namespace development
     End Class
     
     
+    ''' <summary>
+    ''' Callback signature used when WriteCachingFDTData finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub WriteCachingFDTDataCompletedEventHandler(ByVal sender As Object, ByVal e As WriteCachingFDTDataCompletedEventArgs)
+
     '''<remarks/>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -134,6 +158,12 @@ Namespace development
     End Class
     
     
+    ''' <summary>
+    ''' Callback signature used when GetExportPartial finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetExportPartialCompletedEventHandler(ByVal sender As Object, ByVal e As GetExportPartialCompletedEventArgs)
+
     '''<remarks/>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -160,6 +190,12 @@ Namespace development
     End Class
     
     
+    ''' <summary>
+    ''' Callback signature used when SaveDataPartialForms finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub SaveDataPartialFormsCompletedEventHandler(ByVal sender As Object, ByVal e As SaveDataPartialFormsCompletedEventArgs)
+
     '''<remarks/>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -187,6 +223,12 @@ Namespace development
     End Class
     
     
+    ''' <summary>
+    ''' Callback signature used when GetResubmitPages finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetResubmitPagesCompletedEventHandler(ByVal sender As Object, ByVal e As GetResubmitPagesCompletedEventArgs)
+
     '''<remarks/>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -211,6 +253,12 @@ Namespace development
     End Class
     
     
+    ''' <summary>
+    ''' Callback signature used when GetStamps finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetStampsCompletedEventHandler(ByVal sender As Object, ByVal e As GetStampsCompletedEventArgs)
+
     '''<remarks/>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -235,6 +283,12 @@ Namespace development
     End Class
     
     
+    ''' <summary>
+    ''' Callback signature used when GetStampImages finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetStampImagesCompletedEventHandler(ByVal sender As Object, ByVal e As GetStampImagesCompletedEventArgs)
+
     '''<remarks/>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -259,6 +313,12 @@ Namespace development
     End Class
     
     
+    ''' <summary>
+    ''' Callback signature used when AddOrganizer finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub AddOrganizerCompletedEventHandler(ByVal sender As Object, ByVal e As AddOrganizerCompletedEventArgs)
+
     '''<remarks/>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -283,6 +343,12 @@ Namespace development
     End Class
     
     
+    ''' <summary>
+    ''' Callback signature used when GetEngagementStatus finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetEngagementStatusCompletedEventHandler(ByVal sender As Object, ByVal e As GetEngagementStatusCompletedEventArgs)
+
     '''<remarks/>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -308,6 +374,12 @@ Namespace development
     End Class
     
     
+    ''' <summary>
+    ''' Callback signature used when GetUserData finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetUserDataCompletedEventHandler(ByVal sender As Object, ByVal e As GetUserDataCompletedEventArgs)
+
     '''<remarks/>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -336,6 +408,12 @@ Namespace development
     End Class
     
     
+    ''' <summary>
+    ''' Callback signature used when GetDomainEngStatus finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetDomainEngStatusCompletedEventHandler(ByVal sender As Object, ByVal e As GetDomainEngStatusCompletedEventArgs)
+
     '''<remarks/>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -362,6 +440,12 @@ Namespace development
     End Class
     
     
+    ''' <summary>
+    ''' Callback signature used when GetURL finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetURLCompletedEventHandler(ByVal sender As Object, ByVal e As GetURLCompletedEventArgs)
+
     '''<remarks/>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -387,6 +471,12 @@ Namespace development
     End Class
     
     
+    ''' <summary>
+    ''' Callback signature used when CheckFormStatus finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub CheckFormStatusCompletedEventHandler(ByVal sender As Object, ByVal e As CheckFormStatusCompletedEventArgs)
+
     '''<remarks/>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -415,6 +505,12 @@ Namespace development
     End Class
     
     
+    ''' <summary>
+    ''' Callback signature used when GetLeadSheet finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetLeadSheetCompletedEventHandler(ByVal sender As Object, ByVal e As GetLeadSheetCompletedEventArgs)
+
     '''<remarks/>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -439,6 +535,12 @@ Namespace development
     End Class
     
     
+    ''' <summary>
+    ''' Callback signature used when SavePrintSetUp finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub SavePrintSetUpCompletedEventHandler(ByVal sender As Object, ByVal e As SavePrintSetUpCompletedEventArgs)
+
     '''<remarks/>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -467,6 +569,12 @@ Namespace development
     End Class
     
     
+    ''' <summary>
+    ''' Callback signature used when SubmitEngagement finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub SubmitEngagementCompletedEventHandler(ByVal sender As Object, ByVal e As SubmitEngagementCompletedEventArgs)
+
     '''<remarks/>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -495,6 +603,12 @@ Namespace development
     End Class
     
     
+    ''' <summary>
+    ''' Callback signature used when CheckDEO_Ref_Data finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub CheckDEO_Ref_DataCompletedEventHandler(ByVal sender As Object, ByVal e As CheckDEO_Ref_DataCompletedEventArgs)
+
     '''<remarks/>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _

@@ -11,6 +11,12 @@ Imports System.Xml.Serialization
 
 Namespace development
     
+    ''' <summary>
+    ''' Callback signature used when GetRatingItemisedDataAtLoad finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetRatingItemisedDataAtLoadCompletedEventHandler(ByVal sender As Object, ByVal e As GetRatingItemisedDataAtLoadCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -52,6 +58,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when GetRatingCategory finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetRatingCategoryCompletedEventHandler(ByVal sender As Object, ByVal e As GetRatingCategoryCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -83,6 +95,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when DeleteRatingItemisedData finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub DeleteRatingItemisedDataCompletedEventHandler(ByVal sender As Object, ByVal e As DeleteRatingItemisedDataCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -113,6 +131,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when SaveItemisedRatingData finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub SaveItemisedRatingDataCompletedEventHandler(ByVal sender As Object, ByVal e As SaveItemisedRatingDataCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -139,6 +163,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when GetDataAtReportLoadScreen finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetDataAtReportLoadScreenCompletedEventHandler(ByVal sender As Object, ByVal e As GetDataAtReportLoadScreenCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -164,6 +194,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when GetRatingReport finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetRatingReportCompletedEventHandler(ByVal sender As Object, ByVal e As GetRatingReportCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -188,6 +224,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when GetStates finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetStatesCompletedEventHandler(ByVal sender As Object, ByVal e As GetStatesCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -213,6 +255,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when SetStates finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub SetStatesCompletedEventHandler(ByVal sender As Object, ByVal e As SetStatesCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -242,6 +290,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when SendForOCR finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub SendForOCRCompletedEventHandler(ByVal sender As Object, ByVal e As SendForOCRCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -268,6 +322,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when RecallWs finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub RecallWsCompletedEventHandler(ByVal sender As Object, ByVal e As RecallWsCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -299,6 +359,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when RecallSave finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub RecallSaveCompletedEventHandler(ByVal sender As Object, ByVal e As RecallSaveCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -323,6 +389,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when WSEditNewFormSave finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub WSEditNewFormSaveCompletedEventHandler(ByVal sender As Object, ByVal e As WSEditNewFormSaveCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -347,6 +419,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when WSAddNewFormSave_1 finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub WSAddNewFormSave_1CompletedEventHandler(ByVal sender As Object, ByVal e As WSAddNewFormSave_1CompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -373,6 +451,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when WSEditNewFormSave_1 finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub WSEditNewFormSave_1CompletedEventHandler(ByVal sender As Object, ByVal e As WSEditNewFormSave_1CompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -397,6 +481,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when GetTaxSoftwareForms finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetTaxSoftwareFormsCompletedEventHandler(ByVal sender As Object, ByVal e As GetTaxSoftwareFormsCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -421,6 +511,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when GetData finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetDataCompletedEventHandler(ByVal sender As Object, ByVal e As GetDataCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -445,6 +541,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when GetParentAttachmentCode finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetParentAttachmentCodeCompletedEventHandler(ByVal sender As Object, ByVal e As GetParentAttachmentCodeCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -469,6 +571,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when GetEngFormNonRefFields finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetEngFormNonRefFieldsCompletedEventHandler(ByVal sender As Object, ByVal e As GetEngFormNonRefFieldsCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -493,6 +601,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when StartExport finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub StartExportCompletedEventHandler(ByVal sender As Object, ByVal e As StartExportCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -517,6 +631,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when ImportTRComplete finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub ImportTRCompleteCompletedEventHandler(ByVal sender As Object, ByVal e As ImportTRCompleteCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -547,6 +667,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when TransferAxFile finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub TransferAxFileCompletedEventHandler(ByVal sender As Object, ByVal e As TransferAxFileCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -577,6 +703,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when GetFile finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetFileCompletedEventHandler(ByVal sender As Object, ByVal e As GetFileCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -603,6 +735,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when XmlGetFile finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub XmlGetFileCompletedEventHandler(ByVal sender As Object, ByVal e As XmlGetFileCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -629,6 +767,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when GetUltraAllFile finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetUltraAllFileCompletedEventHandler(ByVal sender As Object, ByVal e As GetUltraAllFileCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -659,6 +803,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when GetPathofExport finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetPathofExportCompletedEventHandler(ByVal sender As Object, ByVal e As GetPathofExportCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -683,6 +833,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when GetExportFilePaths finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetExportFilePathsCompletedEventHandler(ByVal sender As Object, ByVal e As GetExportFilePathsCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -707,6 +863,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when blnCheckValidExport_Pro finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub blnCheckValidExport_ProCompletedEventHandler(ByVal sender As Object, ByVal e As blnCheckValidExport_ProCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -733,6 +895,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when GetLacFile finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetLacFileCompletedEventHandler(ByVal sender As Object, ByVal e As GetLacFileCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -757,6 +925,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when GetExportSkipData finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetExportSkipDataCompletedEventHandler(ByVal sender As Object, ByVal e As GetExportSkipDataCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -781,6 +955,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when GetControlNumber finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetControlNumberCompletedEventHandler(ByVal sender As Object, ByVal e As GetControlNumberCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -805,6 +985,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when GetChecklistDataSet finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetChecklistDataSetCompletedEventHandler(ByVal sender As Object, ByVal e As GetChecklistDataSetCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -829,6 +1015,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when GetSPPolicyData finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetSPPolicyDataCompletedEventHandler(ByVal sender As Object, ByVal e As GetSPPolicyDataCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -853,6 +1045,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when GetSPPolicyDetails finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetSPPolicyDetailsCompletedEventHandler(ByVal sender As Object, ByVal e As GetSPPolicyDetailsCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -877,6 +1075,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when SaveCheckListData finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub SaveCheckListDataCompletedEventHandler(ByVal sender As Object, ByVal e As SaveCheckListDataCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -901,6 +1105,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when PopulateEngagement finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub PopulateEngagementCompletedEventHandler(ByVal sender As Object, ByVal e As PopulateEngagementCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -925,6 +1135,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when PopulatePages finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub PopulatePagesCompletedEventHandler(ByVal sender As Object, ByVal e As PopulatePagesCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -949,6 +1165,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when PopulateSPELEngagement finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub PopulateSPELEngagementCompletedEventHandler(ByVal sender As Object, ByVal e As PopulateSPELEngagementCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -973,6 +1195,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when GetNoteTypes finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetNoteTypesCompletedEventHandler(ByVal sender As Object, ByVal e As GetNoteTypesCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -997,6 +1225,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when GetVendorSpaceUsers finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetVendorSpaceUsersCompletedEventHandler(ByVal sender As Object, ByVal e As GetVendorSpaceUsersCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -1023,6 +1257,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when GetServiceCenterQuickNotes finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetServiceCenterQuickNotesCompletedEventHandler(ByVal sender As Object, ByVal e As GetServiceCenterQuickNotesCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -1047,6 +1287,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when GetQuickResponses finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetQuickResponsesCompletedEventHandler(ByVal sender As Object, ByVal e As GetQuickResponsesCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -1071,6 +1317,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when GetShapes finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetShapesCompletedEventHandler(ByVal sender As Object, ByVal e As GetShapesCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -1095,6 +1347,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when SaveShapes finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub SaveShapesCompletedEventHandler(ByVal sender As Object, ByVal e As SaveShapesCompletedEventArgs)
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _

@@ -224,6 +224,12 @@ Namespace development
     End Class
     
     ''' <summary>
+    ''' Callback signature used when PortingErrorDetail finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub PortingErrorDetailCompletedEventHandler(ByVal sender As Object, ByVal e As PortingErrorDetailCompletedEventArgs)
+
+    ''' <summary>
     ''' Wraps the reply of an asynchronous call whose return value is Byte().
     ''' </summary>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
@@ -256,6 +262,12 @@ Namespace development
     End Class
     
     ''' <summary>
+    ''' Callback signature used when GetComplexityData finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetComplexityDataCompletedEventHandler(ByVal sender As Object, ByVal e As GetComplexityDataCompletedEventArgs)
+
+    ''' <summary>
     ''' Wraps a Byte() reply; Result throws as in the classes above when the call failed or was
     ''' cancelled.
     ''' </summary>
@@ -280,6 +292,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when GetScheduleDAndTTCount finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetScheduleDAndTTCountCompletedEventHandler(ByVal sender As Object, ByVal e As GetScheduleDAndTTCountCompletedEventArgs)
+
     ''' <summary>
     ''' Wraps a DataSet reply. Every read of Result returns the same instance, so changes made by
     ''' one handler are seen by the next.
@@ -306,6 +324,12 @@ Namespace development
     End Class
     
     ''' <summary>
+    ''' Callback signature used when SaveComplexityData finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub SaveComplexityDataCompletedEventHandler(ByVal sender As Object, ByVal e As SaveComplexityDataCompletedEventArgs)
+
+    ''' <summary>
     ''' Wraps a Byte() reply. Reading Result after an error or cancellation throws.
     ''' </summary>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
@@ -329,6 +353,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when GetTaxSoftwarePath finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetTaxSoftwarePathCompletedEventHandler(ByVal sender As Object, ByVal e As GetTaxSoftwarePathCompletedEventArgs)
+
     ''' <summary>
     ''' Wraps a Byte() reply. Reading Result after an error or cancellation throws.
     ''' </summary>
@@ -354,6 +384,12 @@ Namespace development
     End Class
     
     ''' <summary>
+    ''' Callback signature used when GetForeignCurrencyAmounts finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetForeignCurrencyAmountsCompletedEventHandler(ByVal sender As Object, ByVal e As GetForeignCurrencyAmountsCompletedEventArgs)
+
+    ''' <summary>
     ''' Wraps a DataSet reply; the same instance is shared by every reader of Result.
     ''' </summary>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
@@ -377,6 +413,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when PopulateCurrencyStatus finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub PopulateCurrencyStatusCompletedEventHandler(ByVal sender As Object, ByVal e As PopulateCurrencyStatusCompletedEventArgs)
+
     ''' <summary>
     ''' Wraps a Boolean reply. Result converts index 0 at run time and throws on failure or
     ''' cancellation.
@@ -403,6 +445,12 @@ Namespace development
     End Class
     
     ''' <summary>
+    ''' Callback signature used when GetOrganizerPageId finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetOrganizerPageIdCompletedEventHandler(ByVal sender As Object, ByVal e As GetOrganizerPageIdCompletedEventArgs)
+
+    ''' <summary>
     ''' Wraps an Integer reply. Result converts index 0 at run time and throws on failure or
     ''' cancellation.
     ''' </summary>
@@ -428,6 +476,12 @@ Namespace development
     End Class
     
     ''' <summary>
+    ''' Callback signature used when GetFaxFormFieldName finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetFaxFormFieldNameCompletedEventHandler(ByVal sender As Object, ByVal e As GetFaxFormFieldNameCompletedEventArgs)
+
+    ''' <summary>
     ''' Wraps a DataSet reply; the same instance is shared by every reader of Result.
     ''' </summary>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
@@ -451,6 +505,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when CompareGUID finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub CompareGUIDCompletedEventHandler(ByVal sender As Object, ByVal e As CompareGUIDCompletedEventArgs)
+
     ''' <summary>
     ''' Wraps a Boolean reply. Read Result only after checking Error and Cancelled.
     ''' </summary>
@@ -476,6 +536,12 @@ Namespace development
     End Class
     
     ''' <summary>
+    ''' Callback signature used when GetVariances2007 finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetVariances2007CompletedEventHandler(ByVal sender As Object, ByVal e As GetVariances2007CompletedEventArgs)
+
+    ''' <summary>
     ''' Wraps a Byte() reply. Reading Result after an error or cancellation throws.
     ''' </summary>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
@@ -499,6 +565,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when PopulateLSDMTData finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub PopulateLSDMTDataCompletedEventHandler(ByVal sender As Object, ByVal e As PopulateLSDMTDataCompletedEventArgs)
+
     ''' <summary>
     ''' Wraps a Byte() reply. Reading Result after an error or cancellation throws.
     ''' </summary>
@@ -524,6 +596,12 @@ Namespace development
     End Class
     
     ''' <summary>
+    ''' Callback signature used when SaveVariance2007 finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub SaveVariance2007CompletedEventHandler(ByVal sender As Object, ByVal e As SaveVariance2007CompletedEventArgs)
+
+    ''' <summary>
     ''' Wraps an Integer reply. Read Result only after checking Error and Cancelled.
     ''' </summary>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
@@ -547,6 +625,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when SaveBatchVariance2007 finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub SaveBatchVariance2007CompletedEventHandler(ByVal sender As Object, ByVal e As SaveBatchVariance2007CompletedEventArgs)
+
     ''' <summary>
     ''' Wraps a Byte() reply. Reading Result after an error or cancellation throws.
     ''' </summary>
@@ -572,6 +656,12 @@ Namespace development
     End Class
     
     ''' <summary>
+    ''' Callback signature used when UpdateOldVariance2007 finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub UpdateOldVariance2007CompletedEventHandler(ByVal sender As Object, ByVal e As UpdateOldVariance2007CompletedEventArgs)
+
+    ''' <summary>
     ''' Wraps a Byte() reply. Reading Result after an error or cancellation throws.
     ''' </summary>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
@@ -595,6 +685,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when DeleteVariance2007 finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub DeleteVariance2007CompletedEventHandler(ByVal sender As Object, ByVal e As DeleteVariance2007CompletedEventArgs)
+
     ''' <summary>
     ''' Wraps an Integer reply. Read Result only after checking Error and Cancelled.
     ''' </summary>
@@ -620,6 +716,12 @@ Namespace development
     End Class
     
     ''' <summary>
+    ''' Callback signature used when ImportTRPFx finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub ImportTRPFxCompletedEventHandler(ByVal sender As Object, ByVal e As ImportTRPFxCompletedEventArgs)
+
+    ''' <summary>
     ''' Wraps a Byte() reply. Reading Result after an error or cancellation throws.
     ''' </summary>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
@@ -643,6 +745,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when SaveVarianceOnSubmit finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub SaveVarianceOnSubmitCompletedEventHandler(ByVal sender As Object, ByVal e As SaveVarianceOnSubmitCompletedEventArgs)
+
     ''' <summary>
     ''' Wraps a String reply. Reading Result after an error or cancellation throws.
     ''' </summary>
@@ -668,6 +776,12 @@ Namespace development
     End Class
     
     ''' <summary>
+    ''' Callback signature used when UpdateDiffVarianceData finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub UpdateDiffVarianceDataCompletedEventHandler(ByVal sender As Object, ByVal e As UpdateDiffVarianceDataCompletedEventArgs)
+
+    ''' <summary>
     ''' Wraps a String reply. Reading Result after an error or cancellation throws.
     ''' </summary>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
@@ -691,6 +805,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when GetWizardURL finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetWizardURLCompletedEventHandler(ByVal sender As Object, ByVal e As GetWizardURLCompletedEventArgs)
+
     ''' <summary>
     ''' Wraps a String reply. Reading Result after an error or cancellation throws.
     ''' </summary>
@@ -716,6 +836,12 @@ Namespace development
     End Class
     
     ''' <summary>
+    ''' Callback signature used when GetDiagnosticData finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetDiagnosticDataCompletedEventHandler(ByVal sender As Object, ByVal e As GetDiagnosticDataCompletedEventArgs)
+
+    ''' <summary>
     ''' Wraps a DataSet reply; the same instance is shared by every reader of Result.
     ''' </summary>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
@@ -739,6 +865,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when UpdateDiagnosticData finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub UpdateDiagnosticDataCompletedEventHandler(ByVal sender As Object, ByVal e As UpdateDiagnosticDataCompletedEventArgs)
+
     ''' <summary>
     ''' Result is typed Object and the cast changes nothing, so callers must test the run-time type
     ''' themselves.
@@ -765,6 +897,12 @@ Namespace development
     End Class
     
     ''' <summary>
+    ''' Callback signature used when GetSPPolicy finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetSPPolicyCompletedEventHandler(ByVal sender As Object, ByVal e As GetSPPolicyCompletedEventArgs)
+
+    ''' <summary>
     ''' Wraps a DataSet reply; the same instance is shared by every reader of Result.
     ''' </summary>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
@@ -788,6 +926,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when GetImage finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetImageCompletedEventHandler(ByVal sender As Object, ByVal e As GetImageCompletedEventArgs)
+
     ''' <summary>
     ''' Wraps a Byte() reply. Reading Result after an error or cancellation throws.
     ''' </summary>
@@ -813,6 +957,12 @@ Namespace development
     End Class
     
     ''' <summary>
+    ''' Callback signature used when UpdateReferenceFormID finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub UpdateReferenceFormIDCompletedEventHandler(ByVal sender As Object, ByVal e As UpdateReferenceFormIDCompletedEventArgs)
+
+    ''' <summary>
     ''' Result is typed Object and the cast changes nothing, so callers must test the run-time type
     ''' themselves.
     ''' </summary>
@@ -837,4 +987,10 @@ Namespace development
         End Property
     End Class
     
+
+    ''' <summary>
+    ''' Callback signature used when InsertErrorLog finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub InsertErrorLogCompletedEventHandler(ByVal sender As Object, ByVal e As System.ComponentModel.AsyncCompletedEventArgs)
 End Namespace

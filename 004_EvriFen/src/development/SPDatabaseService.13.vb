@@ -348,6 +348,343 @@ Namespace development
             Me.InvokeAsync("ImportTRComplete", New Object() {strGuid, intEngagementId}, Me.ImportTRCompleteOperationCompleted, userState)
         End Sub
         
+        Private Sub OnImportTRCompleteOperationCompleted(ByVal arg As Object)
+            If (Not (Me.ImportTRCompleteCompletedEvent) Is Nothing) Then
+                Dim invokeArgs As System.Web.Services.Protocols.InvokeCompletedEventArgs = CType(arg,System.Web.Services.Protocols.InvokeCompletedEventArgs)
+                RaiseEvent ImportTRCompleteCompleted(Me, New ImportTRCompleteCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState))
+            End If
+        End Sub
+
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/SPWebService_1._0/SPDatabaseService/TransferAxFile", RequestNamespace:="http://tempuri.org/SPWebService_1._0/SPDatabaseService", ResponseNamespace:="http://tempuri.org/SPWebService_1._0/SPDatabaseService", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function TransferAxFile(ByVal strGuid As String, ByVal strFileName As String, ByVal intEngagementId As Integer) As Integer
+            Dim results() As Object = Me.Invoke("TransferAxFile", New Object() {strGuid, strFileName, intEngagementId})
+            Return CType(results(0),Integer)
+        End Function
+
+        Public Function BeginTransferAxFile(ByVal strGuid As String, ByVal strFileName As String, ByVal intEngagementId As Integer, ByVal callback As System.AsyncCallback, ByVal asyncState As Object) As System.IAsyncResult
+            Return Me.BeginInvoke("TransferAxFile", New Object() {strGuid, strFileName, intEngagementId}, callback, asyncState)
+        End Function
+
+        Public Function EndTransferAxFile(ByVal asyncResult As System.IAsyncResult) As Integer
+            Dim results() As Object = Me.EndInvoke(asyncResult)
+            Return CType(results(0),Integer)
+        End Function
+
+        Public Overloads Sub TransferAxFileAsync(ByVal strGuid As String, ByVal strFileName As String, ByVal intEngagementId As Integer)
+            Me.TransferAxFileAsync(strGuid, strFileName, intEngagementId, Nothing)
+        End Sub
+
+        Public Overloads Sub TransferAxFileAsync(ByVal strGuid As String, ByVal strFileName As String, ByVal intEngagementId As Integer, ByVal userState As Object)
+            If (Me.TransferAxFileOperationCompleted Is Nothing) Then
+                Me.TransferAxFileOperationCompleted = AddressOf Me.OnTransferAxFileOperationCompleted
+            End If
+            Me.InvokeAsync("TransferAxFile", New Object() {strGuid, strFileName, intEngagementId}, Me.TransferAxFileOperationCompleted, userState)
+        End Sub
+
+        Private Sub OnTransferAxFileOperationCompleted(ByVal arg As Object)
+            If (Not (Me.TransferAxFileCompletedEvent) Is Nothing) Then
+                Dim invokeArgs As System.Web.Services.Protocols.InvokeCompletedEventArgs = CType(arg,System.Web.Services.Protocols.InvokeCompletedEventArgs)
+                RaiseEvent TransferAxFileCompleted(Me, New TransferAxFileCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState))
+            End If
+        End Sub
+
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/SPWebService_1._0/SPDatabaseService/GetFile", RequestNamespace:="http://tempuri.org/SPWebService_1._0/SPDatabaseService", ResponseNamespace:="http://tempuri.org/SPWebService_1._0/SPDatabaseService", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function GetFile(ByVal strGuid As String, ByVal strFilename As String, ByVal intEngagementId As Integer) As String
+            Dim results() As Object = Me.Invoke("GetFile", New Object() {strGuid, strFilename, intEngagementId})
+            Return CType(results(0),String)
+        End Function
+
+        Public Function BeginGetFile(ByVal strGuid As String, ByVal strFilename As String, ByVal intEngagementId As Integer, ByVal callback As System.AsyncCallback, ByVal asyncState As Object) As System.IAsyncResult
+            Return Me.BeginInvoke("GetFile", New Object() {strGuid, strFilename, intEngagementId}, callback, asyncState)
+        End Function
+
+        Public Function EndGetFile(ByVal asyncResult As System.IAsyncResult) As String
+            Dim results() As Object = Me.EndInvoke(asyncResult)
+            Return CType(results(0),String)
+        End Function
+
+        Public Overloads Sub GetFileAsync(ByVal strGuid As String, ByVal strFilename As String, ByVal intEngagementId As Integer)
+            Me.GetFileAsync(strGuid, strFilename, intEngagementId, Nothing)
+        End Sub
+
+        Public Overloads Sub GetFileAsync(ByVal strGuid As String, ByVal strFilename As String, ByVal intEngagementId As Integer, ByVal userState As Object)
+            If (Me.GetFileOperationCompleted Is Nothing) Then
+                Me.GetFileOperationCompleted = AddressOf Me.OnGetFileOperationCompleted
+            End If
+            Me.InvokeAsync("GetFile", New Object() {strGuid, strFilename, intEngagementId}, Me.GetFileOperationCompleted, userState)
+        End Sub
+
+        Private Sub OnGetFileOperationCompleted(ByVal arg As Object)
+            If (Not (Me.GetFileCompletedEvent) Is Nothing) Then
+                Dim invokeArgs As System.Web.Services.Protocols.InvokeCompletedEventArgs = CType(arg,System.Web.Services.Protocols.InvokeCompletedEventArgs)
+                RaiseEvent GetFileCompleted(Me, New GetFileCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState))
+            End If
+        End Sub
+
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/SPWebService_1._0/SPDatabaseService/XmlGetFile", RequestNamespace:="http://tempuri.org/SPWebService_1._0/SPDatabaseService", ResponseNamespace:="http://tempuri.org/SPWebService_1._0/SPDatabaseService", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function XmlGetFile(ByVal strGuid As String, ByVal strFileName As String, ByVal intEngId As Integer) As <System.Xml.Serialization.XmlElementAttribute(DataType:="base64Binary")> Byte()
+            Dim results() As Object = Me.Invoke("XmlGetFile", New Object() {strGuid, strFileName, intEngId})
+            Return CType(results(0),Byte())
+        End Function
+
+        Public Function BeginXmlGetFile(ByVal strGuid As String, ByVal strFileName As String, ByVal intEngId As Integer, ByVal callback As System.AsyncCallback, ByVal asyncState As Object) As System.IAsyncResult
+            Return Me.BeginInvoke("XmlGetFile", New Object() {strGuid, strFileName, intEngId}, callback, asyncState)
+        End Function
+
+        Public Function EndXmlGetFile(ByVal asyncResult As System.IAsyncResult) As Byte()
+            Dim results() As Object = Me.EndInvoke(asyncResult)
+            Return CType(results(0),Byte())
+        End Function
+
+        Public Overloads Sub XmlGetFileAsync(ByVal strGuid As String, ByVal strFileName As String, ByVal intEngId As Integer)
+            Me.XmlGetFileAsync(strGuid, strFileName, intEngId, Nothing)
+        End Sub
+
+        Public Overloads Sub XmlGetFileAsync(ByVal strGuid As String, ByVal strFileName As String, ByVal intEngId As Integer, ByVal userState As Object)
+            If (Me.XmlGetFileOperationCompleted Is Nothing) Then
+                Me.XmlGetFileOperationCompleted = AddressOf Me.OnXmlGetFileOperationCompleted
+            End If
+            Me.InvokeAsync("XmlGetFile", New Object() {strGuid, strFileName, intEngId}, Me.XmlGetFileOperationCompleted, userState)
+        End Sub
+
+        Private Sub OnXmlGetFileOperationCompleted(ByVal arg As Object)
+            If (Not (Me.XmlGetFileCompletedEvent) Is Nothing) Then
+                Dim invokeArgs As System.Web.Services.Protocols.InvokeCompletedEventArgs = CType(arg,System.Web.Services.Protocols.InvokeCompletedEventArgs)
+                RaiseEvent XmlGetFileCompleted(Me, New XmlGetFileCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState))
+            End If
+        End Sub
+
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/SPWebService_1._0/SPDatabaseService/GetUltraAllFile", RequestNamespace:="http://tempuri.org/SPWebService_1._0/SPDatabaseService", ResponseNamespace:="http://tempuri.org/SPWebService_1._0/SPDatabaseService", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function GetUltraAllFile(ByVal strGuid As String, ByVal strFileName As String, ByVal intEngId As Integer) As Object()()
+            Dim results() As Object = Me.Invoke("GetUltraAllFile", New Object() {strGuid, strFileName, intEngId})
+            Return CType(results(0),Object()())
+        End Function
+
+        Public Function BeginGetUltraAllFile(ByVal strGuid As String, ByVal strFileName As String, ByVal intEngId As Integer, ByVal callback As System.AsyncCallback, ByVal asyncState As Object) As System.IAsyncResult
+            Return Me.BeginInvoke("GetUltraAllFile", New Object() {strGuid, strFileName, intEngId}, callback, asyncState)
+        End Function
+
+        Public Function EndGetUltraAllFile(ByVal asyncResult As System.IAsyncResult) As Object()()
+            Dim results() As Object = Me.EndInvoke(asyncResult)
+            Return CType(results(0),Object()())
+        End Function
+
+        Public Overloads Sub GetUltraAllFileAsync(ByVal strGuid As String, ByVal strFileName As String, ByVal intEngId As Integer)
+            Me.GetUltraAllFileAsync(strGuid, strFileName, intEngId, Nothing)
+        End Sub
+
+        Public Overloads Sub GetUltraAllFileAsync(ByVal strGuid As String, ByVal strFileName As String, ByVal intEngId As Integer, ByVal userState As Object)
+            If (Me.GetUltraAllFileOperationCompleted Is Nothing) Then
+                Me.GetUltraAllFileOperationCompleted = AddressOf Me.OnGetUltraAllFileOperationCompleted
+            End If
+            Me.InvokeAsync("GetUltraAllFile", New Object() {strGuid, strFileName, intEngId}, Me.GetUltraAllFileOperationCompleted, userState)
+        End Sub
+
+        Private Sub OnGetUltraAllFileOperationCompleted(ByVal arg As Object)
+            If (Not (Me.GetUltraAllFileCompletedEvent) Is Nothing) Then
+                Dim invokeArgs As System.Web.Services.Protocols.InvokeCompletedEventArgs = CType(arg,System.Web.Services.Protocols.InvokeCompletedEventArgs)
+                RaiseEvent GetUltraAllFileCompleted(Me, New GetUltraAllFileCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState))
+            End If
+        End Sub
+
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/SPWebService_1._0/SPDatabaseService/GetPathofExport", RequestNamespace:="http://tempuri.org/SPWebService_1._0/SPDatabaseService", ResponseNamespace:="http://tempuri.org/SPWebService_1._0/SPDatabaseService", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function GetPathofExport(ByVal strGuid As String, ByVal intTaxsoftwareId As Integer, ByVal intDomainid As Integer, ByVal intTaxYear As Integer) As System.Data.DataSet
+            Dim results() As Object = Me.Invoke("GetPathofExport", New Object() {strGuid, intTaxsoftwareId, intDomainid, intTaxYear})
+            Return CType(results(0),System.Data.DataSet)
+        End Function
+
+        Public Function BeginGetPathofExport(ByVal strGuid As String, ByVal intTaxsoftwareId As Integer, ByVal intDomainid As Integer, ByVal intTaxYear As Integer, ByVal callback As System.AsyncCallback, ByVal asyncState As Object) As System.IAsyncResult
+            Return Me.BeginInvoke("GetPathofExport", New Object() {strGuid, intTaxsoftwareId, intDomainid, intTaxYear}, callback, asyncState)
+        End Function
+
+        Public Function EndGetPathofExport(ByVal asyncResult As System.IAsyncResult) As System.Data.DataSet
+            Dim results() As Object = Me.EndInvoke(asyncResult)
+            Return CType(results(0),System.Data.DataSet)
+        End Function
+
+        Public Overloads Sub GetPathofExportAsync(ByVal strGuid As String, ByVal intTaxsoftwareId As Integer, ByVal intDomainid As Integer, ByVal intTaxYear As Integer)
+            Me.GetPathofExportAsync(strGuid, intTaxsoftwareId, intDomainid, intTaxYear, Nothing)
+        End Sub
+
+        Public Overloads Sub GetPathofExportAsync(ByVal strGuid As String, ByVal intTaxsoftwareId As Integer, ByVal intDomainid As Integer, ByVal intTaxYear As Integer, ByVal userState As Object)
+            If (Me.GetPathofExportOperationCompleted Is Nothing) Then
+                Me.GetPathofExportOperationCompleted = AddressOf Me.OnGetPathofExportOperationCompleted
+            End If
+            Me.InvokeAsync("GetPathofExport", New Object() {strGuid, intTaxsoftwareId, intDomainid, intTaxYear}, Me.GetPathofExportOperationCompleted, userState)
+        End Sub
+
+        Private Sub OnGetPathofExportOperationCompleted(ByVal arg As Object)
+            If (Not (Me.GetPathofExportCompletedEvent) Is Nothing) Then
+                Dim invokeArgs As System.Web.Services.Protocols.InvokeCompletedEventArgs = CType(arg,System.Web.Services.Protocols.InvokeCompletedEventArgs)
+                RaiseEvent GetPathofExportCompleted(Me, New GetPathofExportCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState))
+            End If
+        End Sub
+
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/SPWebService_1._0/SPDatabaseService/GetExportFilePaths", RequestNamespace:="http://tempuri.org/SPWebService_1._0/SPDatabaseService", ResponseNamespace:="http://tempuri.org/SPWebService_1._0/SPDatabaseService", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function GetExportFilePaths(ByVal strGuid As String, ByVal intTaxsoftwareID As Integer, ByVal intDomainId As Integer, ByVal intTaxYear As Integer, ByVal intToFrom As Integer) As System.Data.DataSet
+            Dim results() As Object = Me.Invoke("GetExportFilePaths", New Object() {strGuid, intTaxsoftwareID, intDomainId, intTaxYear, intToFrom})
+            Return CType(results(0),System.Data.DataSet)
+        End Function
+
+        Public Function BeginGetExportFilePaths(ByVal strGuid As String, ByVal intTaxsoftwareID As Integer, ByVal intDomainId As Integer, ByVal intTaxYear As Integer, ByVal intToFrom As Integer, ByVal callback As System.AsyncCallback, ByVal asyncState As Object) As System.IAsyncResult
+            Return Me.BeginInvoke("GetExportFilePaths", New Object() {strGuid, intTaxsoftwareID, intDomainId, intTaxYear, intToFrom}, callback, asyncState)
+        End Function
+
+        Public Function EndGetExportFilePaths(ByVal asyncResult As System.IAsyncResult) As System.Data.DataSet
+            Dim results() As Object = Me.EndInvoke(asyncResult)
+            Return CType(results(0),System.Data.DataSet)
+        End Function
+
+        Public Overloads Sub GetExportFilePathsAsync(ByVal strGuid As String, ByVal intTaxsoftwareID As Integer, ByVal intDomainId As Integer, ByVal intTaxYear As Integer, ByVal intToFrom As Integer)
+            Me.GetExportFilePathsAsync(strGuid, intTaxsoftwareID, intDomainId, intTaxYear, intToFrom, Nothing)
+        End Sub
+
+        Public Overloads Sub GetExportFilePathsAsync(ByVal strGuid As String, ByVal intTaxsoftwareID As Integer, ByVal intDomainId As Integer, ByVal intTaxYear As Integer, ByVal intToFrom As Integer, ByVal userState As Object)
+            If (Me.GetExportFilePathsOperationCompleted Is Nothing) Then
+                Me.GetExportFilePathsOperationCompleted = AddressOf Me.OnGetExportFilePathsOperationCompleted
+            End If
+            Me.InvokeAsync("GetExportFilePaths", New Object() {strGuid, intTaxsoftwareID, intDomainId, intTaxYear, intToFrom}, Me.GetExportFilePathsOperationCompleted, userState)
+        End Sub
+
+        Private Sub OnGetExportFilePathsOperationCompleted(ByVal arg As Object)
+            If (Not (Me.GetExportFilePathsCompletedEvent) Is Nothing) Then
+                Dim invokeArgs As System.Web.Services.Protocols.InvokeCompletedEventArgs = CType(arg,System.Web.Services.Protocols.InvokeCompletedEventArgs)
+                RaiseEvent GetExportFilePathsCompleted(Me, New GetExportFilePathsCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState))
+            End If
+        End Sub
+
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/SPWebService_1._0/SPDatabaseService/blnCheckValidExport_Pro", RequestNamespace:="http://tempuri.org/SPWebService_1._0/SPDatabaseService", ResponseNamespace:="http://tempuri.org/SPWebService_1._0/SPDatabaseService", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function blnCheckValidExport_Pro(ByVal strGuid As String, ByVal EngID As Integer) As Boolean
+            Dim results() As Object = Me.Invoke("blnCheckValidExport_Pro", New Object() {strGuid, EngID})
+            Return CType(results(0),Boolean)
+        End Function
+
+        Public Function BeginblnCheckValidExport_Pro(ByVal strGuid As String, ByVal EngID As Integer, ByVal callback As System.AsyncCallback, ByVal asyncState As Object) As System.IAsyncResult
+            Return Me.BeginInvoke("blnCheckValidExport_Pro", New Object() {strGuid, EngID}, callback, asyncState)
+        End Function
+
+        Public Function EndblnCheckValidExport_Pro(ByVal asyncResult As System.IAsyncResult) As Boolean
+            Dim results() As Object = Me.EndInvoke(asyncResult)
+            Return CType(results(0),Boolean)
+        End Function
+
+        Public Overloads Sub blnCheckValidExport_ProAsync(ByVal strGuid As String, ByVal EngID As Integer)
+            Me.blnCheckValidExport_ProAsync(strGuid, EngID, Nothing)
+        End Sub
+
+        Public Overloads Sub blnCheckValidExport_ProAsync(ByVal strGuid As String, ByVal EngID As Integer, ByVal userState As Object)
+            If (Me.blnCheckValidExport_ProOperationCompleted Is Nothing) Then
+                Me.blnCheckValidExport_ProOperationCompleted = AddressOf Me.OnblnCheckValidExport_ProOperationCompleted
+            End If
+            Me.InvokeAsync("blnCheckValidExport_Pro", New Object() {strGuid, EngID}, Me.blnCheckValidExport_ProOperationCompleted, userState)
+        End Sub
+
+        Private Sub OnblnCheckValidExport_ProOperationCompleted(ByVal arg As Object)
+            If (Not (Me.blnCheckValidExport_ProCompletedEvent) Is Nothing) Then
+                Dim invokeArgs As System.Web.Services.Protocols.InvokeCompletedEventArgs = CType(arg,System.Web.Services.Protocols.InvokeCompletedEventArgs)
+                RaiseEvent blnCheckValidExport_ProCompleted(Me, New blnCheckValidExport_ProCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState))
+            End If
+        End Sub
+
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/SPWebService_1._0/SPDatabaseService/GetLacFile", RequestNamespace:="http://tempuri.org/SPWebService_1._0/SPDatabaseService", ResponseNamespace:="http://tempuri.org/SPWebService_1._0/SPDatabaseService", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function GetLacFile(ByVal strGuid As String, ByVal strFileName As String, ByVal strEngID As String) As <System.Xml.Serialization.XmlElementAttribute(DataType:="base64Binary")> Byte()
+            Dim results() As Object = Me.Invoke("GetLacFile", New Object() {strGuid, strFileName, strEngID})
+            Return CType(results(0),Byte())
+        End Function
+
+        Public Function BeginGetLacFile(ByVal strGuid As String, ByVal strFileName As String, ByVal strEngID As String, ByVal callback As System.AsyncCallback, ByVal asyncState As Object) As System.IAsyncResult
+            Return Me.BeginInvoke("GetLacFile", New Object() {strGuid, strFileName, strEngID}, callback, asyncState)
+        End Function
+
+        Public Function EndGetLacFile(ByVal asyncResult As System.IAsyncResult) As Byte()
+            Dim results() As Object = Me.EndInvoke(asyncResult)
+            Return CType(results(0),Byte())
+        End Function
+
+        Public Overloads Sub GetLacFileAsync(ByVal strGuid As String, ByVal strFileName As String, ByVal strEngID As String)
+            Me.GetLacFileAsync(strGuid, strFileName, strEngID, Nothing)
+        End Sub
+
+        Public Overloads Sub GetLacFileAsync(ByVal strGuid As String, ByVal strFileName As String, ByVal strEngID As String, ByVal userState As Object)
+            If (Me.GetLacFileOperationCompleted Is Nothing) Then
+                Me.GetLacFileOperationCompleted = AddressOf Me.OnGetLacFileOperationCompleted
+            End If
+            Me.InvokeAsync("GetLacFile", New Object() {strGuid, strFileName, strEngID}, Me.GetLacFileOperationCompleted, userState)
+        End Sub
+
+        Private Sub OnGetLacFileOperationCompleted(ByVal arg As Object)
+            If (Not (Me.GetLacFileCompletedEvent) Is Nothing) Then
+                Dim invokeArgs As System.Web.Services.Protocols.InvokeCompletedEventArgs = CType(arg,System.Web.Services.Protocols.InvokeCompletedEventArgs)
+                RaiseEvent GetLacFileCompleted(Me, New GetLacFileCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState))
+            End If
+        End Sub
+
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/SPWebService_1._0/SPDatabaseService/GetExportSkipData", RequestNamespace:="http://tempuri.org/SPWebService_1._0/SPDatabaseService", ResponseNamespace:="http://tempuri.org/SPWebService_1._0/SPDatabaseService", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function GetExportSkipData(ByVal strGuid As String, ByVal intEngagementID As Integer) As <System.Xml.Serialization.XmlElementAttribute(DataType:="base64Binary")> Byte()
+            Dim results() As Object = Me.Invoke("GetExportSkipData", New Object() {strGuid, intEngagementID})
+            Return CType(results(0),Byte())
+        End Function
+
+        Public Function BeginGetExportSkipData(ByVal strGuid As String, ByVal intEngagementID As Integer, ByVal callback As System.AsyncCallback, ByVal asyncState As Object) As System.IAsyncResult
+            Return Me.BeginInvoke("GetExportSkipData", New Object() {strGuid, intEngagementID}, callback, asyncState)
+        End Function
+
+        Public Function EndGetExportSkipData(ByVal asyncResult As System.IAsyncResult) As Byte()
+            Dim results() As Object = Me.EndInvoke(asyncResult)
+            Return CType(results(0),Byte())
+        End Function
+
+        Public Overloads Sub GetExportSkipDataAsync(ByVal strGuid As String, ByVal intEngagementID As Integer)
+            Me.GetExportSkipDataAsync(strGuid, intEngagementID, Nothing)
+        End Sub
+
+        Public Overloads Sub GetExportSkipDataAsync(ByVal strGuid As String, ByVal intEngagementID As Integer, ByVal userState As Object)
+            If (Me.GetExportSkipDataOperationCompleted Is Nothing) Then
+                Me.GetExportSkipDataOperationCompleted = AddressOf Me.OnGetExportSkipDataOperationCompleted
+            End If
+            Me.InvokeAsync("GetExportSkipData", New Object() {strGuid, intEngagementID}, Me.GetExportSkipDataOperationCompleted, userState)
+        End Sub
+
+        Private Sub OnGetExportSkipDataOperationCompleted(ByVal arg As Object)
+            If (Not (Me.GetExportSkipDataCompletedEvent) Is Nothing) Then
+                Dim invokeArgs As System.Web.Services.Protocols.InvokeCompletedEventArgs = CType(arg,System.Web.Services.Protocols.InvokeCompletedEventArgs)
+                RaiseEvent GetExportSkipDataCompleted(Me, New GetExportSkipDataCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState))
+            End If
+        End Sub
+
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/SPWebService_1._0/SPDatabaseService/GetControlNumber", RequestNamespace:="http://tempuri.org/SPWebService_1._0/SPDatabaseService", ResponseNamespace:="http://tempuri.org/SPWebService_1._0/SPDatabaseService", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function GetControlNumber(ByVal intEngagementId As Integer) As System.Data.DataSet
+            Dim results() As Object = Me.Invoke("GetControlNumber", New Object() {intEngagementId})
+            Return CType(results(0),System.Data.DataSet)
+        End Function
+
+        Public Function BeginGetControlNumber(ByVal intEngagementId As Integer, ByVal callback As System.AsyncCallback, ByVal asyncState As Object) As System.IAsyncResult
+            Return Me.BeginInvoke("GetControlNumber", New Object() {intEngagementId}, callback, asyncState)
+        End Function
+
+        Public Function EndGetControlNumber(ByVal asyncResult As System.IAsyncResult) As System.Data.DataSet
+            Dim results() As Object = Me.EndInvoke(asyncResult)
+            Return CType(results(0),System.Data.DataSet)
+        End Function
+
+        Public Overloads Sub GetControlNumberAsync(ByVal intEngagementId As Integer)
+            Me.GetControlNumberAsync(intEngagementId, Nothing)
+        End Sub
+
+        Public Overloads Sub GetControlNumberAsync(ByVal intEngagementId As Integer, ByVal userState As Object)
+            If (Me.GetControlNumberOperationCompleted Is Nothing) Then
+                Me.GetControlNumberOperationCompleted = AddressOf Me.OnGetControlNumberOperationCompleted
+            End If
+            Me.InvokeAsync("GetControlNumber", New Object() {intEngagementId}, Me.GetControlNumberOperationCompleted, userState)
+        End Sub
+
+        Private Sub OnGetControlNumberOperationCompleted(ByVal arg As Object)
+            If (Not (Me.GetControlNumberCompletedEvent) Is Nothing) Then
+                Dim invokeArgs As System.Web.Services.Protocols.InvokeCompletedEventArgs = CType(arg,System.Web.Services.Protocols.InvokeCompletedEventArgs)
+                RaiseEvent GetControlNumberCompleted(Me, New GetControlNumberCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState))
+            End If
+        End Sub
+
     End Class
     
 End Namespace

@@ -131,4 +131,10 @@ Namespace development
         
     End Class
     
+
+    ''' <summary>
+    ''' Callback signature used when UpdateLeadSheetVersion finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub UpdateLeadSheetVersionCompletedEventHandler(ByVal sender As Object, ByVal e As System.ComponentModel.AsyncCompletedEventArgs)
 End Namespace

@@ -12,6 +12,12 @@ Imports System.Xml.Serialization
 Namespace development
     
     ''' <summary>
+    ''' Callback signature used when GetProfxDefaultOptions finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetProfxDefaultOptionsCompletedEventHandler(ByVal sender As Object, ByVal e As GetProfxDefaultOptionsCompletedEventArgs)
+
+    ''' <summary>
     ''' Holds the outcome of one asynchronous call whose reply is a DataSet. The debugger steps over
     ''' its members, and the designer category makes it open as code rather than as a design
     ''' surface.
@@ -61,6 +67,12 @@ Namespace development
     End Class
     
     ''' <summary>
+    ''' Callback signature used when SaveSignOff finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub SaveSignOffCompletedEventHandler(ByVal sender As Object, ByVal e As SaveSignOffCompletedEventArgs)
+
+    ''' <summary>
     ''' Outcome of a call whose reply is a Boolean. The error check and the storage rules match the
     ''' DataSet wrapper above.
     ''' </summary>
@@ -93,6 +105,12 @@ Namespace development
     End Class
     
     ''' <summary>
+    ''' Callback signature used when PopulateSignOffHistory finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub PopulateSignOffHistoryCompletedEventHandler(ByVal sender As Object, ByVal e As PopulateSignOffHistoryCompletedEventArgs)
+
+    ''' <summary>
     ''' Outcome of a call whose reply is a DataSet. It reads the same way as the first wrapper.
     ''' </summary>
     <System.Diagnostics.DebuggerStepThrough(),  _
@@ -116,6 +134,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when RenameSheetNameInPages finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub RenameSheetNameInPagesCompletedEventHandler(ByVal sender As Object, ByVal e As RenameSheetNameInPagesCompletedEventArgs)
+
     ''' <summary>
     ''' Outcome of a call whose reply is an Integer.
     ''' </summary>
@@ -145,6 +169,12 @@ Namespace development
     End Class
     
     ''' <summary>
+    ''' Callback signature used when LaunchAppByNewMethod finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub LaunchAppByNewMethodCompletedEventHandler(ByVal sender As Object, ByVal e As LaunchAppByNewMethodCompletedEventArgs)
+
+    ''' <summary>
     ''' Outcome of a call whose reply is a Boolean. Nothing reads as False once the error check
     ''' passes.
     ''' </summary>
@@ -170,6 +200,12 @@ Namespace development
     End Class
     
     ''' <summary>
+    ''' Callback signature used when SPDomainDefaultInputOption finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub SPDomainDefaultInputOptionCompletedEventHandler(ByVal sender As Object, ByVal e As SPDomainDefaultInputOptionCompletedEventArgs)
+
+    ''' <summary>
     ''' Outcome of a call whose reply is a DataSet.
     ''' </summary>
     <System.Diagnostics.DebuggerStepThrough(),  _
@@ -194,6 +230,12 @@ Namespace development
     End Class
     
     ''' <summary>
+    ''' Callback signature used when SPDefaultInputOption finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub SPDefaultInputOptionCompletedEventHandler(ByVal sender As Object, ByVal e As SPDefaultInputOptionCompletedEventArgs)
+
+    ''' <summary>
     ''' Outcome of a call whose reply is a DataSet.
     ''' </summary>
     <System.Diagnostics.DebuggerStepThrough(),  _
@@ -217,6 +259,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when UpdateReSubmitData finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub UpdateReSubmitDataCompletedEventHandler(ByVal sender As Object, ByVal e As UpdateReSubmitDataCompletedEventArgs)
+
     ''' <summary>
     ''' Outcome of a call whose reply is an Integer. A missing value reads as 0 once the error check
     ''' passes.
@@ -243,6 +291,12 @@ Namespace development
     End Class
     
     ''' <summary>
+    ''' Callback signature used when GetProcessorDetails finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetProcessorDetailsCompletedEventHandler(ByVal sender As Object, ByVal e As GetProcessorDetailsCompletedEventArgs)
+
+    ''' <summary>
     ''' Outcome of a call whose reply is a DataSet.
     ''' </summary>
     <System.Diagnostics.DebuggerStepThrough(),  _
@@ -267,6 +321,12 @@ Namespace development
     End Class
     
     ''' <summary>
+    ''' Callback signature used when Is1040NR finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub Is1040NRCompletedEventHandler(ByVal sender As Object, ByVal e As Is1040NRCompletedEventArgs)
+
+    ''' <summary>
     ''' Outcome of a call whose reply is a Boolean. A missing value reads as False.
     ''' </summary>
     <System.Diagnostics.DebuggerStepThrough(),  _
@@ -290,6 +350,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when PopulateEngagementIndexDataSet finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub PopulateEngagementIndexDataSetCompletedEventHandler(ByVal sender As Object, ByVal e As PopulateEngagementIndexDataSetCompletedEventArgs)
+
     ''' <summary>
     ''' Outcome of a call whose reply is a byte array.
     ''' </summary>
@@ -319,6 +385,12 @@ Namespace development
     End Class
     
     ''' <summary>
+    ''' Callback signature used when PopulatePreDefinedIndexDescription finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub PopulatePreDefinedIndexDescriptionCompletedEventHandler(ByVal sender As Object, ByVal e As PopulatePreDefinedIndexDescriptionCompletedEventArgs)
+
+    ''' <summary>
     ''' Outcome of a call whose reply is a byte array. The caller receives the stored array itself,
     ''' not a copy.
     ''' </summary>
@@ -344,6 +416,12 @@ Namespace development
     End Class
     
     ''' <summary>
+    ''' Callback signature used when EditTreeNode finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub EditTreeNodeCompletedEventHandler(ByVal sender As Object, ByVal e As EditTreeNodeCompletedEventArgs)
+
+    ''' <summary>
     ''' Outcome of a call whose reply is an Integer. A missing value reads as 0.
     ''' </summary>
     <System.Diagnostics.DebuggerStepThrough(),  _
@@ -367,6 +445,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when DeleteTreeNode finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub DeleteTreeNodeCompletedEventHandler(ByVal sender As Object, ByVal e As DeleteTreeNodeCompletedEventArgs)
+
     ''' <summary>
     ''' Outcome of a call whose reply is an Integer. A missing value reads as 0.
     ''' </summary>
@@ -392,6 +476,12 @@ Namespace development
     End Class
     
     ''' <summary>
+    ''' Callback signature used when AddTreeNode finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub AddTreeNodeCompletedEventHandler(ByVal sender As Object, ByVal e As AddTreeNodeCompletedEventArgs)
+
+    ''' <summary>
     ''' Outcome of a call whose reply is an Integer. A missing value reads as 0.
     ''' </summary>
     <System.Diagnostics.DebuggerStepThrough(),  _
@@ -415,6 +505,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when AddNewPredefineWorkPaper finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub AddNewPredefineWorkPaperCompletedEventHandler(ByVal sender As Object, ByVal e As AddNewPredefineWorkPaperCompletedEventArgs)
+
     ''' <summary>
     ''' Outcome of a call whose reply is a Boolean. A missing value reads as False.
     ''' </summary>
@@ -440,6 +536,12 @@ Namespace development
     End Class
     
     ''' <summary>
+    ''' Callback signature used when EditPredefineWorkPaper finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub EditPredefineWorkPaperCompletedEventHandler(ByVal sender As Object, ByVal e As EditPredefineWorkPaperCompletedEventArgs)
+
+    ''' <summary>
     ''' Outcome of a call whose reply is a Boolean. A missing value reads as False.
     ''' </summary>
     <System.Diagnostics.DebuggerStepThrough(),  _
@@ -463,6 +565,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when GetPrintOptions finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetPrintOptionsCompletedEventHandler(ByVal sender As Object, ByVal e As GetPrintOptionsCompletedEventArgs)
+
     ''' <summary>
     ''' Outcome of a call whose reply is a DataSet.
     ''' </summary>
@@ -488,6 +596,12 @@ Namespace development
     End Class
     
     ''' <summary>
+    ''' Callback signature used when SavePrintOptions finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub SavePrintOptionsCompletedEventHandler(ByVal sender As Object, ByVal e As SavePrintOptionsCompletedEventArgs)
+
+    ''' <summary>
     ''' Outcome of a call whose reply is a Boolean. A missing value reads as False.
     ''' </summary>
     <System.Diagnostics.DebuggerStepThrough(),  _
@@ -511,6 +625,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when GetCategory finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetCategoryCompletedEventHandler(ByVal sender As Object, ByVal e As GetCategoryCompletedEventArgs)
+
     ''' <summary>
     ''' Outcome of a call whose reply is a byte array, returned without copying.
     ''' </summary>
@@ -536,6 +656,12 @@ Namespace development
     End Class
     
     ''' <summary>
+    ''' Callback signature used when GetAllDataMaster finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetAllDataMasterCompletedEventHandler(ByVal sender As Object, ByVal e As GetAllDataMasterCompletedEventArgs)
+
+    ''' <summary>
     ''' Outcome of a call whose reply is a byte array, returned without copying.
     ''' </summary>
     <System.Diagnostics.DebuggerStepThrough(),  _
@@ -559,6 +685,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when GetFunc_By_Category finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetFunc_By_CategoryCompletedEventHandler(ByVal sender As Object, ByVal e As GetFunc_By_CategoryCompletedEventArgs)
+
     ''' <summary>
     ''' Outcome of a call whose reply is a byte array, returned without copying.
     ''' </summary>
@@ -584,6 +716,12 @@ Namespace development
     End Class
     
     ''' <summary>
+    ''' Callback signature used when GetFunc_By_Name finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetFunc_By_NameCompletedEventHandler(ByVal sender As Object, ByVal e As GetFunc_By_NameCompletedEventArgs)
+
+    ''' <summary>
     ''' Outcome of a call whose reply is a byte array, returned without copying.
     ''' </summary>
     <System.Diagnostics.DebuggerStepThrough(),  _
@@ -607,6 +745,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when GetFunc_By_FuncID finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetFunc_By_FuncIDCompletedEventHandler(ByVal sender As Object, ByVal e As GetFunc_By_FuncIDCompletedEventArgs)
+
     ''' <summary>
     ''' Outcome of a call whose reply is a byte array, returned without copying.
     ''' </summary>
@@ -632,6 +776,12 @@ Namespace development
     End Class
     
     ''' <summary>
+    ''' Callback signature used when saveMostRecently finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub saveMostRecentlyCompletedEventHandler(ByVal sender As Object, ByVal e As saveMostRecentlyCompletedEventArgs)
+
+    ''' <summary>
     ''' Outcome of a call whose reply is a Boolean. A missing value reads as False.
     ''' </summary>
     <System.Diagnostics.DebuggerStepThrough(),  _
@@ -655,6 +805,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when GetParameter_By_FuncID finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetParameter_By_FuncIDCompletedEventHandler(ByVal sender As Object, ByVal e As GetParameter_By_FuncIDCompletedEventArgs)
+
     ''' <summary>
     ''' Outcome of a call whose reply is a byte array, returned without copying.
     ''' </summary>
@@ -680,6 +836,12 @@ Namespace development
     End Class
     
     ''' <summary>
+    ''' Callback signature used when GetParameter_By_ParameterID finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetParameter_By_ParameterIDCompletedEventHandler(ByVal sender As Object, ByVal e As GetParameter_By_ParameterIDCompletedEventArgs)
+
+    ''' <summary>
     ''' Outcome of a call whose reply is a byte array, returned without copying.
     ''' </summary>
     <System.Diagnostics.DebuggerStepThrough(),  _
@@ -703,6 +865,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when GetFuncMater_Name finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetFuncMater_NameCompletedEventHandler(ByVal sender As Object, ByVal e As GetFuncMater_NameCompletedEventArgs)
+
     ''' <summary>
     ''' Outcome of a call whose reply is a byte array, returned without copying.
     ''' </summary>
@@ -728,6 +896,12 @@ Namespace development
     End Class
     
     ''' <summary>
+    ''' Callback signature used when PopulateEngDataForPro finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub PopulateEngDataForProCompletedEventHandler(ByVal sender As Object, ByVal e As PopulateEngDataForProCompletedEventArgs)
+
+    ''' <summary>
     ''' Outcome of a call whose reply is a DataSet.
     ''' </summary>
     <System.Diagnostics.DebuggerStepThrough(),  _
@@ -752,6 +926,12 @@ Namespace development
     End Class
     
     ''' <summary>
+    ''' Callback signature used when SaveEngagement finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub SaveEngagementCompletedEventHandler(ByVal sender As Object, ByVal e As SaveEngagementCompletedEventArgs)
+
+    ''' <summary>
     ''' Outcome of a call whose reply is a byte array, returned without copying.
     ''' </summary>
     <System.Diagnostics.DebuggerStepThrough(),  _
@@ -775,6 +955,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when CheckAuthentication finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub CheckAuthenticationCompletedEventHandler(ByVal sender As Object, ByVal e As CheckAuthenticationCompletedEventArgs)
+
     ''' <summary>
     ''' Outcome of a call whose reply is a Boolean. Because Nothing converts to False, a False
     ''' result is trusted only because the error check ran first.
@@ -801,6 +987,12 @@ Namespace development
     End Class
     
     ''' <summary>
+    ''' Callback signature used when IsPortingdone finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub IsPortingdoneCompletedEventHandler(ByVal sender As Object, ByVal e As IsPortingdoneCompletedEventArgs)
+
+    ''' <summary>
     ''' Outcome of a call whose reply is an Integer. A missing value reads as 0.
     ''' </summary>
     <System.Diagnostics.DebuggerStepThrough(),  _
@@ -825,6 +1017,12 @@ Namespace development
     End Class
     
     ''' <summary>
+    ''' Callback signature used when GetNewLS finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetNewLSCompletedEventHandler(ByVal sender As Object, ByVal e As GetNewLSCompletedEventArgs)
+
+    ''' <summary>
     ''' Outcome of a call whose reply is a Boolean. A missing value reads as False.
     ''' </summary>
     <System.Diagnostics.DebuggerStepThrough(),  _
@@ -848,6 +1046,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when GetUltraClient finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetUltraClientCompletedEventHandler(ByVal sender As Object, ByVal e As GetUltraClientCompletedEventArgs)
+
     ''' <summary>
     ''' Outcome of a call whose reply is a String.
     ''' </summary>
@@ -877,6 +1081,12 @@ Namespace development
     End Class
     
     ''' <summary>
+    ''' Callback signature used when IsDRABEVODomain finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub IsDRABEVODomainCompletedEventHandler(ByVal sender As Object, ByVal e As IsDRABEVODomainCompletedEventArgs)
+
+    ''' <summary>
     ''' Outcome of a call whose reply is a String. The result may be Nothing, and other value types
     ''' arrive as their text.
     ''' </summary>
@@ -901,6 +1111,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when GetUltraZpxValue finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetUltraZpxValueCompletedEventHandler(ByVal sender As Object, ByVal e As GetUltraZpxValueCompletedEventArgs)
+
     ''' <summary>
     ''' Outcome of a call whose reply is an Integer. A missing value reads as 0, and a Double is
     ''' rounded half to even.
@@ -927,6 +1143,12 @@ Namespace development
     End Class
     
     ''' <summary>
+    ''' Callback signature used when CheckLockedBy finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub CheckLockedByCompletedEventHandler(ByVal sender As Object, ByVal e As CheckLockedByCompletedEventArgs)
+
+    ''' <summary>
     ''' Outcome of a call whose reply is a String. The result may be Nothing even when the call
     ''' succeeded.
     ''' </summary>
@@ -952,6 +1174,12 @@ Namespace development
     End Class
     
     ''' <summary>
+    ''' Callback signature used when SaveLockedBy finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub SaveLockedByCompletedEventHandler(ByVal sender As Object, ByVal e As SaveLockedByCompletedEventArgs)
+
+    ''' <summary>
     ''' Outcome of a call whose reply is a Boolean. A missing value reads as False.
     ''' </summary>
     <System.Diagnostics.DebuggerStepThrough(),  _
@@ -975,6 +1203,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when IsEncryptEngagement finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub IsEncryptEngagementCompletedEventHandler(ByVal sender As Object, ByVal e As IsEncryptEngagementCompletedEventArgs)
+
     ''' <summary>
     ''' Outcome of a call whose reply is a Boolean. A missing value reads as False, the same as a
     ''' real False.
@@ -1001,6 +1235,12 @@ Namespace development
     End Class
     
     ''' <summary>
+    ''' Callback signature used when SaveRating finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub SaveRatingCompletedEventHandler(ByVal sender As Object, ByVal e As SaveRatingCompletedEventArgs)
+
+    ''' <summary>
     ''' Outcome of a call whose reply is a Boolean. A missing value reads as False.
     ''' </summary>
     <System.Diagnostics.DebuggerStepThrough(),  _
@@ -1025,6 +1265,12 @@ Namespace development
     End Class
     
     ''' <summary>
+    ''' Callback signature used when GetRatingData finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetRatingDataCompletedEventHandler(ByVal sender As Object, ByVal e As GetRatingDataCompletedEventArgs)
+
+    ''' <summary>
     ''' Outcome of a call whose reply is a String. The result may be Nothing.
     ''' </summary>
     <System.Diagnostics.DebuggerStepThrough(),  _
@@ -1048,6 +1294,12 @@ Namespace development
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when SaveRatingData finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub SaveRatingDataCompletedEventHandler(ByVal sender As Object, ByVal e As SaveRatingDataCompletedEventArgs)
+
     ''' <summary>
     ''' Outcome of a call whose reply is a Boolean. A missing value reads as False.
     ''' </summary>

@@ -11,6 +11,12 @@ Imports System.Xml.Serialization
 Namespace localhost
     
     ''' <summary>
+    ''' Callback signature used when CompareGUID finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub CompareGUIDCompletedEventHandler(ByVal sender As Object, ByVal e As CompareGUIDCompletedEventArgs)
+
+    ''' <summary>
     ''' Reply of a finished CompareGUID call. Check Error and Cancelled before reading Result,
     ''' because reading it on a failed or cancelled call throws.
     ''' </summary>
@@ -48,6 +54,12 @@ Namespace localhost
     End Class
     
     ''' <summary>
+    ''' Callback signature used when AddImagesValidity finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub AddImagesValidityCompletedEventHandler(ByVal sender As Object, ByVal e As AddImagesValidityCompletedEventArgs)
+
+    ''' <summary>
     ''' Reply of a finished AddImagesValidity call, carried as text.
     ''' </summary>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
@@ -73,6 +85,12 @@ Namespace localhost
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when SubmitEngagement finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub SubmitEngagementCompletedEventHandler(ByVal sender As Object, ByVal e As SubmitEngagementCompletedEventArgs)
+
     ''' <summary>
     ''' Reply of a finished SubmitEngagement call. The value is untyped.
     ''' </summary>
@@ -102,6 +120,12 @@ Namespace localhost
     End Class
     
     ''' <summary>
+    ''' Callback signature used when CheckJobsStatus finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub CheckJobsStatusCompletedEventHandler(ByVal sender As Object, ByVal e As CheckJobsStatusCompletedEventArgs)
+
+    ''' <summary>
     ''' Reply of a finished CheckJobsStatus call, carried as text. Reading Result rethrows any call
     ''' error.
     ''' </summary>
@@ -126,6 +150,12 @@ Namespace localhost
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when AddWorksheet finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub AddWorksheetCompletedEventHandler(ByVal sender As Object, ByVal e As AddWorksheetCompletedEventArgs)
+
     ''' <summary>
     ''' Reply of a finished AddWorksheet call, carried as text. Reading Result rethrows any call
     ''' error.
@@ -152,6 +182,12 @@ Namespace localhost
     End Class
     
     ''' <summary>
+    ''' Callback signature used when CheckResubmitValidity finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub CheckResubmitValidityCompletedEventHandler(ByVal sender As Object, ByVal e As CheckResubmitValidityCompletedEventArgs)
+
+    ''' <summary>
     ''' Reply of a finished CheckResubmitValidity call, carried as text. Reading Result rethrows any
     ''' call error.
     ''' </summary>
@@ -176,6 +212,12 @@ Namespace localhost
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when GetProcessedby finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetProcessedbyCompletedEventHandler(ByVal sender As Object, ByVal e As GetProcessedbyCompletedEventArgs)
+
     ''' <summary>
     ''' Reply of a finished GetProcessedby call, carried as a DataSet.
     ''' </summary>
@@ -203,6 +245,12 @@ Namespace localhost
     End Class
     
     ''' <summary>
+    ''' Callback signature used when ResubmitProcess finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub ResubmitProcessCompletedEventHandler(ByVal sender As Object, ByVal e As ResubmitProcessCompletedEventArgs)
+
+    ''' <summary>
     ''' Reply of a finished ResubmitProcess call. The value is untyped, so the caller casts it.
     ''' </summary>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
@@ -227,6 +275,12 @@ Namespace localhost
     End Class
     
     ''' <summary>
+    ''' Callback signature used when GetNoofPages finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetNoofPagesCompletedEventHandler(ByVal sender As Object, ByVal e As GetNoofPagesCompletedEventArgs)
+
+    ''' <summary>
     ''' Reply of a finished GetNoofPages call, carried as a DataSet.
     ''' </summary>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
@@ -250,6 +304,12 @@ Namespace localhost
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when TotalPagesAddedBinder finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub TotalPagesAddedBinderCompletedEventHandler(ByVal sender As Object, ByVal e As TotalPagesAddedBinderCompletedEventArgs)
+
     ''' <summary>
     ''' Reply of a finished TotalPagesAddedBinder call. A Nothing reply reads as False.
     ''' </summary>
@@ -277,6 +337,12 @@ Namespace localhost
     End Class
     
     ''' <summary>
+    ''' Callback signature used when GetPublicationData finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetPublicationDataCompletedEventHandler(ByVal sender As Object, ByVal e As GetPublicationDataCompletedEventArgs)
+
+    ''' <summary>
     ''' Reply of a finished GetPublicationData call, carried as a DataSet.
     ''' </summary>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
@@ -300,6 +366,12 @@ Namespace localhost
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when CreatePagesAndThumbnail finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub CreatePagesAndThumbnailCompletedEventHandler(ByVal sender As Object, ByVal e As CreatePagesAndThumbnailCompletedEventArgs)
+
     ''' <summary>
     ''' Reply of a finished CreatePagesAndThumbnail call, carried as raw bytes.
     ''' </summary>
@@ -331,6 +403,12 @@ Namespace localhost
     End Class
     
     ''' <summary>
+    ''' Callback signature used when UploadFile finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub UploadFileCompletedEventHandler(ByVal sender As Object, ByVal e As UploadFileCompletedEventArgs)
+
+    ''' <summary>
     ''' Reply of a finished UploadFile call. The value is untyped, so the caller casts it.
     ''' </summary>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
@@ -354,6 +432,12 @@ Namespace localhost
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when UpdateBinderfileDetails finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub UpdateBinderfileDetailsCompletedEventHandler(ByVal sender As Object, ByVal e As UpdateBinderfileDetailsCompletedEventArgs)
+
     ''' <summary>
     ''' Reply of a finished UpdateBinderfileDetails call. A Nothing reply reads as False.
     ''' </summary>
@@ -381,6 +465,12 @@ Namespace localhost
     End Class
     
     ''' <summary>
+    ''' Callback signature used when UpdateFile finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub UpdateFileCompletedEventHandler(ByVal sender As Object, ByVal e As UpdateFileCompletedEventArgs)
+
+    ''' <summary>
     ''' Reply of a finished UpdateFile call, carried as text. Reading Result rethrows any call
     ''' error.
     ''' </summary>
@@ -405,6 +495,12 @@ Namespace localhost
         End Property
     End Class
     
+    ''' <summary>
+    ''' Callback signature used when GetTemplateData finishes.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")> _
+    Public Delegate Sub GetTemplateDataCompletedEventHandler(ByVal sender As Object, ByVal e As GetTemplateDataCompletedEventArgs)
+
     ''' <summary>
     ''' Reply of a finished GetTemplateData call, carried as a DataSet.
     ''' </summary>
