@@ -2,9 +2,9 @@ Imports System.IO
 Imports Xunit
 
 ''' <summary>
-''' Runs the installer as its start command does (mono, MONO_IOMAP=all), from a folder of its own,
-''' with the Excel stand-in answering and Mono's registry moved to a temporary folder: HKCU under
-''' HOME, HKLM under MONO_REGISTRY_PATH.
+''' Runs the installer as its start command does (mono, MONO_IOMAP=all), from a folder of its own
+''' that holds it and the assemblies beside it (the Excel stand-in among them), with Mono's
+''' registry moved to a temporary folder: HKCU under HOME, HKLM under MONO_REGISTRY_PATH.
 ''' </summary>
 Public Class RegisterAddinsTests
 
@@ -14,8 +14,10 @@ Public Class RegisterAddinsTests
 
     Public Sub New()
         Directory.CreateDirectory(AppFolder)
-        For Each file In {"RegisterExcelAddIns.exe", "RegisterExcelAddIns.exe.config", "OfficeStubs.dll"}
-            System.IO.File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, file), Path.Combine(AppFolder, file))
+        Dim files = Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory, "*.dll").Concat(
+            {"RegisterExcelAddIns.exe", "RegisterExcelAddIns.exe.config"}.Select(Function(f) Path.Combine(AppDomain.CurrentDomain.BaseDirectory, f)))
+        For Each file In files
+            System.IO.File.Copy(file, Path.Combine(AppFolder, Path.GetFileName(file)))
         Next
     End Sub
 
