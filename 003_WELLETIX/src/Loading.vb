@@ -32,6 +32,7 @@ Public Class Loading
         Me.Timer1.Start()
 
         Me.strMessage = strMessage
+        Me.blnclose = blnclose
     End Sub
 
     Public Property CurrentActivity() As String

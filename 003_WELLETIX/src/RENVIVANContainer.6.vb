@@ -8,9 +8,6 @@ Imports System.Text.RegularExpressions
 Partial Public Class RENVIVANContainer
     Inherits System.Windows.Forms.Form
 
-    Public Property FromServiceCenter As Boolean
-    Public Property IsSupercededPage As Boolean
-    Public WithEvents objSD As UCSPVSourceDoc
 
     ''' <summary>
     ''' Sets Dignostics on each checked reference. Sets blnDignostics when any failing rule has a

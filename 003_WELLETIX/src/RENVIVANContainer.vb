@@ -19,6 +19,14 @@ Partial Public Class RENVIVANContainer
 
     End Sub
 
+    ''' <summary>
+    ''' The window for one launch: the user comes from the launch string.
+    ''' </summary>
+    Public Sub New(ByVal strCommandLineParam As String)
+        Me.New()
+        SetCommandLineParameters(strCommandLineParam)
+    End Sub
+
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  
     'Do not modify it using the code editor.

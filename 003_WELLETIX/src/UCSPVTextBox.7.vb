@@ -3,7 +3,6 @@ Imports PVPLibrary
 Partial Public Class UCSPVTextBox
     Inherits System.Windows.Forms.UserControl
 
-    Public Property FaxRowNumber As Integer
 
     Private Sub DoIntegerValidation(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs)
         Try
