@@ -143,6 +143,28 @@ Namespace Telerik.WinControls.UI
             End Set
         End Property
 
+        Public Overrides Function ToString() As String
+            Return Text
+        End Function
+
+    End Class
+
+    ''' <summary>The extent of a tree's horizontal scrolling.</summary>
+    Public Class TreeScrollProperties
+
+        Private ReadOnly _maximum As Integer
+
+        Friend Sub New(ByVal maximum As Integer)
+            _maximum = maximum
+        End Sub
+
+        ''' <summary>The width in pixels that the widest shown node needs.</summary>
+        Public ReadOnly Property Maximum As Integer
+            Get
+                Return _maximum
+            End Get
+        End Property
+
     End Class
 
     ''' <summary>
@@ -338,6 +360,21 @@ Namespace Telerik.WinControls.UI
                 MyBase.SelectedNode = value
             End Set
         End Property
+
+        Public ReadOnly Property HorizontalScroll As TreeScrollProperties
+            Get
+                Return New TreeScrollProperties(Widest(MyBase.Nodes))
+            End Get
+        End Property
+
+        Private Shared Function Widest(ByVal nodes As TreeNodeCollection) As Integer
+            Dim result As Integer = 0
+            For Each node As TreeNode In nodes
+                result = Math.Max(result, node.Bounds.Right)
+                If node.IsExpanded Then result = Math.Max(result, Widest(node.Nodes))
+            Next
+            Return result
+        End Function
 
         Public Property AllowAdd As Boolean
         Public Property AllowAddNewInContextMenu As Boolean
