@@ -43,14 +43,14 @@ Partial Public Class RENVIVANContainer
                                            Select p
 
                     Dim arrRef_Arr = (From p In arrReference_Arr
-                                   Where (p.RENVIVANReference_RENVIVANPageID = CurrGVSetID)
+                                   Where (p.GVSetId = CurrGVSetID)
                                    Select p).ToArray
                     If arrRef_Arr.length > 0 Then
                         For j As Integer = 0 To arrRef_Arr.length - 1
                             arrRef_Arr(j).VerifiedValue = GroupValue
                             ' Flagging the reference with OperationEnum.M marks it as modified and
                             ' not just reassigned in memory.
-                            arrRef_Arr(j).Operation = RENVIVANReference.OperationEnum.M
+                            arrRef_Arr(j).Operation = RENVIVANReference.OperationEnum.Modified
                         Next
                     End If
                 Next

@@ -123,6 +123,34 @@ Partial Public Class RENVIVANContainer
 
     End Sub
 
+    Public Sub SetPageNo()
+        objTB.SetPageNo()
+    End Sub
+
+    ''' <summary>
+    ''' The index of the first later page that still holds a reference to check, or the current
+    ''' page index when there is none.
+    ''' </summary>
+    Private Function GetNextPageWithUncertainRef() As Integer
+        For intPage As Integer = intSelectedPageIndex + 1 To UBound(objEngagement.arrRENVIVANPage)
+            With objEngagement.arrRENVIVANPage(intPage)
+                If .IsDeleted <> "Y" And .IsPermanentlyDeleted <> "Y" And Not .IsSuperseded And Not .arrRENVIVANReference Is Nothing Then
+                    For intRef As Integer = 1 To UBound(.arrRENVIVANReference)
+                        Dim objRef As RENVIVANReference = .arrRENVIVANReference(intRef)
+                        If objRef.Operation <> RENVIVANReference.OperationEnum.Deleted And objRef.RefType <> RENVIVANReference.ReferenceTypeEnum.Comment Then
+                            If objRENVIVAN.OperationType <> OperationTypeEnum.DataEntry Then
+                                If objRef.UnCertainChar > 0 And objRef.Verified = "N" Or (objRef.Dignostics <> "" And objRef.ForCorrection = "Y") Then Return intPage
+                            ElseIf Not IsThisDropDown(objRef) And Trim(objRef.VerifiedValue) = "" Then
+                                Return intPage
+                            End If
+                        End If
+                    Next
+                End If
+            End With
+        Next
+        Return intSelectedPageIndex
+    End Function
+
     Public Sub GoToPage(ByVal intPageIndex As Integer, Optional ByVal BlnFromPageDelete As Boolean = False, Optional ByVal IsToggleDuplicate As Boolean = False)
         objSD.GoToPage(intPageIndex, False, BlnFromPageDelete, IsToggleDuplicate)
     End Sub
@@ -243,7 +271,7 @@ Partial Public Class RENVIVANContainer
                     ' VB And binds tighter than Or, so a match is either (uncertain and not
                     ' verified) or (has diagnostics and marked for correction), later in sequence,
                     ' not deleted, and not a comment.
-                    If (arrRef(intValCtr).DisplaySequence > objRef.DisplaySequence) And (arrRef(intValCtr).UnCertainChar > 0 And arrRef(intValCtr).Verified = "N" Or (arrRef(intValCtr).Dignostics <> "" And arrRef(intValCtr).ForCorrection = "Y")) And arrRef(intValCtr).Operation <> RENVIVANReference.OperationEnum.Delete And arrRef(intValCtr).RefType <> RENVIVANReference.ReferenceTypeEnum.Comment Then
+                    If (arrRef(intValCtr).DisplaySequence > objRef.DisplaySequence) And (arrRef(intValCtr).UnCertainChar > 0 And arrRef(intValCtr).Verified = "N" Or (arrRef(intValCtr).Dignostics <> "" And arrRef(intValCtr).ForCorrection = "Y")) And arrRef(intValCtr).Operation <> RENVIVANReference.OperationEnum.Deleted And arrRef(intValCtr).RefType <> RENVIVANReference.ReferenceTypeEnum.Comment Then
                         If blnFromSubmit Then
                             objIF.DrawControls()
                         End If
@@ -254,7 +282,7 @@ Partial Public Class RENVIVANContainer
                     End If
                 Else
                     'code written here for Data Entry Mode Khali-Vad only There should not be any reference selected in case of data entry mode
-                    If arrRef(intValCtr).DisplaySequence > objRef.DisplaySequence And arrRef(intValCtr).Operation <> RENVIVANReference.OperationEnum.Delete And Not IsThisDropDown(arrRef(intValCtr)) And Trim(arrRef(intValCtr).VerifiedValue) = "" And arrRef(intValCtr).RefType <> RENVIVANReference.ReferenceTypeEnum.Comment Then
+                    If arrRef(intValCtr).DisplaySequence > objRef.DisplaySequence And arrRef(intValCtr).Operation <> RENVIVANReference.OperationEnum.Deleted And Not IsThisDropDown(arrRef(intValCtr)) And Trim(arrRef(intValCtr).VerifiedValue) = "" And arrRef(intValCtr).RefType <> RENVIVANReference.ReferenceTypeEnum.Comment Then
                         objRENVIVAN.SelectReferenceFromOutside(arrRef(intValCtr))
                         HighlightReference(arrRef(intValCtr).ID)
                         blnSelected = True

@@ -63,7 +63,7 @@ Partial Public Class RENVIVANContainer
                                                     ' Only references flagged for correction, with no
                                                     ' override and not deleted, are checked. Others keep
                                                     ' their existing Dignostics.
-                                                    If .ForCorrection = "Y" And .OverrideValue = "" And Not .Operation = PVPLibrary.RENVIVANReference.OperationEnum.DeleteRef Then
+                                                    If .ForCorrection = "Y" And .OverrideValue = "" And Not .Operation = PVPLibrary.RENVIVANReference.OperationEnum.Deleted Then
 
                                                         ' Rules run in order 1 to 10 and stop at the first
                                                         ' that returns 0. Its tip becomes the diagnostic. A
@@ -478,7 +478,7 @@ SubmitData:
         If NewOCRTemplateID = -1 Then
             For j As Integer = 1 To UBound(CommonCode.objRENVIVAN.objEngagement.arrRENVIVANPage(CommonCode.objRENVIVAN.objSD.SourceDocCurPageIndex).arrRENVIVANReference)
                 Dim objRENVIVANReference As PVPLibrary.RENVIVANReference = CommonCode.objRENVIVAN.objEngagement.arrRENVIVANPage(CommonCode.objRENVIVAN.objSD.SourceDocCurPageIndex).arrRENVIVANReference(j)
-                objRENVIVANReference.Operation = PVPLibrary.RENVIVANReference.OperationEnum.DeleteRef
+                objRENVIVANReference.Operation = PVPLibrary.RENVIVANReference.OperationEnum.Deleted
             Next
         Else
             Dim blnMatchFound As Boolean = False
@@ -487,7 +487,7 @@ SubmitData:
                 Dim objRENVIVANReference As PVPLibrary.RENVIVANReference = CommonCode.objRENVIVAN.objEngagement.arrRENVIVANPage(CommonCode.objRENVIVAN.objSD.SourceDocCurPageIndex).arrRENVIVANReference(j)
 
                 ' References already marked DeleteRef stay deleted and are not re-matched.
-                If Not objRENVIVANReference.Operation = PVPLibrary.RENVIVANReference.OperationEnum.DeleteRef Then
+                If Not objRENVIVANReference.Operation = PVPLibrary.RENVIVANReference.OperationEnum.Deleted Then
                     blnMatchFound = False
 
                     '3) Now check whether current reference exist in New OCR template in the same order
@@ -498,7 +498,7 @@ SubmitData:
                             ' This is copied from the page's current TemplateID, not from
                             ' NewOCRTemplateID.
                             objRENVIVANReference.OCRTemplateID = CommonCode.objRENVIVAN.objEngagement.arrRENVIVANPage(CommonCode.objRENVIVAN.objSD.SourceDocCurPageIndex).TemplateID
-                            objRENVIVANReference.Operation = PVPLibrary.RENVIVANReference.OperationEnum.EditRef
+                            objRENVIVANReference.Operation = PVPLibrary.RENVIVANReference.OperationEnum.Modified
                             blnMatchFound = True
                             ' Clearing FreezeData lets EvaluateFaxFormFields check this reference
                             ' again, because it skips frozen references.
@@ -509,7 +509,7 @@ SubmitData:
 
                     ' A reference with no counterpart becomes DeleteRef, which
                     ' EvaluateFaxFormFields then leaves unchecked.
-                    If Not blnMatchFound Then objRENVIVANReference.Operation = PVPLibrary.RENVIVANReference.OperationEnum.DeleteRef
+                    If Not blnMatchFound Then objRENVIVANReference.Operation = PVPLibrary.RENVIVANReference.OperationEnum.Deleted
                 End If
             Next
         End If
@@ -521,7 +521,7 @@ SubmitData:
         ' The page is reset to not superseded with no engagement form, and it is marked for
         ' editing on save.
         CommonCode.objRENVIVAN.objEngagement.arrRENVIVANPage(CommonCode.objRENVIVAN.objSD.SourceDocCurPageIndex).EngagementFormID = 0
-        CommonCode.objRENVIVAN.objEngagement.arrRENVIVANPage(CommonCode.objRENVIVAN.objSD.SourceDocCurPageIndex).Operation = PVPLibrary.RENVIVANPage.OperationEnum.EditPage
+        CommonCode.objRENVIVAN.objEngagement.arrRENVIVANPage(CommonCode.objRENVIVAN.objSD.SourceDocCurPageIndex).Operation = PVPLibrary.RENVIVANPage.OperationEnum.Modified
 
 
         CommonCode.objRENVIVAN.IsSupercededPage = False

@@ -29,12 +29,12 @@ Partial Public Class RENVIVANContainer
         If blnSupercededValueForThisPage = False Then
             objRENVIVAN.objEngagement.arrRENVIVANPage(objRENVIVAN.objSD.SourceDocCurPageIndex).IsSuperseded = False
             objRENVIVAN.objEngagement.arrRENVIVANPage(objRENVIVAN.objSD.SourceDocCurPageIndex).EngagementFormID = 0
-            objRENVIVAN.objEngagement.arrRENVIVANPage(objRENVIVAN.objSD.SourceDocCurPageIndex).Operation = PVPLibrary.RENVIVANPage.OperationEnum.Modify
+            objRENVIVAN.objEngagement.arrRENVIVANPage(objRENVIVAN.objSD.SourceDocCurPageIndex).Operation = PVPLibrary.RENVIVANPage.OperationEnum.Modified
             objRENVIVAN.IsSupercededPage = False
         Else
             objRENVIVAN.objEngagement.arrRENVIVANPage(objRENVIVAN.objSD.SourceDocCurPageIndex).IsSuperseded = True
             objRENVIVAN.objEngagement.arrRENVIVANPage(objRENVIVAN.objSD.SourceDocCurPageIndex).EngagementFormID = 0
-            objRENVIVAN.objEngagement.arrRENVIVANPage(objRENVIVAN.objSD.SourceDocCurPageIndex).Operation = PVPLibrary.RENVIVANPage.OperationEnum.Modify
+            objRENVIVAN.objEngagement.arrRENVIVANPage(objRENVIVAN.objSD.SourceDocCurPageIndex).Operation = PVPLibrary.RENVIVANPage.OperationEnum.Modified
             objRENVIVAN.IsSupercededPage = True
         End If
 
@@ -206,8 +206,8 @@ Partial Public Class RENVIVANContainer
                         If objRef(k).Verified.ToUpper() <> "Y" Then
                             objRef(k).Verified = StrSkipped
                         End If
-                        If objRef(k).Operation <> RENVIVANReference.OperationEnum.Delete Then
-                            objRef(k).Operation = RENVIVANReference.OperationEnum.Modify
+                        If objRef(k).Operation <> RENVIVANReference.OperationEnum.Deleted Then
+                            objRef(k).Operation = RENVIVANReference.OperationEnum.Modified
                         End If
                     End If
                     ' Every reference on the selected page is highlighted again, whether or not it
@@ -365,7 +365,7 @@ Partial Public Class RENVIVANContainer
 
                 ' Only non-deleted references with DataType 1 whose FaxDWPCode occurs in the
                 ' comma-joined StrForeignTax are added.
-                If objRENVIVAN.StrForeignTax.Contains(objRENVIVAN.objEngagement.arrRENVIVANPage(i).arrRENVIVANReference(ii).FaxDWPCode) = True And objRENVIVAN.objEngagement.arrRENVIVANPage(i).arrRENVIVANReference(ii).Operation <> RENVIVANReference.OperationEnum.Delete And objRENVIVAN.objEngagement.arrRENVIVANPage(i).arrRENVIVANReference(ii).DataType = 1 And objRENVIVAN.StrForeignTax.Contains(objRENVIVAN.objEngagement.arrRENVIVANPage(i).arrRENVIVANReference(ii).FaxDWPCode) Then
+                If objRENVIVAN.StrForeignTax.Contains(objRENVIVAN.objEngagement.arrRENVIVANPage(i).arrRENVIVANReference(ii).FaxDWPCode) = True And objRENVIVAN.objEngagement.arrRENVIVANPage(i).arrRENVIVANReference(ii).Operation <> RENVIVANReference.OperationEnum.Deleted And objRENVIVAN.objEngagement.arrRENVIVANPage(i).arrRENVIVANReference(ii).DataType = 1 And objRENVIVAN.StrForeignTax.Contains(objRENVIVAN.objEngagement.arrRENVIVANPage(i).arrRENVIVANReference(ii).FaxDWPCode) Then
 
                     If IIf(IsDBNull(objRENVIVAN.objEngagement.arrRENVIVANPage(i).arrRENVIVANReference(ii).VerifiedValue), "", objRENVIVAN.objEngagement.arrRENVIVANPage(i).arrRENVIVANReference(ii).VerifiedValue) <> "" Then
                         objRENVIVAN.IntForeignTax = objRENVIVAN.IntForeignTax + objRENVIVAN.objEngagement.arrRENVIVANPage(i).arrRENVIVANReference(ii).VerifiedValue

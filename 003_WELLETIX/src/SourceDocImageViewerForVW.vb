@@ -597,7 +597,7 @@ Public Class SourceDocImageViewerForVW
                     dtDocType.Rows.Add(drDocType)
                     ' For Fiduciary returns the entry at index 3 is added and then removed
                     ' straight away, so it never appears.
-                    If index = 3 And CommonCode.objRENVIVAN.objEngagement.ReturnType = Engagement.ReturnTypeEnum.Fiduciary Then
+                    If index = 3 And CommonCode.objRENVIVAN.objEngagement.ReturnType = Engagement.ReturnTypeEnum.Type1041 Then
                         drDocType("Value") = CommonCode.objRENVIVAN.objEngagement.arrRENVIVANDocumentType(3).ID
                         drDocType("Display") = CommonCode.objRENVIVAN.objEngagement.arrRENVIVANDocumentType(3).Name
                         dtDocType.Rows.Remove(drDocType)

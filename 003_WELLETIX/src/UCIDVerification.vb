@@ -149,7 +149,7 @@ Public Class UCIDVerification
                 CommonCode.objRENVIVAN.objEngagement.arrRENVIVANPage(CommonCode.objRENVIVAN.SelectedPageIndex).ReviewedByCust = intUserID
             End If
 
-            CommonCode.objRENVIVAN.objEngagement.arrRENVIVANPage(CommonCode.objRENVIVAN.SelectedPageIndex).Operation = RENVIVANPage.OperationEnum.Modify
+            CommonCode.objRENVIVAN.objEngagement.arrRENVIVANPage(CommonCode.objRENVIVAN.SelectedPageIndex).Operation = RENVIVANPage.OperationEnum.Modified
             arrRENVIVANReference = CommonCode.objRENVIVAN.objEngagement.arrRENVIVANPage(CommonCode.objRENVIVAN.SelectedPageIndex).arrRENVIVANReference
             ' Only references with uncertain characters are touched. Verified is overwritten
             ' unless it is already "Y", so checking sets "Y" and a later uncheck leaves it "Y".
@@ -157,8 +157,8 @@ Public Class UCIDVerification
             For i As Integer = 1 To UBound(arrRENVIVANReference)
                 If arrRENVIVANReference(i).UnCertainChar > 0 Then
                     If arrRENVIVANReference(i).Verified <> "Y" Then arrRENVIVANReference(i).Verified = strReviewed
-                    If arrRENVIVANReference(i).Operation = RENVIVANReference.OperationEnum.NoUpdate Then
-                        arrRENVIVANReference(i).Operation = RENVIVANReference.OperationEnum.Modify
+                    If arrRENVIVANReference(i).Operation = RENVIVANReference.OperationEnum.Unaffected Then
+                        arrRENVIVANReference(i).Operation = RENVIVANReference.OperationEnum.Modified
                     End If
                     CommonCode.objRENVIVAN.objIF.HightlightReference(arrRENVIVANReference(i).ID, True)
                 End If
@@ -266,7 +266,7 @@ Public Class UCIDVerification
 
                             CommonCode.objRENVIVAN.objEngagement.arrRENVIVANPage(CommonCode.objRENVIVAN.SelectedPageIndex).OCRTemplateVariationID = dvFormType(cmbFormType.SelectedIndex)("TypeVariationID")
 
-                            CommonCode.objRENVIVAN.objEngagement.arrRENVIVANPage(CommonCode.objRENVIVAN.SelectedPageIndex).Operation = RENVIVANPage.OperationEnum.Modify
+                            CommonCode.objRENVIVAN.objEngagement.arrRENVIVANPage(CommonCode.objRENVIVAN.SelectedPageIndex).Operation = RENVIVANPage.OperationEnum.Modified
 
                             ' The template arrays are read from index 1 on, so a length of 1 means
                             ' there are no templates and the selection is cleared.
@@ -467,7 +467,7 @@ Public Class UCIDVerification
                         intOrigTypeVariation = dvFormType(cmbFormType.SelectedIndex)("TypeVariationID")
                         If IntDocType = 4 Then
                             CommonCode.objRENVIVAN.objEngagement.arrRENVIVANPage(CommonCode.objRENVIVAN.SelectedPageIndex).TemplateID = 0
-                            CommonCode.objRENVIVAN.objEngagement.arrRENVIVANPage(CommonCode.objRENVIVAN.SelectedPageIndex).Operation = RENVIVANPage.OperationEnum.Modify
+                            CommonCode.objRENVIVAN.objEngagement.arrRENVIVANPage(CommonCode.objRENVIVAN.SelectedPageIndex).Operation = RENVIVANPage.OperationEnum.Modified
                             CommonCode.objRENVIVAN.SelectedOCRTemplateIndex = 0
                             CommonCode.objRENVIVAN.SelectedOCRTemplate = Nothing
                             CommonCode.objRENVIVAN.SelectedTemplate = Nothing
@@ -493,7 +493,7 @@ Public Class UCIDVerification
             ' populating.
             If cmbDescription.SelectedValue <> 0 Then
                 CommonCode.objRENVIVAN.objEngagement.arrRENVIVANPage(CommonCode.objRENVIVAN.SelectedPageIndex).EngagementFormID = cmbDescription.SelectedValue
-                CommonCode.objRENVIVAN.objEngagement.arrRENVIVANPage(CommonCode.objRENVIVAN.SelectedPageIndex).Operation = RENVIVANPage.OperationEnum.Modify
+                CommonCode.objRENVIVAN.objEngagement.arrRENVIVANPage(CommonCode.objRENVIVAN.SelectedPageIndex).Operation = RENVIVANPage.OperationEnum.Modified
             End If
 
         Catch ex As Exception
@@ -528,7 +528,7 @@ Public Class UCIDVerification
                 ' reference. Status 2 marks it as sent, so a second click is refused.
                 If IsPageValidForDataEntry(objPage) Then
                     objPage.Status = 2
-                    objPage.Operation = RENVIVANPage.OperationEnum.Modify
+                    objPage.Operation = RENVIVANPage.OperationEnum.Modified
                     ' Cleared before saving so any text afterwards comes from this save.
                     CommonCode.objRENVIVAN.objEngagement.ErrorDescription = ""
                     CommonCode.objRENVIVAN.SaveData()
@@ -597,7 +597,7 @@ Public Class UCIDVerification
         intOrigTypeVariation = dvFormType(cmbFormType.SelectedIndex)("TypeVariationID")
         CommonCode.objRENVIVAN.objEngagement.arrRENVIVANPage(CommonCode.objRENVIVAN.SelectedPageIndex).TemplateID = cmbFormType.SelectedValue
         CommonCode.objRENVIVAN.objEngagement.arrRENVIVANPage(CommonCode.objRENVIVAN.SelectedPageIndex).OCRTemplateVariationID = dvFormType(cmbFormType.SelectedIndex)("TypeVariationID")
-        CommonCode.objRENVIVAN.objEngagement.arrRENVIVANPage(CommonCode.objRENVIVAN.SelectedPageIndex).Operation = RENVIVANPage.OperationEnum.Modify
+        CommonCode.objRENVIVAN.objEngagement.arrRENVIVANPage(CommonCode.objRENVIVAN.SelectedPageIndex).Operation = RENVIVANPage.OperationEnum.Modified
         CommonCode.objRENVIVAN.SelectedOCRTemplateIndex = 0
         CommonCode.objRENVIVAN.SelectedOCRTemplate = Nothing
         CommonCode.objRENVIVAN.SelectedTemplate = Nothing
@@ -1152,7 +1152,7 @@ Public Class UCIDVerification
                 CommonCode.objRENVIVAN.RemoveSuperseded(False, False)
                 ' PageType 0 is "None" in the superseded list.
                 CommonCode.objRENVIVAN.objEngagement.arrRENVIVANPage(CommonCode.objRENVIVAN.SelectedPageIndex).PageType = 0
-                CommonCode.objRENVIVAN.objEngagement.arrRENVIVANPage(CommonCode.objRENVIVAN.SelectedPageIndex).Operation = RENVIVANPage.OperationEnum.Modify
+                CommonCode.objRENVIVAN.objEngagement.arrRENVIVANPage(CommonCode.objRENVIVAN.SelectedPageIndex).Operation = RENVIVANPage.OperationEnum.Modified
                 llblRemoveSP.Visible = False
             Else
                 Exit Sub
@@ -1204,7 +1204,7 @@ Public Class UCIDVerification
                     End If
                     ' A value matching none of the branches above is still stored as PageType.
                     CommonCode.objRENVIVAN.objEngagement.arrRENVIVANPage(CommonCode.objRENVIVAN.SelectedPageIndex).PageType = CType(cmbSuperSeded.SelectedValue, Int32)
-                    CommonCode.objRENVIVAN.objEngagement.arrRENVIVANPage(CommonCode.objRENVIVAN.SelectedPageIndex).Operation = PVPLibrary.RENVIVANPage.OperationEnum.Modify
+                    CommonCode.objRENVIVAN.objEngagement.arrRENVIVANPage(CommonCode.objRENVIVAN.SelectedPageIndex).Operation = PVPLibrary.RENVIVANPage.OperationEnum.Modified
 
                 End If
                 blnIsInProcess = False

@@ -93,7 +93,7 @@ Public Class UCSPVCheckBox
         Try
             Me.Focus()
             If Not ControlPrpts Is Nothing Then
-                objRENVIVAN.AddTemplateField = ControlPrpts.ObjTemplateField()
+                objRENVIVAN.AddTemplateField = ControlPrpts.ObjTemplateField
                 If objRENVIVAN.AddTemplateField.FaxFieldInstance = "M" Then
                     ' For a multi-instance field whose panel still reports a single row, the
                     ' maximum is raised to the template's GroupInstance before the row is chosen.
@@ -249,15 +249,15 @@ Public Class UCSPVCheckBox
     ''' </summary>
     Private Sub CheckEnable()
         'Code to disable of enable all fields.
-        If objRENVIVAN.objEngagement.NeedsReference = PVPLibrary.Engagement.ReferenceSetting.Disable Then
+        If objRENVIVAN.objEngagement.NeedsReference = PVPLibrary.Engagement.ReferenceSetting.AllFields Then
             Me.ObjCheckBox.Enabled = False
-        ElseIf objRENVIVAN.objEngagement.NeedsReference = PVPLibrary.Engagement.ReferenceSetting.Range Then
+        ElseIf objRENVIVAN.objEngagement.NeedsReference = PVPLibrary.Engagement.ReferenceSetting.AmountFields Then
             If IntDatatp = 1 Then
                 Me.ObjCheckBox.Enabled = False
             ElseIf IntDatatp <> 1 Then
                 ObjCheckBox.Enabled = True
             End If
-        ElseIf objRENVIVAN.objEngagement.NeedsReference = PVPLibrary.Engagement.ReferenceSetting.Enable Then
+        ElseIf objRENVIVAN.objEngagement.NeedsReference = PVPLibrary.Engagement.ReferenceSetting.NoFields Then
             Me.ObjCheckBox.Enabled = True
         End If
         ' Each call attaches one more AddReference handler, and a handler attached twice runs
@@ -382,6 +382,32 @@ Public Class UCSPVCheckBox
     ''' row overwrites it. Any other input, including an empty string, shows as checked unless the
     ''' unchecked value is empty.
     ''' </summary>
+    ''' <summary>
+    ''' Writes the box's state into its reference: the checked value of the field's list, or "X",
+    ''' and the unchecked value, or "". A box without a reference gets one when it is checked.
+    ''' </summary>
+    Public Sub CheckUncheckValue(ByVal sender As Object, ByVal e As System.EventArgs)
+        Try
+            If Me.Tag Is Nothing Then
+                If ObjCheckBox.Checked Then CreateReference()
+                Exit Sub
+            End If
+            Dim strNewValue As String
+            If ObjCheckBox.Checked Then
+                strNewValue = IIf(strCheckValue Is Nothing, "X", strCheckValue)
+            Else
+                strNewValue = IIf(strUnCheckValue Is Nothing, "", strUnCheckValue)
+            End If
+            If Me.Tag.VerifiedValue & "" <> strNewValue Then
+                Me.Tag.VerifiedValue = strNewValue
+                If Me.Tag.Operation <> PVPLibrary.RENVIVANReference.OperationEnum.Inserted Then Me.Tag.Operation = PVPLibrary.RENVIVANReference.OperationEnum.Modified
+            End If
+            Me.Tag.Verified = "Y"
+        Catch ex As Exception
+            WriteErrorInFile(ex, True, 0)
+        End Try
+    End Sub
+
     Public Sub SetCheckBox(ByVal argDV As DataView, ByVal strValue As String)
         Dim datdv As DataView
         datdv = argDV
@@ -474,9 +500,9 @@ Public Class UCSPVCheckBox
                                             objTemplateField.RuleType8, objTemplateField.Rule8, objTemplateField.RuleTip8, _
                                             objTemplateField.RuleType9, objTemplateField.Rule9, objTemplateField.RuleTip9, _
                                             objTemplateField.RuleType10, objTemplateField.Rule10, objTemplateField.RuleTip10, "", 0, objTemplateField.PSIdentifier, objTemplateField.LengthBeforeDecimal, _
-                                            objTemplateField.LengthAfterDecimal, objTemplateField.MaxLength, objTemplateField.AcceptVarious, PVPLibrary.RENVIVANReference.ReferenceTypeEnum.FaxReference, "")
+                                            objTemplateField.LengthAfterDecimal, objTemplateField.MaxLength, objTemplateField.AcceptVarious, PVPLibrary.RENVIVANReference.ReferenceTypeEnum.HighLight, "")
             tempObsRef.FaxFieldInstance = objTemplateField.FaxFieldInstance
-            tempObsRef.Operation = PVPLibrary.RENVIVANReference.OperationEnum.InesrtAction
+            tempObsRef.Operation = PVPLibrary.RENVIVANReference.OperationEnum.Inserted
             tempObsRef.FaxRowNumber = CStr(GroupInstance)
             tempObsRef.VerifiedValue = strCheckValue
             objRENVIVAN.objEngagement.arrRENVIVANPage(objRENVIVAN.SelectedPageIndex).AddRENVIVANReference(tempObsRef)
@@ -674,7 +700,7 @@ Public Class UCSPVCheckBox
                 Dim queryObsref = (From InnerField In objRENVIVAN.objEngagement.arrRENVIVANPage(objRENVIVAN.SelectedPageIndex).arrRENVIVANReference _
                                    Where Not InnerField Is Nothing _
                                    Where InnerField.FaxRowNumber = objGroupField.GroupInstance And InnerField.IsDuplicate <> "" And _
-                                         InnerField.Operation <> PVPLibrary.RENVIVANReference.OperationEnum.DeleteReference _
+                                         InnerField.Operation <> PVPLibrary.RENVIVANReference.OperationEnum.Deleted _
                                    Select InnerField)
 
                 For Each Innerref In queryObsref
@@ -739,7 +765,7 @@ Public Class UCSPVCheckBox
 
                 ' Only references that are not deleted and are placed past 1 px on the page are
                 ' selected there. Errors are ignored.
-                If Me.Tag.Operation <> PVPLibrary.RENVIVANReference.OperationEnum.DeleteReference And Me.Tag.Left > 1 And Me.Tag.Top > 1 Then
+                If Me.Tag.Operation <> PVPLibrary.RENVIVANReference.OperationEnum.Deleted And Me.Tag.Left > 1 And Me.Tag.Top > 1 Then
                     CommonCode.objRENVIVAN.SelectReferenceFromOutside(CType(Me.Tag, PVPLibrary.RENVIVANReference))
                 End If
             End If
@@ -758,7 +784,7 @@ Public Class UCSPVCheckBox
             Dim objCurRef As PVPLibrary.RENVIVANReference = CType(Me.Tag, PVPLibrary.RENVIVANReference)
 
             If Not objCurRef Is Nothing Then
-                If (objCurRef.Operation = PVPLibrary.RENVIVANReference.OperationEnum.DeleteReference) Then
+                If (objCurRef.Operation = PVPLibrary.RENVIVANReference.OperationEnum.Deleted) Then
 
                 Else
                     UCSPVCheckBox_GotFocus(sender, e)
@@ -917,7 +943,7 @@ Public Class UCSPVCheckBox
                             query = (From InnerField In thisPage.arrRENVIVANReference _
                                      Where Not InnerField Is Nothing _
                                      Where InnerField.PSIdentifier <> "" And InnerField.DuplicatePageID > 0 _
-                                           And InnerField.Operation <> PVPLibrary.RENVIVANReference.OperationEnum.DeleteReference _
+                                           And InnerField.Operation <> PVPLibrary.RENVIVANReference.OperationEnum.Deleted _
                                      Select InnerField)
                             For Each Innerref In query
                                 blnExists = True
@@ -925,7 +951,7 @@ Public Class UCSPVCheckBox
                             If blnExists = False Then
                                 query = (From InnerField In thisPage.arrRENVIVANReference _
                                          Where Not InnerField Is Nothing _
-                                         Where InnerField.DuplicateOcrFieldID > 0 And InnerField.Operation <> PVPLibrary.RENVIVANReference.OperationEnum.DeleteReference _
+                                         Where InnerField.DuplicateOcrFieldID > 0 And InnerField.Operation <> PVPLibrary.RENVIVANReference.OperationEnum.Deleted _
                                          Select InnerField)
 
                             End If
@@ -935,7 +961,7 @@ Public Class UCSPVCheckBox
                             ' "N" reference is therefore shown by its "N" reference.
                             query = (From InnerField In thisPage.arrRENVIVANReference _
                                      Where Not InnerField Is Nothing _
-                                     Where InnerField.FaxRowNumber = display And InnerField.Operation <> PVPLibrary.RENVIVANReference.OperationEnum.DeleteReference _
+                                     Where InnerField.FaxRowNumber = display And InnerField.Operation <> PVPLibrary.RENVIVANReference.OperationEnum.Deleted _
                                      Select InnerField _
                                      Order By InnerField.IsDuplicate)
                         End If
@@ -1168,7 +1194,7 @@ Public Class UCSPVCheckBox
                         If Trim(strPotentialPSIdentifires).Length > 0 Then
                             Dim getpageqry = (From currpage In objRENVIVAN.objEngagement.arrRENVIVANPage _
                                               Where Not currpage Is Nothing _
-                                              Where (Not currpage.FaxFormType = 2 And (Not currpage.Operation = PVPLibrary.RENVIVANPage.OperationEnum.DeleteAction) _
+                                              Where (Not currpage.FaxFormType = 2 And (Not currpage.Operation = PVPLibrary.RENVIVANPage.OperationEnum.Deleted) _
                                                       And (Not currpage.IsBookmarkOnly) And (Not currpage.IsSuperseded) _
                                                      And (strPotentialPSIdentifires.IndexOf(currpage.FaxFormDwpCode) > -1) _
                                                       And (currpage.ID <> GetPage.ID)))
@@ -1179,7 +1205,7 @@ Public Class UCSPVCheckBox
                                 Dim getSrcRedRows = (From SrcField As PVPLibrary.RENVIVANReference In srcpage.arrRENVIVANReference _
                                                     Where Not SrcField Is Nothing _
                                                     Where ((strPotentialPSIdentifires.IndexOfAny(SrcField.FaxDWPCode) > -1) And SrcField.DuplicatePageID = 0 And _
-                                                            (Not SrcField.Operation = PVPLibrary.RENVIVANReference.OperationEnum.DeleteReference)))
+                                                            (Not SrcField.Operation = PVPLibrary.RENVIVANReference.OperationEnum.Deleted)))
 
                                 intRefCount = getSrcRedRows.Count(Function(SrcRow) SrcRow.ID <> 0)
                                 If intRefCount > 0 Then

@@ -194,7 +194,7 @@ Imports PVPLibrary
             If ObjPnlFaxRow IsNot Nothing Then
                 ObjPnlFaxRow.AddFieldToPanelFaxRow(_ObjTemplateField, _ObjCtrlRef, _ObjCtrl, _IsIdle)
                 If _ObjCtrlRef IsNot Nothing Then
-                    If _ObjCtrlRef.Operation = RENVIVANReference.OperationEnum.UNCHANGED Then
+                    If _ObjCtrlRef.Operation = RENVIVANReference.OperationEnum.Unaffected Then
                     Else
                     End If
                 End If
@@ -505,6 +505,40 @@ Imports PVPLibrary
     End Sub
 
 
+    ''' <summary>
+    ''' The header box marks or clears the state-taxable box of every row on the current page.
+    ''' </summary>
+    Private Sub chkAllTaxExempt_CheckedChange(ByVal Sender As Object, ByVal e As EventArgs)
+        Dim i As Integer = 0
+        Try
+            If IntSelectedPageNo <= 0 Then
+                IntSelectedPageNo = 1
+            End If
+            Do While ObjFaxRowArr.Contains(0)
+                ObjFaxRowArr.Remove(0)
+            Loop
+            For intCounterVar As Integer = ((IntSelectedPageNo - 1) * 10) To ObjFaxRowArr.Count - 1
+                If i > 9 Then Exit For
+                Dim ObjPanel As PanelFaxRow = CType(ObjHtFaxRow(ObjFaxRowArr(intCounterVar)), PanelFaxRow)
+                If Not ObjPanel Is Nothing Then
+                    For Each objCtrlTemp As ControlProperties In ObjPanel.ObjArrCtrlPrp
+                        If objCtrlTemp.objCtrl.Name = "UCSPVCheckBox" And objCtrlTemp.ObjTemplateField.HasReference = "N" Then
+                            CType(objCtrlTemp.objCtrl, UCSPVCheckBox).ObjCheckBox.Checked = chkAllTaxExempt.Checked
+                        End If
+                    Next
+                End If
+                i = i + 1
+            Next
+            If chkAllTaxExempt.Checked Then
+                If Not arrchkAllTaxExempt.Contains(IntSelectedPageNo) Then arrchkAllTaxExempt.Add(IntSelectedPageNo)
+            Else
+                arrchkAllTaxExempt.Remove(IntSelectedPageNo)
+            End If
+        Catch ex As Exception
+            FuncWebServiceErrorCheck(ex)
+        End Try
+    End Sub
+
     Public Sub ChangeStateOf_chkAllTaxExempt()
         Dim objCtrlTemp As ControlProperties
         Dim i As Integer = 0
@@ -805,7 +839,7 @@ Imports PVPLibrary
                                                                     If Not ObjControlProperties.ObjCtrlRef Is Nothing Then
                                                                         ObjControlProperties.ObjCtrlRef.FaxDWPCode = ObjDelControlProperites.ObjTemplateField.FaxDWPCode
                                                                         ObjControlProperties.ObjCtrlRef.FaxFormFieldID = ObjDelControlProperites.ObjTemplateField.FaxFormFieldID
-                                                                        ObjControlProperties.ObjCtrlRef.Operation = RENVIVANReference.OperationEnum.CHANGED
+                                                                        ObjControlProperties.ObjCtrlRef.Operation = RENVIVANReference.OperationEnum.Modified
                                                                         ' The reference is rewritten to the target field's
                                                                         ' code and form field ID and marked CHANGED, so it
                                                                         ' now describes a field of the target section.
@@ -818,7 +852,7 @@ Imports PVPLibrary
                                                                     If Not ObjControlProperties.ObjCtrlRef Is Nothing Then
                                                                         ObjControlProperties.ObjCtrlRef.FaxDWPCode = ObjDelControlProperites.ObjTemplateField.FaxDWPCode
                                                                         ObjControlProperties.ObjCtrlRef.FaxFormFieldID = ObjDelControlProperites.ObjTemplateField.FaxFormFieldID
-                                                                        ObjControlProperties.ObjCtrlRef.Operation = RENVIVANReference.OperationEnum.CHANGED
+                                                                        ObjControlProperties.ObjCtrlRef.Operation = RENVIVANReference.OperationEnum.Modified
                                                                         ' AddFieldToPanelFaxRow has just created row
                                                                         ' MaxFaxRowNumber + 1, and GetFaxRowPanel set
                                                                         ' MaxFaxRowNumber to it. The remaining fields of the
@@ -1199,7 +1233,7 @@ Imports PVPLibrary
                                 ObjControlRef = ObjPnlFaxRow.GetRefOfControl(CType(ObjControl, UCSPVTextBox).FaxDwpCode)
                                 If Not ObjControlRef Is Nothing Then
                                     If Not ObjControlRef.ObjCtrlRef Is Nothing Then
-                                        If Not ObjControlRef.ObjCtrlRef.Operation = RENVIVANReference.OperationEnum.UNCHANGED Then
+                                        If Not ObjControlRef.ObjCtrlRef.Operation = RENVIVANReference.OperationEnum.Unaffected Then
                                             IsSome = True
                                         End If
                                     End If
@@ -1208,7 +1242,7 @@ Imports PVPLibrary
                                 ObjControlRef = ObjPnlFaxRow.GetRefOfControl(CType(ObjControl, UCSPVDropDown).FaxDwpCode)
                                 If Not ObjControlRef Is Nothing Then
                                     If Not ObjControlRef.ObjCtrlRef Is Nothing Then
-                                        If Not ObjControlRef.ObjCtrlRef.Operation = RENVIVANReference.OperationEnum.UNCHANGED Then
+                                        If Not ObjControlRef.ObjCtrlRef.Operation = RENVIVANReference.OperationEnum.Unaffected Then
                                             IsSome = True
                                         End If
                                     End If
@@ -1217,7 +1251,7 @@ Imports PVPLibrary
                                 ObjControlRef = ObjPnlFaxRow.GetRefOfControl(CType(ObjControl, UCSPVCheckBox).FaxDwpCode)
                                 If Not ObjControlRef Is Nothing Then
                                     If Not ObjControlRef.ObjCtrlRef Is Nothing Then
-                                        If Not ObjControlRef.ObjCtrlRef.Operation = RENVIVANReference.OperationEnum.UNCHANGED Then
+                                        If Not ObjControlRef.ObjCtrlRef.Operation = RENVIVANReference.OperationEnum.Unaffected Then
                                             IsSome = True
                                         End If
                                     End If

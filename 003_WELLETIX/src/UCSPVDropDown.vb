@@ -122,12 +122,12 @@ Public Class UCSPVDropDown
         If objRef Is Nothing Then
             ' Without a reference, the engagement's reference setting decides whether the field
             ' can be edited. Under CalulationOnly only data type 1 is locked.
-            If CommonCode.objRENVIVAN.objEngagement.NeedsReference = PVPLibrary.Engagement.ReferenceSetting.NotAllowed Then
+            If CommonCode.objRENVIVAN.objEngagement.NeedsReference = PVPLibrary.Engagement.ReferenceSetting.AllFields Then
                 ObjComboBox.Enabled = False
                 ObjComboBox.TabStop = False
                 ObjComboBox.BackColor = Color.FromArgb(CType(165, Byte), CType(164, Byte), CType(157, Byte))
                 AddHandler objRefButton.Click, AddressOf AddReference
-            ElseIf CommonCode.objRENVIVAN.objEngagement.NeedsReference = PVPLibrary.Engagement.ReferenceSetting.CalulationOnly Then
+            ElseIf CommonCode.objRENVIVAN.objEngagement.NeedsReference = PVPLibrary.Engagement.ReferenceSetting.AmountFields Then
                 If intDataType = 1 Then
                     ObjComboBox.Enabled = False
                     ObjComboBox.BackColor = Color.FromArgb(CType(165, Byte), CType(164, Byte), CType(157, Byte))
@@ -136,7 +136,7 @@ Public Class UCSPVDropDown
                     ObjComboBox.Enabled = True
                     AddHandler objRefButton.Click, AddressOf AddReference
                 End If
-            ElseIf CommonCode.objRENVIVAN.objEngagement.NeedsReference = PVPLibrary.Engagement.ReferenceSetting.Allowed Then
+            ElseIf CommonCode.objRENVIVAN.objEngagement.NeedsReference = PVPLibrary.Engagement.ReferenceSetting.NoFields Then
                 ObjComboBox.Enabled = True
                 AddHandler objRefButton.Click, AddressOf AddReference
             End If
@@ -427,9 +427,9 @@ Public Class UCSPVDropDown
         ' Without a reference, a change only creates one where the engagement allows it; the rest
         ' of this method is skipped.
         If objReference Is Nothing Then
-            If CommonCode.objRENVIVAN.objEngagement.NeedsReference = PVPLibrary.Engagement.ReferenceSetting.CalulationOnly Then
+            If CommonCode.objRENVIVAN.objEngagement.NeedsReference = PVPLibrary.Engagement.ReferenceSetting.AmountFields Then
                 CreateReference()
-            ElseIf CommonCode.objRENVIVAN.objEngagement.NeedsReference = PVPLibrary.Engagement.ReferenceSetting.Allowed Then
+            ElseIf CommonCode.objRENVIVAN.objEngagement.NeedsReference = PVPLibrary.Engagement.ReferenceSetting.NoFields Then
                 CreateReference()
             End If
         Else
@@ -718,23 +718,23 @@ Public Class UCSPVDropDown
                     AddHandler CType(sender, Label).Click, AddressOf AddReference
                     ObjComboBox.SelectedIndex = -1
                     ObjComboBox.SelectedText = ""
-                    If CommonCode.objRENVIVAN.objEngagement.NeedsReference = PVPLibrary.Engagement.ReferenceSetting.NotAllowed Then
+                    If CommonCode.objRENVIVAN.objEngagement.NeedsReference = PVPLibrary.Engagement.ReferenceSetting.AllFields Then
                         ObjComboBox.Enabled = False
                         ObjComboBox.TabStop = False
                         ObjComboBox.BackColor = Color.FromArgb(CType(165, Byte), CType(164, Byte), CType(157, Byte))
                         AddHandler objRefButton.Click, AddressOf AddReference
-                    ElseIf CommonCode.objRENVIVAN.objEngagement.NeedsReference = PVPLibrary.Engagement.ReferenceSetting.CalulationOnly Then
-                        If (Me.Tag.DataType = PVPLibrary.RENVIVANReference.DataTypeEnum.Calculation) Then
+                    ElseIf CommonCode.objRENVIVAN.objEngagement.NeedsReference = PVPLibrary.Engagement.ReferenceSetting.AmountFields Then
+                        If (Me.Tag.DataType = PVPLibrary.RENVIVANReference.DataTypeEnum.Amount) Then
                             ObjComboBox.Enabled = False
                             ObjComboBox.BackColor = Color.FromArgb(CType(165, Byte), CType(164, Byte), CType(157, Byte))
                             AddHandler objRefButton.Click, AddressOf AddReference
-                        ElseIf (Me.Tag.DataType <> PVPLibrary.RENVIVANReference.DataTypeEnum.Calculation) Then
+                        ElseIf (Me.Tag.DataType <> PVPLibrary.RENVIVANReference.DataTypeEnum.Amount) Then
                             ObjComboBox.Enabled = True
                             ObjComboBox.BackColor = System.Drawing.SystemColors.Window
                             AddHandler objRefButton.Click, AddressOf AddReference
                             ObjComboBox.SelectedIndex = -1
                         End If
-                    ElseIf CommonCode.objRENVIVAN.objEngagement.NeedsReference = PVPLibrary.Engagement.ReferenceSetting.Allowed Then
+                    ElseIf CommonCode.objRENVIVAN.objEngagement.NeedsReference = PVPLibrary.Engagement.ReferenceSetting.NoFields Then
                         ObjComboBox.Enabled = True
                         ObjComboBox.BackColor = System.Drawing.SystemColors.Window
                         ObjComboBox.SelectedIndex = -1
@@ -923,13 +923,13 @@ Public Class UCSPVDropDown
             End If
             'Only in When reference is being created CreateReference() code should be getting executed. 
             'And reference should not be getting created when Shift + Tab is pressed.
-            If CommonCode.objRENVIVAN.objEngagement.NeedsReference = PVPLibrary.Engagement.ReferenceSetting.CalulationOnly Then
+            If CommonCode.objRENVIVAN.objEngagement.NeedsReference = PVPLibrary.Engagement.ReferenceSetting.AmountFields Then
                 If Not intDataType = 1 Then
                     If Me.Tag Is Nothing Then
                         CreateReference()
                     End If
                 End If
-            ElseIf CommonCode.objRENVIVAN.objEngagement.NeedsReference = PVPLibrary.Engagement.ReferenceSetting.Allowed Then
+            ElseIf CommonCode.objRENVIVAN.objEngagement.NeedsReference = PVPLibrary.Engagement.ReferenceSetting.NoFields Then
                 If Me.Tag Is Nothing Then
                     CreateReference()
                 End If

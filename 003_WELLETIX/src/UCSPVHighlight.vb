@@ -644,7 +644,7 @@ Public Class UCSPVHighlight
             ' The resize is recorded as RENVIVANAdd, so a reference marked RENVIVANAdd_Update is saved as an
             ' add.
             If Me.Tag.Operation = RENVIVANReference.OperationEnum.RENVIVANAdd_Update Then
-                Me.Tag.Operation = RENVIVANReference.OperationEnum.RENVIVANAdd
+                Me.Tag.Operation = RENVIVANReference.OperationEnum.Inserted
             End If
 
             If (Not CommonCode.objRENVIVAN.objSD Is Nothing) Then

@@ -14,6 +14,7 @@ Public Class UCSPVInputForm
     'The following code variables are defined for creating and accessing instances of row panels which are created
     Dim IntFaxRowNumberCurrent As Integer = 0           'FaxRowNumberCurrent contains the FAX Row Number for the Row Panel which is currently under creation
     Dim IntFaxRowNumberCurrentIndex As Integer = 0      'FaxRowNumberCurrentIndex contains the index of the RENVIVAN Reference for which the Row Panel is currently under creation
+    Dim TemplateFieldObj As RENVIVANTemplateField                'Template field of the control last swapped between text box and drop-down
     Dim IntLoopCount As Integer = 1                     'LoopCount is used along with FaxRowNumberCurrentIndex to point to the next reference which is unprocessed in the list of RENVIVAN references.
     ''' <summary>
     ''' The row panel from the latest AddPanelRow call, set by both DrawControls and
@@ -439,7 +440,7 @@ Public Class UCSPVInputForm
                             ' started, so it joins that row. Deleted references are never placed.
                             If objPage.arrRENVIVANReference(i).FaxDWPCode = objPanel1.ArrFieldDwpCode(IntRowNumber) _
                                 And ArrRowNumbers.Contains(objPage.arrRENVIVANReference(i).FaxRowNumber) _
-                                And objPage.arrRENVIVANReference(i).Operation <> RENVIVANReference.OperationEnum.Delete Then
+                                And objPage.arrRENVIVANReference(i).Operation <> RENVIVANReference.OperationEnum.Deleted Then
 
                                 blnMatch = True
 
@@ -481,7 +482,7 @@ Public Class UCSPVInputForm
                             ' recorded, so later references of the same row take the branch above.
                             If objPage.arrRENVIVANReference(i).FaxDWPCode = objPanel1.ArrFieldDwpCode(IntRowNumber) _
                                 And Not ArrRowNumbers.Contains(objPage.arrRENVIVANReference(i).FaxRowNumber) _
-                                And objPage.arrRENVIVANReference(i).Operation <> RENVIVANReference.OperationEnum.Delete Then
+                                And objPage.arrRENVIVANReference(i).Operation <> RENVIVANReference.OperationEnum.Deleted Then
 
                                 blnMatch = True
 
@@ -1143,7 +1144,7 @@ Public Class UCSPVInputForm
             objPage = objRENVIVAN.objEngagement.arrRENVIVANPage(objRENVIVAN.SelectedPageIndex)
             DoSortNew(objPage.arrRENVIVANReference)
             For i As Integer = 1 To UBound(objPage.arrRENVIVANReference)
-                If objPage.arrRENVIVANReference(i).FaxDWPCode = strFaxDWPCode And objPage.arrRENVIVANReference(i).FaxRowNumber = intFaxRowNumber And objPage.arrRENVIVANReference(i).Operation <> RENVIVANReference.OperationEnum.Delete Then
+                If objPage.arrRENVIVANReference(i).FaxDWPCode = strFaxDWPCode And objPage.arrRENVIVANReference(i).FaxRowNumber = intFaxRowNumber And objPage.arrRENVIVANReference(i).Operation <> RENVIVANReference.OperationEnum.Deleted Then
                     objReference = objPage.arrRENVIVANReference(i)
                     Exit For
                 End If
@@ -1171,7 +1172,7 @@ Public Class UCSPVInputForm
             ' if the last match was at index 5, the next search starts at 6 and never sees indexes
             ' 1 to 5.
             For i As Integer = IntFaxRowNumberCurrentIndex + IntLoopCount To UBound(objPage.arrRENVIVANReference)
-                If objPage.arrRENVIVANReference(i).FaxDWPCode = strFaxDWPCode And objPage.arrRENVIVANReference(i).FaxRowNumber = intFaxRowNumber And objPage.arrRENVIVANReference(i).Operation <> RENVIVANReference.OperationEnum.Delete Then
+                If objPage.arrRENVIVANReference(i).FaxDWPCode = strFaxDWPCode And objPage.arrRENVIVANReference(i).FaxRowNumber = intFaxRowNumber And objPage.arrRENVIVANReference(i).Operation <> RENVIVANReference.OperationEnum.Deleted Then
                     objReference = objPage.arrRENVIVANReference(i)
                     IntFaxRowNumberCurrent = CInt(objPage.arrRENVIVANReference(i).FaxRowNumber)
                     IntFaxRowNumberCurrentIndex = i

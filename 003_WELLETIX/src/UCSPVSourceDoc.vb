@@ -492,7 +492,7 @@ Public Class UCSPVSourceDoc
         RotatePage(intDegree, 0.0)
         ' The stored angle wraps at 360. For example, 270 + 180 = 450 is stored as 90.
         objPage.Rotation = (objPage.Rotation + (intDegree)) Mod 360
-        objPage.Operation = PVPLibrary.RENVIVANPage.OperationEnum.Update
+        objPage.Operation = PVPLibrary.RENVIVANPage.OperationEnum.Modified
 
         RotateAllConcernedSourceDocuments(intDegree)
     End Sub
@@ -698,7 +698,7 @@ Public Class UCSPVSourceDoc
                 objPage.ReviewedByCust = 0
             End If
         End If
-        objPage.Operation = PVPLibrary.RENVIVANPage.OperationEnum.Update
+        objPage.Operation = PVPLibrary.RENVIVANPage.OperationEnum.Modified
     End Sub
 
     ''' <summary>
@@ -706,12 +706,12 @@ Public Class UCSPVSourceDoc
     ''' but notes do not.
     ''' </summary>
     Public Sub DrawReference(ByVal objReference As RENVIVANReference, Optional ByVal blnIsNewAdded As Boolean = False)
-        If objReference.RefType = ReferenceTypeEnum.RENVIVANNote Then
-            If objReference.Operation = OperationEnum.Delete Then
+        If objReference.RefType = ReferenceTypeEnum.StickyNote Then
+            If objReference.Operation = OperationEnum.Deleted Then
                 Exit Sub
             End If
         Else
-            If objReference.Operation = OperationEnum.Delete Or objReference.Left <= 0 Or objReference.Right <= 0 Then
+            If objReference.Operation = OperationEnum.Deleted Or objReference.Left <= 0 Or objReference.Right <= 0 Then
                 Exit Sub
             End If
         End If
@@ -719,7 +719,7 @@ Public Class UCSPVSourceDoc
         Dim lblhightlight As UCSPVHighlight
         ' Highlights are colored by the customer review mark only.
         Dim blnReviewed As Boolean = IIf(objPage.ReviewedByCust > 0, True, False)
-        If objReference.RefType = ReferenceTypeEnum.RENVIVANNote Then
+        If objReference.RefType = ReferenceTypeEnum.StickyNote Then
             Dim objStickyNote As UCSPVStickyNote = New UCSPVStickyNote(ZoomCorrection(objReference.Right - objReference.Left), ZoomCorrection(objReference.Bottom - objReference.Top), objReference.VerifiedValue, IIf(objReference.SNoteAddedBy = "", "Sticky Note", GetLocalTime(objReference.SNoteAddedBy)), objReference.SNFontSize)
 
             objStickyNote.Left = ZoomCorrection(objReference.Left)
@@ -875,13 +875,13 @@ Public Class UCSPVSourceDoc
                                                            objTemplateField.DataType, "N", objTemplateField.GroupVerification, strMode, objTemplateField.FaxDWPCode, 0, strDisplaySeq, objTemplateField.RuleType1, objTemplateField.Rule1, objTemplateField.RuleTip1, objTemplateField.RuleType2, objTemplateField.Rule2, objTemplateField.RuleTip2, objTemplateField.RuleType3, objTemplateField.Rule3, objTemplateField.RuleTip3 _
                                                            , objTemplateField.RuleType4, objTemplateField.Rule4, objTemplateField.RuleTip4, objTemplateField.RuleType5, objTemplateField.Rule5, objTemplateField.RuleTip5, objTemplateField.RuleType6, objTemplateField.Rule6, objTemplateField.RuleTip6 _
                                                            , objTemplateField.RuleType7, objTemplateField.Rule7, objTemplateField.RuleTip7, objTemplateField.RuleType8, objTemplateField.Rule8, objTemplateField.RuleTip8, objTemplateField.RuleType9, objTemplateField.Rule9, objTemplateField.RuleTip9 _
-                                                           , objTemplateField.RuleType10, objTemplateField.Rule10, objTemplateField.RuleTip10, "", 0, objTemplateField.PSIdentifier, objTemplateField.LengthBeforeDecimal, objTemplateField.LengthAfterDecimal, objTemplateField.MaxLength, objTemplateField.AcceptVarious, RENVIVANReference.ReferenceTypeEnum.RENVIVANField, "")
+                                                           , objTemplateField.RuleType10, objTemplateField.Rule10, objTemplateField.RuleTip10, "", 0, objTemplateField.PSIdentifier, objTemplateField.LengthBeforeDecimal, objTemplateField.LengthAfterDecimal, objTemplateField.MaxLength, objTemplateField.AcceptVarious, RENVIVANReference.ReferenceTypeEnum.HighLight, "")
 
 
                         objRef.Verified = "Y"
                         objRef.FaxFieldInstance = objTemplateField.FaxFieldInstance
                         objRef.FaxRowNumber = intFaxRowNumber
-                        objRef.Operation = OperationEnum.Add
+                        objRef.Operation = OperationEnum.Inserted
                         objRef.ProbableDuplicates = objTemplateField.ProbableDuplicates
                         objRef.DuplicatePageIds = String.Empty
                         objRef.DuplicateOcrFieldID = 0
@@ -1006,13 +1006,13 @@ Public Class UCSPVSourceDoc
                                                 objTemplateField.DataType, "N", objTemplateField.GroupVerification, strMode, objTemplateField.FaxDWPCode, 0, strDisplaySeq, objTemplateField.RuleType1, objTemplateField.Rule1, objTemplateField.RuleTip1, objTemplateField.RuleType2, objTemplateField.Rule2, objTemplateField.RuleTip2, objTemplateField.RuleType3, objTemplateField.Rule3, objTemplateField.RuleTip3 _
                                                , objTemplateField.RuleType4, objTemplateField.Rule4, objTemplateField.RuleTip4, objTemplateField.RuleType5, objTemplateField.Rule5, objTemplateField.RuleTip5, objTemplateField.RuleType6, objTemplateField.Rule6, objTemplateField.RuleTip6 _
                                                , objTemplateField.RuleType7, objTemplateField.Rule7, objTemplateField.RuleTip7, objTemplateField.RuleType8, objTemplateField.Rule8, objTemplateField.RuleTip8, objTemplateField.RuleType9, objTemplateField.Rule9, objTemplateField.RuleTip9 _
-                                               , objTemplateField.RuleType10, objTemplateField.Rule10, objTemplateField.RuleTip10, "", 0, objTemplateField.PSIdentifier, objTemplateField.LengthBeforeDecimal, objTemplateField.LengthAfterDecimal, objTemplateField.MaxLength, objTemplateField.AcceptVarious, RENVIVANReference.ReferenceTypeEnum.RENVIVANField, "")
+                                               , objTemplateField.RuleType10, objTemplateField.Rule10, objTemplateField.RuleTip10, "", 0, objTemplateField.PSIdentifier, objTemplateField.LengthBeforeDecimal, objTemplateField.LengthAfterDecimal, objTemplateField.MaxLength, objTemplateField.AcceptVarious, RENVIVANReference.ReferenceTypeEnum.HighLight, "")
 
 
                                 objRef.Verified = "Y"
                                 objRef.FaxFieldInstance = objTemplateField.FaxFieldInstance
                                 objRef.FaxRowNumber = intFaxRowNumber
-                                objRef.Operation = OperationEnum.Add
+                                objRef.Operation = OperationEnum.Inserted
 
                                 objRef.ProbableDuplicates = objTemplateField.ProbableDuplicates
                                 objRef.DuplicatePageIds = String.Empty
@@ -1081,6 +1081,39 @@ Hello:
 
     End Function
 
+    ' Remove the references added by the system for fields connected with formula, once the amount
+    ' field of their row loses its own.
+    Public Sub RemoveReferenceForHasReferenceFields(ByRef objPanelRow As UCSPVCollapsePanelNew.PanelFaxRow, ByVal objAmountTextBox As UCSPVTextBox)
+        Dim arrCtrl As New ArrayList
+        If objPanelRow Is Nothing Then
+            If objAmountTextBox.Parent Is Nothing Then Exit Sub
+            arrCtrl.AddRange(objAmountTextBox.Parent.Controls)
+        Else
+            For Each objCtrlPrp As UCSPVCollapsePanelNew.ControlProperties In objPanelRow.ObjArrCtrlPrp
+                arrCtrl.Add(objCtrlPrp.ObjCtrl)
+                If objCtrlPrp.ObjTemplateField.HasReference = "N" Then objCtrlPrp.ObjCtrlRef = Nothing
+            Next
+        End If
+        For Each ctl As Control In arrCtrl
+            If ctl Is objAmountTextBox OrElse Not TypeOf ctl.Tag Is RENVIVANReference Then Continue For
+            Dim objRef As RENVIVANReference = ctl.Tag
+            If TypeOf ctl Is UCSPVCheckBox AndAlso CType(ctl, UCSPVCheckBox).objTemplateField IsNot Nothing AndAlso CType(ctl, UCSPVCheckBox).objTemplateField.HasReference = "N" Then
+                Dim objAmtCheckBox As UCSPVCheckBox = CType(ctl, UCSPVCheckBox)
+                RemoveReference(objRef)
+                RemoveHandler objAmtCheckBox.ObjCheckBox.CheckedChanged, AddressOf objAmtCheckBox.CheckUncheckValue
+                objAmtCheckBox.ObjCheckBox.Checked = False
+                AddHandler objAmtCheckBox.ObjCheckBox.CheckedChanged, AddressOf objAmtCheckBox.CheckUncheckValue
+                objAmtCheckBox.Tag = Nothing
+                objAmtCheckBox.ObjRef = Nothing
+            ElseIf TypeOf ctl Is UCSPVTextBox AndAlso CType(ctl, UCSPVTextBox).objTemplateField IsNot Nothing AndAlso CType(ctl, UCSPVTextBox).objTemplateField.HasReference = "N" Then
+                RemoveReference(objRef)
+                CType(ctl, UCSPVTextBox).ObjTextBox.Text = ""
+                ctl.Tag = Nothing
+                CType(ctl, UCSPVTextBox).ObjRef = Nothing
+            End If
+        Next
+    End Sub
+
     Private Function AddReference(Optional ByVal blnDrawReference As Boolean = True) As RENVIVANReference
         Dim intLeft As Integer
         Dim intTop As Integer
@@ -1125,7 +1158,7 @@ Hello:
                    objTemplatefield.DataType, "N", objTemplatefield.GroupVerification, strMode, objTemplatefield.FaxDWPCode, 0, strDisplaySeq, objTemplatefield.RuleType1, objTemplatefield.Rule1, objTemplatefield.RuleTip1, objTemplatefield.RuleType2, objTemplatefield.Rule2, objTemplatefield.RuleTip2, objTemplatefield.RuleType3, objTemplatefield.Rule3, objTemplatefield.RuleTip3 _
                    , objTemplatefield.RuleType4, objTemplatefield.Rule4, objTemplatefield.RuleTip4, objTemplatefield.RuleType5, objTemplatefield.Rule5, objTemplatefield.RuleTip5, objTemplatefield.RuleType6, objTemplatefield.Rule6, objTemplatefield.RuleTip6 _
                    , objTemplatefield.RuleType7, objTemplatefield.Rule7, objTemplatefield.RuleTip7, objTemplatefield.RuleType8, objTemplatefield.Rule8, objTemplatefield.RuleTip8, objTemplatefield.RuleType9, objTemplatefield.Rule9, objTemplatefield.RuleTip9 _
-                   , objTemplatefield.RuleType10, objTemplatefield.Rule10, objTemplatefield.RuleTip10, "", 0, objTemplatefield.PSIdentifier, objTemplatefield.LengthBeforeDecimal, objTemplatefield.LengthAfterDecimal, objTemplatefield.MaxLength, objTemplatefield.AcceptVarious, RENVIVANReference.ReferenceTypeEnum.RENVIVANField, "")
+                   , objTemplatefield.RuleType10, objTemplatefield.Rule10, objTemplatefield.RuleTip10, "", 0, objTemplatefield.PSIdentifier, objTemplatefield.LengthBeforeDecimal, objTemplatefield.LengthAfterDecimal, objTemplatefield.MaxLength, objTemplatefield.AcceptVarious, RENVIVANReference.ReferenceTypeEnum.HighLight, "")
 
         objTempRef.ProbableDuplicates = objTemplatefield.ProbableDuplicates
         objTempRef.DuplicatePageIds = String.Empty
@@ -1138,7 +1171,7 @@ Hello:
         objTempRef.FaxFieldInstance = objTemplatefield.FaxFieldInstance
 
         objTempRef.Verified = "Y"
-        objTempRef.Operation = OperationEnum.Add
+        objTempRef.Operation = OperationEnum.Inserted
         blnNewReference = True
 
         Dim blnFromPanel As Boolean = False
@@ -1545,8 +1578,8 @@ Hello:
             ' A reference that needs no lock goes from Verify to Update, so its position change is
             ' saved.
             If Not objRENVIVAN.ReferenceNeedsLock(objSelReference) Then
-                If objSelReference.Operation = PVPLibrary.RENVIVANReference.OperationEnum.Verify Then
-                    objSelReference.Operation = PVPLibrary.RENVIVANReference.OperationEnum.Update
+                If objSelReference.Operation = PVPLibrary.RENVIVANReference.OperationEnum.Unaffected Then
+                    objSelReference.Operation = PVPLibrary.RENVIVANReference.OperationEnum.Modified
                 End If
             End If
 
@@ -1624,10 +1657,10 @@ Hello:
                 Dim objRef As RENVIVANReference
                 objRef = CType(ctl.tag, RENVIVANReference)
                 If Not objRef Is Nothing Then
-                    If objRef.RefType = ReferenceTypeEnum.RENVIVANNote Then
+                    If objRef.RefType = ReferenceTypeEnum.StickyNote Then
                         ctl.DeSelectReference()
                     Else
-                        CType(ctl, UCSPVHighlight).SelectDeselectLabel()
+                        CType(ctl, UCSPVHighlight).SelectDeselectLabel(0)
                         If intRefID > 0 Then
                             If intRefID = objRef.ID Then
                                 CType(ctl, UCSPVHighlight).SelectDeselectLabel(True)
@@ -1768,8 +1801,8 @@ Hello:
             If objRef Is Nothing Then
                 objRef = objSelReference
             End If
-            If objRef.RefType = ReferenceTypeEnum.RENVIVANNote Then
-                If Not objRef.Operation = OperationEnum.Delete Then
+            If objRef.RefType = ReferenceTypeEnum.StickyNote Then
+                If Not objRef.Operation = OperationEnum.Deleted Then
                     Dim objSNote As Control
                     objSNote = GetControl(objRef.ID)
                     ' objNewHighlight is cleared before disposal, so the mouse handlers never
@@ -1780,7 +1813,7 @@ Hello:
                     If Not objSNote Is Nothing Then
                         objSNote.Dispose()
                     End If
-                    objRef.Operation = OperationEnum.Delete
+                    objRef.Operation = OperationEnum.Deleted
 
                     objSelReference = Nothing
 
@@ -1788,7 +1821,7 @@ Hello:
             Else
                 ' A field reference with no positive position was never drawn, so it is only
                 ' marked deleted.
-                If Not objRef.Operation = OperationEnum.Delete And objRef.Left > 0 And objRef.Bottom > 0 Then
+                If Not objRef.Operation = OperationEnum.Deleted And objRef.Left > 0 And objRef.Bottom > 0 Then
                     Dim ctlRef As Control
                     ctlRef = GetControl(objRef.ID)
                     If Not ctlRef Is Nothing Then
@@ -1797,11 +1830,11 @@ Hello:
                         End If
                         ctlRef.Dispose()
                     End If
-                    objRef.Operation = OperationEnum.Delete
+                    objRef.Operation = OperationEnum.Deleted
 
                     objSelReference = Nothing
                 Else
-                    objRef.Operation = OperationEnum.Delete
+                    objRef.Operation = OperationEnum.Deleted
                 End If
             End If
 
@@ -1994,12 +2027,12 @@ Hello:
                 "", "", "", "", "", "", "", "", "", "", _
                 "", "", "", "", "", "", "", "", "", "", _
                 "", "", 0, "", _
-                0, 0, 0, False, RENVIVANReference.ReferenceTypeEnum.RENVIVANNote, strSnoteAddedBy)
+                0, 0, 0, False, RENVIVANReference.ReferenceTypeEnum.StickyNote, strSnoteAddedBy)
             objTempRef.Verified = "Y"
 
             objTempRef.SNFontSize = objRENVIVAN.objEngagement.StickyNoteFontSize
 
-            objTempRef.Operation = OperationEnum.Add
+            objTempRef.Operation = OperationEnum.Inserted
             blnNewReference = True
             objRENVIVAN.objEngagement.arrRENVIVANPage(SourceDocCurPageIndex).AddRENVIVANReference(objTempRef)
             If blnDrawReference Then

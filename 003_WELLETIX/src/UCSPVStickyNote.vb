@@ -85,7 +85,7 @@ Public Class UCSPVStickyNote
         obj.BackColor = Color.Yellow
         ' The outer picture is tagged with the reference type. Its child images use string tags
         ' instead.
-        obj.Tag = RENVIVANReference.ReferenceTypeEnum.Annotation
+        obj.Tag = RENVIVANReference.ReferenceTypeEnum.StickyNote
         Me.Width = intWidth
         Me.Height = intHeight
 
@@ -267,7 +267,7 @@ Public Class UCSPVStickyNote
             objTextBox.Font = New Font(objTextBox.Font.FontFamily, CType(Me.Tag.SNFontSize, Single))
             objTextBox.Refresh()
 
-            If Me.Tag.Operation = RENVIVANReference.OperationEnum.VerificationNotRequired Then
+            If Me.Tag.Operation = RENVIVANReference.OperationEnum.Unaffected Then
 
                 Me.Tag.Operation = RENVIVANReference.OperationEnum.Modified
 
@@ -389,7 +389,7 @@ Public Class UCSPVStickyNote
 
                 ' Only VerificationNotRequired is moved to Modified. Any other operation state is
                 ' kept.
-                If Me.Tag.Operation = RENVIVANReference.OperationEnum.VerificationNotRequired Then
+                If Me.Tag.Operation = RENVIVANReference.OperationEnum.Unaffected Then
 
                     Me.Tag.Operation = RENVIVANReference.OperationEnum.Modified
 
@@ -539,7 +539,7 @@ Public Class UCSPVStickyNote
             Me.Tag.Top = objRENVIVAN.objSD.ZoomCorrectionReverse(Me.Top)
             Me.Tag.Bottom = objRENVIVAN.objSD.ZoomCorrectionReverse(Me.Bottom)
 
-            If Me.Tag.Operation = RENVIVANReference.OperationEnum.VerificationNotRequired Then
+            If Me.Tag.Operation = RENVIVANReference.OperationEnum.Unaffected Then
 
                 Me.Tag.Operation = RENVIVANReference.OperationEnum.Modified
 

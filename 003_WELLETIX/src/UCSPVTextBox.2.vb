@@ -65,7 +65,7 @@ Partial Public Class UCSPVTextBox
         ' formatted version.
         ObjTextBox.Text = strDisplayValue
         Select Case intDataType
-            Case RENVIVANReference.DataTypeEnum.WholeNumber, RENVIVANReference.DataTypeEnum.Amount
+            Case RENVIVANReference.DataTypeEnum.IntegerType, RENVIVANReference.DataTypeEnum.Amount
                 If Not objRef Is Nothing Then
                     ' IsNumeric("") is False, so an empty stored value is also cleared here and
                     ' marks the reference changed. Only the reference is cleared: strDisplayValue
@@ -95,7 +95,7 @@ Partial Public Class UCSPVTextBox
                 ' For WholeNumber the 14-character limit is applied only when a reference is
                 ' attached, whereas Amount always gets it. strValue holds the raw text here and
                 ' the formatted text for Amount, matching what each displays.
-                If intDataType = RENVIVANReference.DataTypeEnum.WholeNumber Then 'No Amount Validation performed
+                If intDataType = RENVIVANReference.DataTypeEnum.IntegerType Then 'No Amount Validation performed
                     If Not Me.Tag Is Nothing Then
                         ObjTextBox.MaxLength = 14
                     End If
@@ -110,7 +110,7 @@ Partial Public Class UCSPVTextBox
                 ' always runs before PopulateValue writes the value. Any new validator must be
                 ' added above this call.
                 AddHandler ObjTextBox.Validating, AddressOf PopulateValue 'Sets Value in PVPage
-            Case RENVIVANReference.DataTypeEnum.Percentage 'Percentage
+            Case RENVIVANReference.DataTypeEnum.Percent 'Percentage
                 If Not objRef Is Nothing Then
                     If Not IsNumeric(strDisplayValue) Then 'Set Changed Status
                         objRef.VerifiedValue = ""
@@ -128,7 +128,7 @@ Partial Public Class UCSPVTextBox
                 strValue = strDisplayValue
                 AddHandler ObjTextBox.Validating, AddressOf DoPercentValidation
                 AddHandler ObjTextBox.Validating, AddressOf PopulateValue 'Sets Value in PVPage
-            Case RENVIVANReference.DataTypeEnum.AmtPercent 'AmountPercentage (new type added for Tax Exempted Interest)
+            Case RENVIVANReference.DataTypeEnum.AorP 'AmountPercentage (new type added for Tax Exempted Interest)
                 If Not objRef Is Nothing Then
                     If Not IsNumeric(strDisplayValue) Then 'Set Changed Status
                         objRef.VerifiedValue = ""
@@ -153,7 +153,7 @@ Partial Public Class UCSPVTextBox
                     AddHandler ObjTextBox.TextChanged, AddressOf DoMuniBondAmountValidtionforTextChange
                 End If
                 AddHandler ObjTextBox.Validating, AddressOf PopulateValue 'Sets Value in PVPage
-            Case RENVIVANReference.DataTypeEnum.Name
+            Case RENVIVANReference.DataTypeEnum.Description
                 ' Text, alignment and strValue are set only when a reference exists. strValue is
                 ' trimmed, unlike the other types.
                 If Not objRef Is Nothing Then
@@ -206,7 +206,7 @@ Partial Public Class UCSPVTextBox
                 If objRef Is Nothing Then
                     objDropButton.Enabled = False
                 End If
-            Case RENVIVANReference.DataTypeEnum.FullDate
+            Case RENVIVANReference.DataTypeEnum.DateType
                 strPopButton = "DT"
                 ObjTextBox.MaxLength = 11
 
@@ -255,7 +255,7 @@ Partial Public Class UCSPVTextBox
                 ' of this control.
                 AddHandler ObjTextBox.Validating, AddressOf CommonCode.DoEINValidation
                 AddHandler ObjTextBox.Validating, AddressOf PopulateValue 'Sets Value in PVPage
-            Case RENVIVANReference.DataTypeEnum.MonthDayYear
+            Case RENVIVANReference.DataTypeEnum.MonthYear
                 strPopButton = "DT"
                 ObjTextBox.MaxLength = 8
                 ObjTextBox.Text = strDisplayValue
@@ -282,7 +282,7 @@ Partial Public Class UCSPVTextBox
                 If objRef Is Nothing Then
                     objDateButton.Enabled = False
                 End If
-            Case RENVIVANReference.DataTypeEnum.YearMonth
+            Case RENVIVANReference.DataTypeEnum.MonthYY
                 strPopButton = "DT"
                 ObjTextBox.MaxLength = 5
                 ObjTextBox.Text = strDisplayValue
@@ -346,7 +346,7 @@ Partial Public Class UCSPVTextBox
                 AddHandler ObjTextBox.Validating, AddressOf DoQuantityValidation
                 AddHandler ObjTextBox.Validating, AddressOf PopulateValue 'Sets Value in PVPage
                 Me.Controls.Add(ObjTextBox)
-            Case RENVIVANReference.DataTypeEnum.SSN_EIN
+            Case RENVIVANReference.DataTypeEnum.SSNorEIN
                 ObjTextBox.TextAlign = HorizontalAlignment.Right
                 ObjTextBox.MaxLength = 11
                 ObjTextBox.Text = strDisplayValue
@@ -383,7 +383,7 @@ Partial Public Class UCSPVTextBox
                         ' no reference.
                         If intDataType = RENVIVANReference.DataTypeEnum.DropDown Then
                             objDropButton.Enabled = True
-                        ElseIf intDataType = RENVIVANReference.DataTypeEnum.FullDate Then
+                        ElseIf intDataType = RENVIVANReference.DataTypeEnum.DateType Then
                             objDateButton.Enabled = True
                         End If
                         AddHandler objRefButton.Click, AddressOf AddReference
@@ -392,7 +392,7 @@ Partial Public Class UCSPVTextBox
                     ObjTextBox.Enabled = True
                     If intDataType = RENVIVANReference.DataTypeEnum.DropDown Then
                         objDropButton.Enabled = True
-                    ElseIf intDataType = RENVIVANReference.DataTypeEnum.FullDate Then
+                    ElseIf intDataType = RENVIVANReference.DataTypeEnum.DateType Then
                         objDateButton.Enabled = True
                     End If
                     AddHandler objRefButton.Click, AddressOf AddReference
@@ -455,11 +455,11 @@ Partial Public Class UCSPVTextBox
                     ToolTip1.SetToolTip(objInfLabel, strInformation)
                     Me.Controls.Add(objInfLabel)
                     Me.Width = Me.Width - objRefButton.Width + 18
-                    If objRef.DataType = RENVIVANReference.DataTypeEnum.FullDate Or _
+                    If objRef.DataType = RENVIVANReference.DataTypeEnum.DateType Or _
                             objRef.DataType = RENVIVANReference.DataTypeEnum.DropDown Or _
                             objRef.DataType = RENVIVANReference.DataTypeEnum.MonthDay Or _
-                            objRef.DataType = RENVIVANReference.DataTypeEnum.MonthDayYear Or _
-                            objRef.DataType = RENVIVANReference.DataTypeEnum.YearMonth Then
+                            objRef.DataType = RENVIVANReference.DataTypeEnum.MonthYear Or _
+                            objRef.DataType = RENVIVANReference.DataTypeEnum.MonthYY Then
                         objDateButton.Visible = True
                         'New Date
                         objRefButton.Top = objDateButton.Top
@@ -493,11 +493,11 @@ Partial Public Class UCSPVTextBox
                         If Not objDateButton Is Nothing Then
                             objDateButton.Visible = False
                         End If
-                        If objRef.DataType = RENVIVANReference.DataTypeEnum.FullDate Or _
+                        If objRef.DataType = RENVIVANReference.DataTypeEnum.DateType Or _
                             objRef.DataType = RENVIVANReference.DataTypeEnum.DropDown Or _
                             objRef.DataType = RENVIVANReference.DataTypeEnum.MonthDay Or _
-                            objRef.DataType = RENVIVANReference.DataTypeEnum.MonthDayYear Or _
-                            objRef.DataType = RENVIVANReference.DataTypeEnum.YearMonth Then
+                            objRef.DataType = RENVIVANReference.DataTypeEnum.MonthYear Or _
+                            objRef.DataType = RENVIVANReference.DataTypeEnum.MonthYY Then
                             objDateButton.Visible = True
                             objRefButton.Top = objDateButton.Top
                             objRefButton.Left = objDateButton.Right + 3
@@ -535,8 +535,8 @@ Partial Public Class UCSPVTextBox
             If Not CommonCode.objRENVIVAN.IsIncorrectSSN_ON AndAlso (objRef.Dignostics <> "" And objRef.OverrideValue = "") Then
                 CommonCode.objRENVIVAN.ErrorProvider1.SetError(ObjTextBox, objRef.Dignostics)
                 CommonCode.objRENVIVAN.ErrorProvider1.BlinkStyle = ErrorBlinkStyle.NeverBlink
-                If objRef.DataType = RENVIVANReference.DataTypeEnum.FullDate Or objRef.DataType = RENVIVANReference.DataTypeEnum.MonthDayYear Or _
-                    objRef.DataType = RENVIVANReference.DataTypeEnum.YearMonth Or objRef.DataType = RENVIVANReference.DataTypeEnum.MonthDay Then
+                If objRef.DataType = RENVIVANReference.DataTypeEnum.DateType Or objRef.DataType = RENVIVANReference.DataTypeEnum.MonthYear Or _
+                    objRef.DataType = RENVIVANReference.DataTypeEnum.MonthYY Or objRef.DataType = RENVIVANReference.DataTypeEnum.MonthDay Then
                     ' 42 equals 3 + 20 + 3 + 16, which places the icon past the date button and
                     ' the reference button. The control is widened by 10 to keep the icon visible.
                     CommonCode.objRENVIVAN.ErrorProvider1.SetIconPadding(ObjTextBox, 42)
@@ -578,7 +578,7 @@ Partial Public Class UCSPVTextBox
                 ' ProbableDuplicates is a string, so Contains is a substring test. An identifier
                 ' that appears inside a longer identifier in that string also matches.
                 Dim objReference As IEnumerable(Of RENVIVANReference) = From objRENVIVANRef In CommonCode.objRENVIVAN.objEngagement.arrRENVIVANPage(CommonCode.objRENVIVAN.SelectedPageIndex).arrRENVIVANReference _
-                                                                        Where objRENVIVANRef.GroupInstance = objTemplateRef.GroupInstance _
+                                                                        Where objRENVIVANRef.FaxRowNumber = objTemplateRef.GroupInstance _
                                                                         Where objTemplateRef.ProbableDuplicates.Contains(objRENVIVANRef.PSIdentifier) _
                                                                  Select objRENVIVANRef
 

@@ -266,13 +266,13 @@ Partial Public Class UCSPVTextBox
                 End If
                 ' Any other key may create the reference. Under Always, data type 1 fields are
                 ' skipped. Under OnceInTheFirstInstance, every field without a Tag gets one.
-                If objRENVIVAN.objEngagement.NeedsReference = Engagement.ReferenceSetting.Always Then
+                If objRENVIVAN.objEngagement.NeedsReference = Engagement.ReferenceSetting.AmountFields Then
                     If Not DataType = 1 Then
                         If Tag Is Nothing Then
                             CreateReference()
                         End If
                     End If
-                ElseIf objRENVIVAN.objEngagement.NeedsReference = Engagement.ReferenceSetting.OnceInTheFirstInstance Then
+                ElseIf objRENVIVAN.objEngagement.NeedsReference = Engagement.ReferenceSetting.NoFields Then
                     If Tag Is Nothing Then
                         CreateReference()
                     End If

@@ -29,6 +29,21 @@ Partial Public Class UCSPVTextBox
         End Try
     End Sub
 
+    Private Sub DoQuantityValidation(ByVal sender As Object, ByVal e As CancelEventArgs)
+        Try
+            sender.Text = Trim(sender.text)
+            Dim strQuantity As String = Replace(sender.Text, " ", "")
+            If Len(strQuantity) <> 0 AndAlso Not IsANumber(strQuantity) Then
+                sender.Text = ""
+                If Not CommonCode.objRENVIVAN Is Nothing Then CommonCode.objRENVIVAN.blnIsAnyValidationFailed = True
+                sender.Focus()
+                MessageBox.Show("Invalid Quantity", StrEMsgTitle)
+            End If
+        Catch ex As Exception
+            FuncWebServiceErrorCheck(ex)
+        End Try
+    End Sub
+
     Private Sub DropButton_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim objPopList As PopListBox
         Dim strRule As String = ""
@@ -134,7 +149,7 @@ Partial Public Class UCSPVTextBox
                                 ' nothing has been verified yet.
                                 Me.Tag.OverrideValue = IIf(Me.Tag.VerifiedValue = "", Me.Tag.Value, Me.Tag.VerifiedValue)
                                 objRENVIVAN.ErrorProvider1.SetError(ObjTextBox, "")
-                                If Me.Tag.Operation <> OperationEnum.Rescan Then Me.Tag.Operation = OperationEnum.ModifyRefValue
+                                If Me.Tag.Operation <> OperationEnum.Rescan Then Me.Tag.Operation = OperationEnum.Modified
                             Else
                                 ' Declining sets blnPopulatevalue, so the next validating pass
                                 ' exits early and the operator stays in the field without the
@@ -208,7 +223,7 @@ Partial Public Class UCSPVTextBox
                 ' Rescan and UnVerified operations are kept as they are.
                 If Me.Tag.Operation <> OperationEnum.Rescan And Me.Tag.Operation <> OperationEnum.UnVerified Then
                     sender.BackColor = SystemColors.Window
-                    Me.Tag.Operation = OperationEnum.ModifyRefValue
+                    Me.Tag.Operation = OperationEnum.Modified
                 End If
 
                 If Me.Tag.GVSetId > 0 Then

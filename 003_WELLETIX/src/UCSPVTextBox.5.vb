@@ -82,6 +82,83 @@ Partial Public Class UCSPVTextBox
         End If
     End Sub
 
+    ''' <summary>
+    ''' The state-exempt share typed in the muni holdings field: a number from 0 to 100.
+    ''' </summary>
+    Private Sub DoTaxExemptAmountValidation(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+        Try
+            Dim strAmount As String = Replace(Trim(sender.Text), " ", "")
+            If Len(strAmount) <> 0 AndAlso IsANumber(strAmount) AndAlso (CDbl(strAmount) < 0 Or CDbl(strAmount) > 100) Then
+                sender.Text = ""
+                If Not objRENVIVAN Is Nothing Then objRENVIVAN.blnIsAnyValidationFailed = True
+                sender.Focus()
+                MessageBox.Show("Invalid Tax Exempt Amount", StrEMsgTitle)
+            End If
+        Catch E1 As Exception
+            FuncWebServiceErrorCheck(E1)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' A changed bond description recalculates its row's state taxability, unless the user has
+    ''' set it by hand or it was already applied.
+    ''' </summary>
+    Private Sub DoMuniBondCalculation(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+        Try
+            If Me.Tag Is Nothing Or PanelRow Is Nothing Or StateNonTaxableByUser Then Exit Sub
+            If objRENVIVAN.dsTaxExemptCodes Is Nothing OrElse objRENVIVAN.dsTaxExemptCodes.Tables.Count < 2 Then Exit Sub
+            Dim KTEXOption As Object = objRENVIVAN.dsTaxExemptCodes.Tables(1).Rows(0).Item("TaxexemptOption")
+            If (KTEXOption <> 4 AndAlso KTEXOption <> 5) Or Me.Tag.MuniBondApplied > 0 Then Exit Sub
+            If objRENVIVAN.dsTaxExemptCodes.Tables(0).Select("FaxDWPcodeDesc='" & Replace(Me.Tag.FaxDWPCode, "'", "''") & "'").Length = 0 Then Exit Sub
+            Dim ObjCtrlTxtMuniHoldings, ObjCtrlChkTaxExempt As UCSPVCollapsePanelNew.ControlProperties
+            For Each objCtrlTemp As UCSPVCollapsePanelNew.ControlProperties In PanelRow.ObjArrCtrlPrp
+                If objCtrlTemp.ObjTemplateField.HasReference = "N" Then
+                    If TypeOf objCtrlTemp.ObjCtrl Is UCSPVTextBox Then ObjCtrlTxtMuniHoldings = objCtrlTemp
+                    If TypeOf objCtrlTemp.ObjCtrl Is UCSPVCheckBox Then ObjCtrlChkTaxExempt = objCtrlTemp
+                End If
+            Next
+            If ObjCtrlTxtMuniHoldings IsNot Nothing AndAlso ObjCtrlChkTaxExempt IsNot Nothing Then
+                CalulateMuniBond(Me.Tag, ObjCtrlTxtMuniHoldings, ObjCtrlChkTaxExempt)
+            End If
+        Catch E1 As Exception
+            FuncWebServiceErrorCheck(E1)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Decides the row's state taxability from this description field: the home state named in it
+    ''' makes the holding non-taxable (MuniBondApplied 2), another state with an exempt share in
+    ''' the master tables gives that share (1), any other state makes it taxable (3). The holdings
+    ''' field takes the non-taxable share (1 for all, 0 for none) and the check box the taxable mark.
+    ''' </summary>
+    Public Sub CalulateMuniBond(ByVal renvivanRef As RENVIVANReference, ByVal ObjCtrlTxtMuniHoldings As UCSPVCollapsePanelNew.ControlProperties, ByVal ObjCtrlChkTaxExempt As UCSPVCollapsePanelNew.ControlProperties)
+        If objRENVIVAN.ObjMuniBondLogic Is Nothing Then Exit Sub
+        Dim strHomeState As String = objRENVIVAN.dsTaxExemptCodes.Tables(1).Rows(0).Item("HomeState") & ""
+        Dim drState As DataRow = objRENVIVAN.ObjMuniBondLogic.FindState(ObjTextBox.Text)
+        If drState Is Nothing Then Exit Sub
+        Dim dblNonTaxable As Double
+        If UCase(drState(0) & "") = UCase(strHomeState) Then
+            renvivanRef.MuniBondApplied = 2
+            dblNonTaxable = 1
+        ElseIf objRENVIVAN.ObjMuniBondLogic.ExemptPercent(drState) > 0 Then
+            renvivanRef.MuniBondApplied = 1
+            dblNonTaxable = objRENVIVAN.ObjMuniBondLogic.ExemptPercent(drState) / 100
+        Else
+            renvivanRef.MuniBondApplied = 3
+            dblNonTaxable = 0
+        End If
+        If renvivanRef.Operation <> RENVIVANReference.OperationEnum.DoNotUpdate Then renvivanRef.Operation = RENVIVANReference.OperationEnum.Write_append
+
+        Dim objHoldings As UCSPVTextBox = CType(ObjCtrlTxtMuniHoldings.ObjCtrl, UCSPVTextBox)
+        objHoldings.ObjTextBox.Text = dblNonTaxable.ToString()
+        If objHoldings.Tag IsNot Nothing Then
+            objHoldings.Tag.VerifiedValue = dblNonTaxable.ToString()
+            If objHoldings.Tag.Operation <> RENVIVANReference.OperationEnum.Inserted Then objHoldings.Tag.Operation = RENVIVANReference.OperationEnum.Modified
+        End If
+        CType(ObjCtrlChkTaxExempt.ObjCtrl, UCSPVCheckBox).ObjCheckBox.Checked = (dblNonTaxable = 0)
+        AddMuniBondImage(renvivanRef)
+    End Sub
+
     Public Sub DoAmtPrcntValidation(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
         Try
             sender.Text = Trim(sender.text)

@@ -22,7 +22,7 @@ Partial Public Class UCSPVTextBox
             objRENVIVAN.objSD.Cursor = Cursors.Default
             If Not Tag Is Nothing Then
                 ' Focus is taken only when no add, update or remove is pending on the reference.
-                If Tag.Operation <> RENVIVANReference.OperationEnum.Remove And Tag.Operation <> RENVIVANReference.OperationEnum.Add And Tag.Operation <> RENVIVANReference.OperationEnum.Update Then
+                If Tag.Operation <> RENVIVANReference.OperationEnum.Deleted And Tag.Operation <> RENVIVANReference.OperationEnum.Inserted And Tag.Operation <> RENVIVANReference.OperationEnum.Modified Then
                     Me.Focus()
                 End If
                 ' The reference button is detached before removal. Under the hard setting it is
@@ -42,7 +42,7 @@ Partial Public Class UCSPVTextBox
                     AddHandler CType(sender, Label).Click, AddressOf AddReference
                     objTextBox.Text = ""
                     strValue = ""
-                    If objRENVIVAN.objEngagement.NeedsReference = Engagement.ReferenceSetting.SoftReference Then
+                    If objRENVIVAN.objEngagement.NeedsReference = Engagement.ReferenceSetting.AllFields Then
                         objTextBox.Enabled = False
                         ' The grey back colour marks a field locked until a reference is added.
                         objTextBox.BackColor = Color.FromArgb(165, 164, 157)
@@ -55,12 +55,12 @@ Partial Public Class UCSPVTextBox
                         ElseIf Tag.DataType = 11 Or Tag.DataType = 9 Or Tag.DataType = 12 Then
                             objDateButton.Enabled = False
                         End If
-                    ElseIf objRENVIVAN.objEngagement.NeedsReference = Engagement.ReferenceSetting.MediumReference Then
+                    ElseIf objRENVIVAN.objEngagement.NeedsReference = Engagement.ReferenceSetting.AmountFields Then
                         ' Under the medium setting, only auto-populated fields stay locked.
-                        If Tag.DataType = RENVIVANReference.DataTypeEnum.AutoPopulate Then
+                        If Tag.DataType = RENVIVANReference.DataTypeEnum.Amount Then
                             objTextBox.Enabled = False
                             objTextBox.BackColor = Color.FromArgb(165, 164, 157)
-                        ElseIf Tag.DataType <> RENVIVANReference.DataTypeEnum.AutoPopulate Then
+                        ElseIf Tag.DataType <> RENVIVANReference.DataTypeEnum.Amount Then
                             objTextBox.Enabled = True
                             objTextBox.BackColor = SystemColors.Window
                             If Tag.DataType = 5 Then
@@ -71,7 +71,7 @@ Partial Public Class UCSPVTextBox
                                 objDateButton.Enabled = False
                             End If
                         End If
-                    ElseIf objRENVIVAN.objEngagement.NeedsReference = Engagement.ReferenceSetting.HardReference Then
+                    ElseIf objRENVIVAN.objEngagement.NeedsReference = Engagement.ReferenceSetting.NoFields Then
                         objTextBox.Enabled = True
                         objTextBox.BackColor = SystemColors.Window
                         If Tag.DataType = 5 Then

@@ -149,7 +149,7 @@ Partial Public Class UCSPVTextBox
             ObjRef.FaxFieldInstance = objTemplateField.FaxFieldInstance 'For handling 550 Batch
             ObjRef.Verified = "Y"   'For Plugging Partial Save Information Loss
             ObjRef.FaxRowNumber = intInstance.ToString()
-            ObjRef.Operation = PVPLibrary.RENVIVANReference.OperationEnum.Add
+            ObjRef.Operation = PVPLibrary.RENVIVANReference.OperationEnum.Inserted
             CommonCode.objRENVIVAN.objEngagement.arrRENVIVANPage(CommonCode.objRENVIVAN.SelectedPageIndex).AddRENVIVANReference(ObjRef)
             If FaxRowNumber > 0 And ParentName IsNot Nothing Then
                 If FaxRowNumber = 0 Then FaxRowNumber = 1

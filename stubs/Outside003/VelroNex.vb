@@ -1,0 +1,12 @@
+' Stand-in for VelroNex.clsGeneral (outside code of 003_WELLETIX): only the service-type enum it reads.
+Namespace VelroNex
+    Public Class clsGeneral
+        ''' <summary>
+        ''' The engagement's ServiceTypeID values; TaxPer is 15, the type SourceDocImageViewerForVW
+        ''' tests by number for the same template rule.
+        ''' </summary>
+        Public Enum enumServiceType
+            TaxPer = 15
+        End Enum
+    End Class
+End Namespace
