@@ -7,11 +7,17 @@ Namespace Pdftools.Pdf2Img
 
     Public Enum [Error]
         Success
-        FileLoad
+        FileOpen
+        FileCreate
+        FileSeek
+        FileLoadHeader
+        FileLoadEOF
+        FileLoadXRef
+        FileLoadTrailer
+        FileLoadRoot
+        FileLoadCorrupted
         FileLoadPassword
-        CreateFile
-        NoDocument
-        PageNotFound
+        FileLoadUnknown
     End Enum
 
     ' The rendering settings: the blank pages are drawn alike whatever they are.
@@ -76,15 +82,16 @@ Namespace Pdftools.Pdf2Img
             End Get
         End Property
 
-        ''' <summary>Opens a PDF; False (ErrorCode FileLoad) where it is missing or not a PDF.</summary>
+        ''' <summary>Opens a PDF; False where it can't be read (FileOpen), has no PDF header (FileLoadHeader) or no end-of-file mark (FileLoadEOF).</summary>
         Public Function Open(ByVal fileName As String, ByVal password As String) As Boolean
+            _pages = Nothing
             Try
+                _error = PdfPages.Check(fileName)
+                If _error <> [Error].Success Then Return False
                 _pages = New PdfPages(fileName)
-                _error = [Error].Success
                 Return True
             Catch ex As Exception When TypeOf ex Is IOException OrElse TypeOf ex Is UnauthorizedAccessException
-                _pages = Nothing
-                _error = [Error].FileLoad
+                _error = [Error].FileOpen
                 Return False
             End Try
         End Function
@@ -102,12 +109,12 @@ Namespace Pdftools.Pdf2Img
         ''' <summary>Starts the image file that RenderPage fills and CloseImage writes.</summary>
         Public Function CreateImage(ByVal fileName As String) As Boolean
             If _pages Is Nothing Then
-                _error = [Error].NoDocument
+                _error = [Error].FileOpen
                 Return False
             End If
             Dim folder As String = Path.GetDirectoryName(Path.GetFullPath(fileName))
             If Not Directory.Exists(folder) Then
-                _error = [Error].CreateFile
+                _error = [Error].FileCreate
                 Return False
             End If
             _imagePath = fileName
@@ -117,13 +124,10 @@ Namespace Pdftools.Pdf2Img
         ''' <summary>Renders page pageNo (from 1) as a white page: the stand-in draws no content.</summary>
         Public Function RenderPage(ByVal pageNo As Integer) As Boolean
             If _pages Is Nothing OrElse _imagePath Is Nothing Then
-                _error = [Error].NoDocument
+                _error = [Error].FileOpen
                 Return False
             End If
-            If pageNo < 1 OrElse pageNo > _pages.Sizes.Count Then
-                _error = [Error].PageNotFound
-                Return False
-            End If
+            If pageNo < 1 OrElse pageNo > _pages.Sizes.Count Then Throw New ArgumentOutOfRangeException("pageNo", pageNo, "The document has " & _pages.Sizes.Count & " pages.")
             Dim page As SizeF = _pages.Sizes(pageNo - 1)
             Dim width As Integer = If(_bitmapSize.Width > 0, _bitmapSize.Width, CInt(page.Width / 72 * DPI))
             Dim height As Integer = If(_bitmapSize.Height > 0, _bitmapSize.Height, CInt(page.Height / 72 * DPI))

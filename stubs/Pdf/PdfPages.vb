@@ -16,9 +16,21 @@ Friend Class PdfPages
 
     Public ReadOnly Sizes As New List(Of SizeF)
 
+    ''' <summary>Whether the file has a PDF's header and end-of-file mark.</summary>
+    Public Shared Function Check(ByVal path As String) As Pdftools.Pdf2Img.Error
+        Dim text As String = Read(path)
+        If Not text.StartsWith("%PDF-") Then Return Pdftools.Pdf2Img.Error.FileLoadHeader
+        If text.LastIndexOf("%%EOF") < 0 Then Return Pdftools.Pdf2Img.Error.FileLoadEOF
+        Return Pdftools.Pdf2Img.Error.Success
+    End Function
+
+    Private Shared Function Read(ByVal path As String) As String
+        Return Encoding.GetEncoding(28591).GetString(File.ReadAllBytes(path))
+    End Function
+
     ''' <summary>Reads the file; throws where it is missing or is not a PDF.</summary>
     Public Sub New(ByVal path As String)
-        Dim text As String = Encoding.GetEncoding(28591).GetString(File.ReadAllBytes(path))
+        Dim text As String = Read(path)
         If Not text.StartsWith("%PDF-") Then Throw New InvalidDataException(path & " is not a PDF file.")
         Dim fallback As SizeF = ReadSize(text, Letter)
         For Each page As Match In PageObject.Matches(text)

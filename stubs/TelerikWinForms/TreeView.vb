@@ -201,6 +201,10 @@ Namespace Telerik.WinControls.UI
             Return node
         End Function
 
+        Public Sub Insert(ByVal index As Integer, ByVal node As RadTreeNode)
+            _nodes.Insert(index, node)
+        End Sub
+
         Public Sub Remove(ByVal node As RadTreeNode)
             _nodes.Remove(node)
         End Sub
