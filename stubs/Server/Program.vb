@@ -1,0 +1,16 @@
+' The SOAP stand-in server's start (stubs/Server): serves the .asmx services of 004_EvriFen's proxies on
+' http://localhost:PORT/ (PORT from the command line, 8085 when none is given), seeded from seed.xml beside it.
+Imports System.IO
+Imports System.Threading
+
+Module Program
+    Sub Main(ByVal args() As String)
+        Dim intPort As Integer = 8085
+        If args.Length > 0 Then intPort = CInt(args(0))
+        Dim strFolder As String = AppDomain.CurrentDomain.BaseDirectory
+        Dim objServer As New SoapServer(New ServiceHandlers(Path.Combine(strFolder, "seed.xml"), strFolder))
+        objServer.Start(intPort)
+        Console.WriteLine("SOAP stand-in server listening on http://localhost:" & intPort & "/")
+        Thread.Sleep(Timeout.Infinite)
+    End Sub
+End Module
