@@ -321,6 +321,7 @@ Namespace Microsoft.Office.Interop.Excel
         ''' <summary>Inserts blank cells of this range's size, moving the cells down (xlShiftDown) or right
         ''' (xlShiftToRight); whole rows and columns move as rows and columns.</summary>
         Public Function Insert(Optional Shift As Object = Nothing, Optional CopyOrigin As Object = Nothing) As Object
+            Dim inserted = Area(Top, Left, Bottom, Right)
             If IsEntireRow Then
                 _sheet.X.Row(Top).InsertRowsAbove(RowCount)
             ElseIf IsEntireColumn Then
@@ -330,7 +331,7 @@ Namespace Microsoft.Office.Interop.Excel
             Else
                 X.InsertRowsAbove(RowCount)
             End If
-            Changed()
+            inserted.Changed()
             Return True
         End Function
 

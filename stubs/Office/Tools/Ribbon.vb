@@ -242,9 +242,13 @@ Namespace Microsoft.Office.Tools.Ribbon
         Public Property SuperTip As String
         Public Property KeyTip As String
 
-        ''' <summary>Raises Click, as a user's click on an enabled control does.</summary>
+        ''' <summary>Raises Click, as a user's click on an enabled control does (a toggle button is pressed or
+        ''' released first).</summary>
         Friend Sub PerformClick()
-            If Enabled Then RaiseEvent Click(Me, New RibbonControlEventArgs(Me))
+            If Not Enabled Then Return
+            Dim toggle = TryCast(Me, RibbonToggleButton)
+            If toggle IsNot Nothing Then toggle.Checked = Not toggle.Checked
+            RaiseEvent Click(Me, New RibbonControlEventArgs(Me))
         End Sub
 
         Protected Sub OnChanged()
