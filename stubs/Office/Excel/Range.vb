@@ -205,7 +205,11 @@ Namespace Microsoft.Office.Interop.Excel
         ''' <summary>The first cell's value as shown.</summary>
         Public ReadOnly Property Text As Object
             Get
-                Return X.FirstCell().GetFormattedString()
+                Dim cell = X.FirstCell()
+                If Not cell.HasFormula Then Return cell.GetFormattedString()
+                Dim v = CellValue(cell, False)
+                If TypeOf v Is Integer Then Return If(CInt(v) = -2146826259, "#NAME?", "#VALUE!")
+                Return Convert.ToString(v, CultureInfo.CurrentCulture)
             End Get
         End Property
 
@@ -337,6 +341,7 @@ Namespace Microsoft.Office.Interop.Excel
 
         ''' <summary>Deletes the cells, moving the cells below up (xlShiftUp) or those at the right left.</summary>
         Public Function Delete(Optional Shift As Object = Nothing) As Object
+            Dim deleted = Area(Top, Left, Bottom, Right)
             If IsEntireRow Then
                 _sheet.X.Rows(Top, Bottom).Delete()
             ElseIf IsEntireColumn Then
@@ -347,6 +352,7 @@ Namespace Microsoft.Office.Interop.Excel
             Else
                 X.Delete(XLShiftDeletedCells.ShiftCellsUp)
             End If
+            deleted.Changed()
             Return True
         End Function
 

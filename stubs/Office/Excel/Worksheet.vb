@@ -138,10 +138,10 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
         End Property
 
-        ''' <summary>From the first to the last cell that holds anything (A1 on an empty sheet).</summary>
+        ''' <summary>From the first to the last cell that holds anything or is formatted (A1 on an empty sheet).</summary>
         Public ReadOnly Property UsedRange As Range
             Get
-                Dim used = X.RangeUsed(XLCellsUsedOptions.Contents Or XLCellsUsedOptions.Comments)
+                Dim used = X.RangeUsed(XLCellsUsedOptions.All)
                 If used Is Nothing Then Return New Range(Me, X.Range(1, 1, 1, 1))
                 Return New Range(Me, used)
             End Get
