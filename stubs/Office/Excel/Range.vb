@@ -325,7 +325,7 @@ Namespace Microsoft.Office.Interop.Excel
         ''' <summary>Inserts blank cells of this range's size, moving the cells down (xlShiftDown) or right
         ''' (xlShiftToRight); whole rows and columns move as rows and columns.</summary>
         Public Function Insert(Optional Shift As Object = Nothing, Optional CopyOrigin As Object = Nothing) As Object
-            Dim inserted = Area(Top, Left, Bottom, Right)
+            Dim t = Top, l = Left, b = Bottom, r = Right
             If IsEntireRow Then
                 _sheet.X.Row(Top).InsertRowsAbove(RowCount)
             ElseIf IsEntireColumn Then
@@ -335,13 +335,13 @@ Namespace Microsoft.Office.Interop.Excel
             Else
                 X.InsertRowsAbove(RowCount)
             End If
-            inserted.Changed()
+            Area(t, l, b, r).Changed()
             Return True
         End Function
 
         ''' <summary>Deletes the cells, moving the cells below up (xlShiftUp) or those at the right left.</summary>
         Public Function Delete(Optional Shift As Object = Nothing) As Object
-            Dim deleted = Area(Top, Left, Bottom, Right)
+            Dim t = Top, l = Left, b = Bottom, r = Right
             If IsEntireRow Then
                 _sheet.X.Rows(Top, Bottom).Delete()
             ElseIf IsEntireColumn Then
@@ -352,7 +352,7 @@ Namespace Microsoft.Office.Interop.Excel
             Else
                 X.Delete(XLShiftDeletedCells.ShiftCellsUp)
             End If
-            deleted.Changed()
+            Area(t, l, b, r).Changed()
             Return True
         End Function
 
