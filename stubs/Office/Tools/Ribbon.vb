@@ -211,31 +211,8 @@ Namespace Microsoft.Office.Tools.Ribbon
 
         Public Event Click As RibbonControlEventHandler
 
-        Private _label As String
-        Private _enabled As Boolean = True
-
-        ''' <summary>Raised when the label, image or Enabled state changes, so that the host redraws.</summary>
-        Friend Event Changed As EventHandler
-
         Public Property Label As String
-            Get
-                Return _label
-            End Get
-            Set(value As String)
-                _label = value
-                RaiseEvent Changed(Me, EventArgs.Empty)
-            End Set
-        End Property
-
-        Public Property Enabled As Boolean
-            Get
-                Return _enabled
-            End Get
-            Set(value As Boolean)
-                _enabled = value
-                RaiseEvent Changed(Me, EventArgs.Empty)
-            End Set
-        End Property
+        Public Property Enabled As Boolean = True
 
         Public Property Visible As Boolean = True
         Public Property ScreenTip As String
@@ -251,26 +228,12 @@ Namespace Microsoft.Office.Tools.Ribbon
             RaiseEvent Click(Me, New RibbonControlEventArgs(Me))
         End Sub
 
-        Protected Sub OnChanged()
-            RaiseEvent Changed(Me, EventArgs.Empty)
-        End Sub
-
     End Class
 
     Public Class RibbonButton
         Inherits RibbonControl
 
-        Private _image As System.Drawing.Image
-
         Public Property Image As System.Drawing.Image
-            Get
-                Return _image
-            End Get
-            Set(value As System.Drawing.Image)
-                _image = value
-                OnChanged()
-            End Set
-        End Property
 
         Public Property ImageName As String
         Public Property OfficeImageId As String
@@ -284,18 +247,8 @@ Namespace Microsoft.Office.Tools.Ribbon
     Public Class RibbonToggleButton
         Inherits RibbonButton
 
-        Private _checked As Boolean
-
         ''' <summary>Pressed or not; a click toggles it before Click is raised.</summary>
         Public Property Checked As Boolean
-            Get
-                Return _checked
-            End Get
-            Set(value As Boolean)
-                _checked = value
-                OnChanged()
-            End Set
-        End Property
 
     End Class
 
