@@ -223,6 +223,13 @@ Partial Public Class RENVIVANContainer
         objSelectedOCRTypeVaration = Nothing
         RetrieveData()
         SetGlobalVariables()
+        ' The engagement's lookup data, read by the input controls as they are built.
+        CommonCode.SetLoadingMessage("Retrieving proforma and tax exempt data...")
+        GetAllProforma()
+        GetAllForeignTax()
+        GetForeignTaxInfo()
+        GetTaxExemptMuniCodes()
+        GetMunibondMaster()
         ' arrPageID matches the 1-based page array, so slot 0 stays unset.
         ReDim PageCaching.arrPageID(UBound(objEngagement.arrRENVIVANPage))
 
