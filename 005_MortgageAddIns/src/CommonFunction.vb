@@ -377,14 +377,14 @@ Public Class CommonFunction
             Dim sw As System.IO.StreamWriter = Nothing
             Dim path As String = AppDomain.CurrentDomain.BaseDirectory
             'Checking for file availibility
-            If Not System.IO.Directory.Exists(path & "\Errors\") Then
-                System.IO.Directory.CreateDirectory(path & "\Errors\")
+            If Not System.IO.Directory.Exists(System.IO.Path.Combine(path, "Errors")) Then
+                System.IO.Directory.CreateDirectory(System.IO.Path.Combine(path, "Errors"))
             End If
-            fs = New System.IO.FileStream(path & "\Errors\" & "LBErrorlog.txt", IO.FileMode.OpenOrCreate, IO.FileAccess.ReadWrite)
+            fs = New System.IO.FileStream(System.IO.Path.Combine(path, "Errors", "LBErrorlog.txt"), IO.FileMode.OpenOrCreate, IO.FileAccess.ReadWrite)
             sw = New IO.StreamWriter(fs)
             sw.Close()
             fs.Close()
-            fs = New System.IO.FileStream(path & "\Errors\" & "LBErrorlog.txt", IO.FileMode.Append, IO.FileAccess.Write)
+            fs = New System.IO.FileStream(System.IO.Path.Combine(path, "Errors", "LBErrorlog.txt"), IO.FileMode.Append, IO.FileAccess.Write)
             sw = New System.IO.StreamWriter(fs)
             sw.Write("Title: " + title + vbCrLf)
             sw.Write("Message: " + msg + vbCrLf)

@@ -476,10 +476,10 @@ Partial Public Class FrmView
                                 ' Converting to Integer throws for non-numeric text, which
                                 ' sends control to the text removal in the catch. Values
                                 ' outside the Integer range take that path too.
-                                Dim tmpIntVal As Integer = Globals.ThisAddIn.Application(cFName.Name).Value
-                                Globals.ThisAddIn.Application(cFName.Name).Value -= tmpfield.amount
+                                Dim tmpIntVal As Integer = Globals.ThisAddIn.Application.Range(cFName.Name).Value
+                                Globals.ThisAddIn.Application.Range(cFName.Name).Value -= tmpfield.amount
                             Catch
-                                Globals.ThisAddIn.Application(cFName.Name).Value = Globals.ThisAddIn.Application(cFName.Name).Value.ToString().Replace(tmpfield.amount, "")
+                                Globals.ThisAddIn.Application.Range(cFName.Name).Value = Globals.ThisAddIn.Application.Range(cFName.Name).Value.ToString().Replace(tmpfield.amount, "")
                             End Try
                         End If
                     End If
@@ -509,7 +509,7 @@ Partial Public Class FrmView
                             If cFName.Name.Contains(tmpcFieldName) Then
                                 Dim carr() = cFName.Name.ToString().Split("_")
                                 If carr.Length = 3 Then
-                                    Globals.ThisAddIn.Application(cFName.Name).Value = ""
+                                    Globals.ThisAddIn.Application.Range(cFName.Name).Value = ""
 
                                 End If
 
@@ -558,27 +558,27 @@ Partial Public Class FrmView
 
                             If ar.Length = 3 Then
                                 If tmpfield.checked Then
-                                    If Not Globals.ThisAddIn.Application(addFName.Name).Value Is Nothing Then
+                                    If Not Globals.ThisAddIn.Application.Range(addFName.Name).Value Is Nothing Then
                                         Try
                                             ' The Integer conversion throws for non-numeric
                                             ' text, so the amount is appended as text instead.
                                             ' Totals outside the Integer range take that path
                                             ' too.
-                                            Dim tmpIntVal As Integer = tmpfield.amount + Globals.ThisAddIn.Application(addFName.Name).Value
-                                            Globals.ThisAddIn.Application(addFName.Name).Value += tmpfield.amount
+                                            Dim tmpIntVal As Integer = tmpfield.amount + Globals.ThisAddIn.Application.Range(addFName.Name).Value
+                                            Globals.ThisAddIn.Application.Range(addFName.Name).Value += tmpfield.amount
 
                                         Catch ex As Exception
-                                            Globals.ThisAddIn.Application(addFName.Name).Value &= tmpfield.amount
+                                            Globals.ThisAddIn.Application.Range(addFName.Name).Value &= tmpfield.amount
                                         End Try
                                     Else
 
-                                        Globals.ThisAddIn.Application(addFName.Name).Value = tmpfield.amount
+                                        Globals.ThisAddIn.Application.Range(addFName.Name).Value = tmpfield.amount
                                     End If
                                 Else
 
                                     ' An unchecked field clears the cell to an empty string
                                     ' rather than subtracting its amount.
-                                    Globals.ThisAddIn.Application(addFName.Name).Value = ""
+                                    Globals.ThisAddIn.Application.Range(addFName.Name).Value = ""
 
 
                                 End If
