@@ -192,6 +192,7 @@ Namespace Telerik.WinControls.UI
         End Property
 
         Public Sub Add(ByVal node As RadTreeNode)
+            Detach(node)
             _nodes.Add(node)
         End Sub
 
@@ -202,7 +203,13 @@ Namespace Telerik.WinControls.UI
         End Function
 
         Public Sub Insert(ByVal index As Integer, ByVal node As RadTreeNode)
+            Detach(node)
             _nodes.Insert(index, node)
+        End Sub
+
+        ' A node stands in one place: adding one that is in a tree or under a node moves it here.
+        Private Shared Sub Detach(ByVal node As RadTreeNode)
+            If node.TreeView IsNot Nothing OrElse DirectCast(node, TreeNode).Parent IsNot Nothing Then node.Remove()
         End Sub
 
         Public Sub Remove(ByVal node As RadTreeNode)
