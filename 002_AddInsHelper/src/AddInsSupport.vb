@@ -167,16 +167,18 @@ Public Class AddInsSupport
             ' One-hour timeouts leave room for slow uploads and long server-side processing.
             binding.ReceiveTimeout = New TimeSpan(1, 0, 0)
             binding.SendTimeout = New TimeSpan(1, 0, 0)
-            ' HTTPS carries the transport. The user name and password travel as message
-            ' credentials, so strWSUrl must be an https address.
-            binding.Security.Mode = SecurityMode.TransportWithMessageCredential
-            binding.Security.Transport.ClientCredentialType = HttpClientCredentialType.None
-            binding.Security.Message.ClientCredentialType = MessageCredentialType.UserName
+            ' HTTPS carries the transport and the user name and password travel as HTTP Basic
+            ' (set on the HTTPS transport element below, where Mono's WCF reads it), so strWSUrl
+            ' must be an https address.
+            binding.Security.Mode = SecurityMode.Transport
+            binding.Security.Transport.ClientCredentialType = HttpClientCredentialType.Basic
 
             binding.ReaderQuotas.MaxArrayLength = Integer.MaxValue
             binding.ReaderQuotas.MaxBytesPerRead = Integer.MaxValue
 
-            proxyAddIns = New AddInsServiceReference.AddInsServiceClient(binding, GetEndpointAddress("AddInsService.svc"))
+            Dim basicBinding As New CustomBinding(binding)
+            basicBinding.Elements.Find(Of HttpsTransportBindingElement)().AuthenticationScheme = AuthenticationSchemes.Basic
+            proxyAddIns = New AddInsServiceReference.AddInsServiceClient(basicBinding, GetEndpointAddress("AddInsService.svc"))
             proxyAddIns.ClientCredentials.UserName.UserName = TemplateDesignerData.UserName
             proxyAddIns.ClientCredentials.UserName.Password = TemplateDesignerData.Password
             ' Opening here surfaces connection and credential errors inside this Try. Any such

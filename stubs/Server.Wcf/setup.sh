@@ -1,0 +1,23 @@
+#!/bin/sh
+# Start script of the WCF stand-in (stubs/Server.Wcf), run as root before the server; safe to run again.
+# The add-in's addresses: TemplateDesignerData.setUrl gives https://secure.host.example/WebServices for the
+# default WSType "L" (007 ApplicationSettings), and IsValidUrl fetches https://updates.example/... .
+# Maps both names to this machine, makes one self-signed certificate for them, trusts it for Mono
+# (cert-sync --user) and hands it to Mono's HttpListener for port 443.
+set -e
+HOSTS="secure.host.example updates.example"
+DIR=$(cd "$(dirname "$0")" && pwd)/cert
+LISTENER="${XDG_CONFIG_HOME:-$HOME/.config}/.mono/httplistener"
+for h in $HOSTS; do
+  awk -v h="$h" '$1 == "127.0.0.1" { for (i = 2; i <= NF; i++) if ($i == h) f = 1 } END { exit !f }' /etc/hosts \
+    || echo "127.0.0.1 $h" >> /etc/hosts
+done
+mkdir -p "$DIR" "$LISTENER"
+if [ ! -f "$DIR/server.pem" ]; then
+  SAN=$(for h in $HOSTS; do printf 'DNS:%s,' "$h"; done)
+  openssl req -x509 -newkey rsa:2048 -nodes -days 3650 -subj "/CN=secure.host.example" \
+    -addext "subjectAltName=${SAN%,}" -keyout "$DIR/server.key" -out "$DIR/server.pem" 2>/dev/null
+fi
+openssl x509 -in "$DIR/server.pem" -outform DER -out "$LISTENER/443.cer"
+openssl rsa -in "$DIR/server.key" -outform PVK -pvk-none -out "$LISTENER/443.pvk" 2>/dev/null
+cert-sync --user --quiet "$DIR/server.pem"
