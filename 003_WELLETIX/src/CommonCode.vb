@@ -65,8 +65,8 @@ Public Module CommonCode
     Public blnUserPreparer As Boolean
     Public blnFormLoad As Boolean
 
-    ' Held open while this instance runs; its lock marks the instance as running.
-    Private fsInstanceLock As FileStream
+    ' Held open while this instance runs; their locks mark the instance as running.
+    Private lstInstanceLocks As New List(Of FileStream)
 #End Region
 
 #Region "Start"
@@ -77,22 +77,30 @@ Public Module CommonCode
     ''' </summary>
     Public Sub Main()
         Application.EnableVisualStyles()
-        Dim strCommandLine As String = Microsoft.VisualBasic.Command()
         Try
-            StartVerification(False)
-            SetLaunchValues(strCommandLine)
-            objRENVIVAN = New RENVIVANContainer(strCommandLine)
-            If UBound(strCommandLine.Split("|"c)) < 3 Then
-                strCommandLine = "|" & gstrWebServicePath & "|" & Path.Combine(Path.GetTempPath(), "WELLETIX") & "|WELLETIX"
-            End If
-            objRENVIVAN.SetAppVariables(strCommandLine)
-            Application.Run(objRENVIVAN)
+            Application.Run(OpenVerification(Microsoft.VisualBasic.Command()))
         Catch ex As Exception
             If frmGIF IsNot Nothing Then frmGIF.Close()
             frmGIF = Nothing
             FuncWebServiceErrorCheck(ex)
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Shows the loading screen and makes the verification window for the launch string. Without
+    ''' the "|" fields the website path is WSP and the temp area a WELLETIX folder in the user's
+    ''' temp folder.
+    ''' </summary>
+    Public Function OpenVerification(ByVal strCommandLine As String) As RENVIVANContainer
+        StartVerification(False)
+        SetLaunchValues(strCommandLine)
+        objRENVIVAN = New RENVIVANContainer(strCommandLine)
+        If UBound(strCommandLine.Split("|"c)) < 3 Then
+            strCommandLine = "|" & gstrWebServicePath & "|" & Path.Combine(Path.GetTempPath(), "WELLETIX") & "|WELLETIX"
+        End If
+        objRENVIVAN.SetAppVariables(strCommandLine)
+        Return objRENVIVAN
+    End Function
 
     ''' <summary>
     ''' Copies the launch string's values into the launch globals. A non-numeric EngId or UserId
@@ -135,7 +143,6 @@ Public Module CommonCode
     ''' True when another instance already holds the lock named after strAppTitle.
     ''' </summary>
     Public Function AppIsAlreadyRunning(ByVal strAppTitle As String) As Boolean
-        If fsInstanceLock IsNot Nothing Then Return False
         Dim fs As New FileStream(Path.Combine(Path.GetTempPath(), strAppTitle & ".lock"), FileMode.OpenOrCreate, FileAccess.ReadWrite, FileShare.ReadWrite)
         Try
             fs.Lock(0, 1)
@@ -143,7 +150,8 @@ Public Module CommonCode
             fs.Close()
             Return True
         End Try
-        fsInstanceLock = fs
+        ' Kept open: closing any handle of the file would release this process's lock.
+        lstInstanceLocks.Add(fs)
         Return False
     End Function
 #End Region

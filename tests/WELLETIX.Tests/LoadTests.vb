@@ -1,0 +1,87 @@
+Imports System.IO
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Xml.Linq
+Imports StandInServer
+Imports WELLETIX
+Imports Xunit
+
+''' <summary>
+''' The verification window's load of an engagement from the SOAP stand-in server, started in this process on a
+''' free port.
+''' </summary>
+<Collection("CommonCode")>
+Public Class LoadTests
+    Implements IDisposable
+
+    Private ReadOnly server As SoapServer
+    Private ReadOnly url As String
+
+    Public Sub New()
+        Dim probe As New TcpListener(IPAddress.Loopback, 0)
+        probe.Start()
+        Dim port As Integer = DirectCast(probe.LocalEndpoint, IPEndPoint).Port
+        probe.Stop()
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "welletix-standin-" & port)
+        Directory.CreateDirectory(folder)
+        server = New SoapServer(New ServiceHandlers(WindowSeed(folder), folder))
+        server.Start(port)
+        url = "http://localhost:" & port & "/"
+    End Sub
+
+    ''' <summary>
+    ''' The server's seed with what the window reads of it: a saved zoom, template fields named by the control the
+    ''' input form builds (UCTextBox, UCComboBox) and their rule types.
+    ''' </summary>
+    Private Shared Function WindowSeed(ByVal folder As String) As String
+        Dim seed As XDocument = XDocument.Load(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "seed.xml"))
+        For Each eng As XElement In seed.Root.Elements("Engagement")
+            If eng.@intZoomPercentage Is Nothing Then eng.@intZoomPercentage = "100"
+        Next
+        For Each fld As XElement In seed.Descendants("RENVIVANTemplateField")
+            If fld.@strControlType = "TextBox" Then fld.@strName = "UCTextBox"
+            If fld.@strControlType = "DropDown" Then fld.@strName = "UCComboBox"
+            For i As Integer = 1 To 10
+                If fld.Attribute("strRuleType" & i) Is Nothing Then fld.SetAttributeValue("strRuleType" & i, "0")
+            Next
+        Next
+        Dim file As String = Path.Combine(folder, "seed.xml")
+        seed.Save(file)
+        Return file
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        server.Stop()
+    End Sub
+
+    Private Shared Function FieldControls(ByVal ctl As Control) As Integer
+        Dim intCount As Integer = 0
+        For Each child As Control In ctl.Controls
+            If TypeOf child Is UCSPVTextBox OrElse TypeOf child Is UCSPVDropDown Then intCount += 1 Else intCount += FieldControls(child)
+        Next
+        Return intCount
+    End Function
+
+    <Fact>
+    Public Sub LoadFillsTheEngagementAndBuildsThePagesControls()
+        Dim frm As RENVIVANContainer = CommonCode.OpenVerification("?EngId=1001&UserId=7&UserName=demo&UserDomain=DEMO&WSP=" & url & "&SPEGUID=t-1&Operation=E")
+        Try
+            frm.Show()
+            Assert.NotNull(CommonCode.objRENVIVAN.objEngagement)
+            Assert.Equal(1001, CommonCode.objRENVIVAN.objEngagement.ID)
+            Assert.Equal(7, CommonCode.objRENVIVAN.objEngagement.UserID)
+            Assert.Equal(4, CommonCode.objRENVIVAN.objEngagement.arrRENVIVANPage.Length)
+            Assert.Equal(1001, CommonCode.intEngagementID)
+            Assert.Equal("C-1001", CommonCode.strClientNumber)
+            ' The first page is on screen with its template's input form.
+            Assert.Equal(1, frm.objSD.SourceDocCurPageIndex)
+            Assert.Equal(11, frm.SelectedOCRTemplate.ID)
+            Assert.Equal(4, FieldControls(frm.objIF))
+            ' Closing afterwards leaves the loading screen closed.
+            Assert.Null(CommonCode.frmGIF)
+        Finally
+            frm.blnSaved = True
+            frm.Close()
+        End Try
+    End Sub
+End Class
