@@ -34,7 +34,7 @@ Module ClassAutoSave
             SaveData = False
             If objEngagementToSave IsNot Nothing Then
                 'create the file stream
-                objFileStream = New System.IO.FileStream(strFileSavePath & "\" & strFileName, System.IO.FileMode.Create, System.IO.FileAccess.Write, System.IO.FileShare.None)
+                objFileStream = New System.IO.FileStream(IO.Path.Combine(strFileSavePath, strFileName), System.IO.FileMode.Create, System.IO.FileAccess.Write, System.IO.FileShare.None)
                 objBinaryFormatter = New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
                 'serialize the object & write to file
                 objBinaryFormatter.Serialize(objFileStream, objEngagementToSave)
@@ -42,9 +42,9 @@ Module ClassAutoSave
                 'set return value
                 SaveData = True
                 'if the file deletion pending previously then delete that file
-                If blnIsFileDeleteRequired AndAlso IO.File.Exists(strFileSavePath & "\" & strFileName) Then
+                If blnIsFileDeleteRequired AndAlso IO.File.Exists(IO.Path.Combine(strFileSavePath, strFileName)) Then
                     objFileStream.Close()
-                    System.IO.File.Delete(strFileSavePath & "\" & strFileName)
+                    System.IO.File.Delete(IO.Path.Combine(strFileSavePath, strFileName))
                     blnIsFileDeleteRequired = False
                 End If
 
@@ -58,11 +58,11 @@ Module ClassAutoSave
             SaveData = False
         Finally
             'if the file deletion pending previously then delete that file
-            If blnIsFileDeleteRequired AndAlso IO.File.Exists(strFileSavePath & "\" & strFileName) Then
+            If blnIsFileDeleteRequired AndAlso IO.File.Exists(IO.Path.Combine(strFileSavePath, strFileName)) Then
                 If objFileStream IsNot Nothing Then
                     objFileStream.Close()
                 End If
-                System.IO.File.Delete(strFileSavePath & "\" & strFileName)
+                System.IO.File.Delete(IO.Path.Combine(strFileSavePath, strFileName))
                 blnIsFileDeleteRequired = False
             End If
         End Try
@@ -90,9 +90,9 @@ Module ClassAutoSave
                     strFileName = "~VW~" & intCurEngagementID & ".eng"
                 End If
                 'if file exists
-                If System.IO.File.Exists(strFileSavePath & "\" & strFileName) Then
+                If System.IO.File.Exists(IO.Path.Combine(strFileSavePath, strFileName)) Then
                     'create the instances
-                    objFileStream = New System.IO.FileStream(strFileSavePath & "\" & strFileName, System.IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.None)
+                    objFileStream = New System.IO.FileStream(IO.Path.Combine(strFileSavePath, strFileName), System.IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.None)
                     objBinaryFormatter = New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
                     'deserialize the required data
                     objEngagement = objBinaryFormatter.Deserialize(objFileStream)
@@ -169,10 +169,10 @@ Module ClassAutoSave
                     strFileName = "~VW~" & intCurEngagementID & ".eng"
                 End If
                 'if file exists, delete
-                If System.IO.File.Exists(strFileSavePath & "\" & strFileName) Then
+                If System.IO.File.Exists(IO.Path.Combine(strFileSavePath, strFileName)) Then
                     blnIsFileDeleteRequired = True
                     Try
-                        System.IO.File.Delete(strFileSavePath & "\" & strFileName)
+                        System.IO.File.Delete(IO.Path.Combine(strFileSavePath, strFileName))
                         DeleteAutoSaveFile = True
                         blnIsFileDeleteRequired = False
                     Catch objException

@@ -138,10 +138,10 @@ Partial Public Class RENVIVANContainer
             Dim strPath As String = strTempArea
             ' Settings are kept per user. A machine-named file only seeds the per-user file when
             ' that file does not exist yet.
-            Dim strFile As String = strPath & "\WELLETIX_ScreenSettings" & CommonCode.StrUser & ".xml"
+            Dim strFile As String = IO.Path.Combine(strPath, "WELLETIX_ScreenSettings" & CommonCode.StrUser & ".xml")
             If File.Exists(strFile) Then
             Else
-                Dim strFileWOUser As String = strPath & "\WELLETIX_ScreenSettings" & System.Environment.MachineName & ".xml"
+                Dim strFileWOUser As String = IO.Path.Combine(strPath, "WELLETIX_ScreenSettings" & System.Environment.MachineName & ".xml")
                 If File.Exists(strFileWOUser) Then
                     objXMLDoc.Load(strFileWOUser)
                     Dim objXMLDocument As XmlDocument = New XmlDocument
@@ -240,11 +240,11 @@ Partial Public Class RENVIVANContainer
             Dim strPath As String = strTempArea
             Dim objXMLDoc As New XmlDocument
             objXMLDoc.XmlResolver = Nothing
-            Dim strFile As String = strPath & "\WELLETIX_ScreenSettings" & CommonCode.StrUser & ".xml"
+            Dim strFile As String = IO.Path.Combine(strPath, "WELLETIX_ScreenSettings" & CommonCode.StrUser & ".xml")
             If File.Exists(strFile) Then
                 objXMLDoc.Load(strFile)
             Else
-                Dim strFileWOUser As String = strPath & "\WELLETIX_ScreenSettings" & System.Environment.MachineName & ".xml"
+                Dim strFileWOUser As String = IO.Path.Combine(strPath, "WELLETIX_ScreenSettings" & System.Environment.MachineName & ".xml")
                 If File.Exists(strFileWOUser) Then
                     ' On first use the values come from the machine file, while the new per-user
                     ' file holds only its empty root element.

@@ -84,7 +84,7 @@ Partial Public Class RENVIVANContainer
             file = strTempArea
             ' There is one settings file per user, in strTempArea. It is the same path
             ' SaveReviewoptions writes.
-            Dim path As String = file + "\WELLETIX_PageSettings_" + StrUser + ".xml"
+            Dim path As String = IO.Path.Combine(file, "WELLETIX_PageSettings_" + StrUser + ".xml")
             If System.IO.File.Exists(path) = True Then ' goes inside if file exists
                 Try
                     xmcPVPSetting.Load(path)
@@ -158,7 +158,7 @@ Partial Public Class RENVIVANContainer
             'XML objects
             Dim xmcPVPSetting As XmlDocument = New XmlDocument()
             file = strTempArea
-            Dim file_path As String = file + "\WELLETIX_PageSettings_" + StrUser + ".xml"
+            Dim file_path As String = IO.Path.Combine(file, "WELLETIX_PageSettings_" + StrUser + ".xml")
             ' This overwrites any existing settings file with a single PageReview element.
             Dim objWriter As New System.Xml.XmlTextWriter(System.IO.File.CreateText(file_path).BaseStream, System.Text.Encoding.UTF8)
             'Start Document

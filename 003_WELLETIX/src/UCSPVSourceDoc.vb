@@ -1663,7 +1663,7 @@ Hello:
                         CType(ctl, UCSPVHighlight).SelectDeselectLabel(0)
                         If intRefID > 0 Then
                             If intRefID = objRef.ID Then
-                                CType(ctl, UCSPVHighlight).SelectDeselectLabel(True)
+                                CType(ctl, UCSPVHighlight).SelectDeselectLabel(1)
                                 DeSelectAllReferences = ctl
                             End If
 
