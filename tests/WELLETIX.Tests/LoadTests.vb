@@ -84,4 +84,22 @@ Public Class LoadTests
             frm.Close()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub ComparisonRulesReadTheFieldsOfTheSamePage()
+        Dim frm As New RENVIVANContainer
+        Try
+            CommonCode.objRENVIVAN = frm
+            frm.objEngagement = New EvriFen.SPVerification With {.SetUrl = url}.PopulateEngagement("t-2", 7, 1001)
+            frm.objEngagement.arrRENVIVANPage(1).arrRENVIVANReference(3).VerifiedValue = "1,250.75"
+            Dim objFormula As New EvaluateFormula
+            Assert.Equal("1", objFormula.ParseFormula1("{INT_AMT} > 1000", 1, 501))
+            Assert.Equal("0", objFormula.ParseFormula1("{INT_AMT} > 2000", 1, 501))
+            ' A field of another page counts as empty.
+            Assert.Equal("0", objFormula.ParseFormula1("{W2_WAGES} > 0", 1, 501))
+            Assert.Equal("2", objFormula.ParseFormula1("{INT_AMT} >", 1, 501))
+        Finally
+            frm.Dispose()
+        End Try
+    End Sub
 End Class
