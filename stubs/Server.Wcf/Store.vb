@@ -1,5 +1,5 @@
 ' Stand-in for the database behind AddInsService.svc and UserService.svc: the tables the services read and
-' write, kept in memory, seeded at start from seed.xml; uploaded files are kept under the data folder.
+' write, kept in memory, seeded at start from wcf-seed.xml; uploaded files are kept under the data folder (wcf-data).
 Imports System.IO
 
 Public Class Store

@@ -31,12 +31,15 @@ Public Class WcfServer
 
     ''' <summary>
     ''' Starts the stand-in on the address TemplateDesignerData.setUrl gives for the saved WSType (007's
-    ''' ApplicationSettings), seeded from seed.xml in strFolder, keeping uploads under strFolder\data.
+    ''' ApplicationSettings), seeded from wcf-seed.xml in strFolder, keeping uploads under strFolder\wcf-data.
     ''' </summary>
     Public Shared Function Start(ByVal strFolder As String) As WcfServer
+        Dim strClientUrl As String = Add_Ins_Helper.TemplateDesignerData.strWSUrl
         Add_Ins_Helper.TemplateDesignerData.setUrl(JaldaTro.ApplicationSettings.LoadWSUrl())
-        objServer = New WcfServer(New Store(Path.Combine(strFolder, "seed.xml"), Path.Combine(strFolder, "data")))
-        objServer.Listen(New Uri(Add_Ins_Helper.TemplateDesignerData.strWSUrl))
+        Dim objBase As New Uri(Add_Ins_Helper.TemplateDesignerData.strWSUrl)
+        Add_Ins_Helper.TemplateDesignerData.strWSUrl = strClientUrl
+        objServer = New WcfServer(New Store(Path.Combine(strFolder, "wcf-seed.xml"), Path.Combine(strFolder, "wcf-data")))
+        objServer.Listen(objBase)
         Return objServer
     End Function
 
@@ -101,6 +104,7 @@ Public Class WcfServer
             ElseIf strPath.Equals(strServicePath & "AddInsService.svc", StringComparison.OrdinalIgnoreCase) Then
                 Dim arrUser() As String = BasicCredentials(objContext.Request)
                 If arrUser Is Nothing OrElse Not Store.IsValidServiceUser(arrUser(0), arrUser(1)) Then
+                    objContext.Request.InputStream.CopyTo(Stream.Null)
                     objContext.Response.AddHeader("WWW-Authenticate", "Basic realm=""AddInsService""")
                     Reply(objContext, 401, "text/plain", Encoding.UTF8.GetBytes("Unauthorized"))
                 Else
@@ -210,6 +214,7 @@ Public Class WcfServer
     End Function
 
     Private Shared Sub Reply(ByVal objContext As HttpListenerContext, ByVal intStatus As Integer, ByVal strContentType As String, ByVal arrBytes As Byte())
+        objContext.Response.KeepAlive = False
         objContext.Response.StatusCode = intStatus
         objContext.Response.ContentType = strContentType
         objContext.Response.ContentLength64 = arrBytes.Length

@@ -2,7 +2,7 @@ Imports Add_Ins_Helper
 Imports Xunit
 
 ''' <summary>
-''' Starts the WCF stand-in (stubs/Server.Wcf; setup.sh must have run) from this folder's seed.xml, and points
+''' Starts the WCF stand-in (stubs/Server.Wcf; setup.sh must have run) from this folder's wcf-seed.xml, and points
 ''' 002 at it as the add-in does: TemplateDesignerData.setUrl of the saved WSType.
 ''' </summary>
 Public Class StandInFixture
@@ -13,7 +13,7 @@ Public Class StandInFixture
     Public Sub New()
         Dim strFolder As String = IO.Path.Combine(IO.Path.GetTempPath(), "wcfstandin-" & Guid.NewGuid().ToString("N"))
         IO.Directory.CreateDirectory(strFolder)
-        IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "seed.xml"), IO.Path.Combine(strFolder, "seed.xml"))
+        IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "wcf-seed.xml"), IO.Path.Combine(strFolder, "wcf-seed.xml"))
         Server = WcfStandIn.WcfServer.Start(strFolder)
         TemplateDesignerData.setUrl(JaldaTro.ApplicationSettings.LoadWSUrl())
     End Sub
