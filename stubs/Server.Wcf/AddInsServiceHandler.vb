@@ -312,7 +312,8 @@ Public Class AddInsServiceHandler
 
     ''' <summary>
     ''' The repeatable groups of the application's template as FrmView reads them: 0 the groups (RepeatableGroupID at
-    ''' position 2), 1 the formula cells inside groups with their formula and group, 2 the cells, 3 the formulas.
+    ''' position 2), 1 the formula cells inside groups with their formula and group, 2 all formula cells, 3 the
+    ''' formulas with their sheet and their group's orientation.
     ''' </summary>
     Public Function GetApplicationRepetableGroupData(ByVal intApplicationId As Integer, ByVal Identifier As String) As DataSet
         Dim strFilter As String = "TemplateID=" & objStore.Row("Applications", "ApplicationID=" & intApplicationId)("TemplateID")
@@ -333,7 +334,15 @@ Public Class AddInsServiceHandler
                 drCell(strColumn) = drGroup(strColumn)
             Next
         Next
-        Return NewDataSet(dtGroups, dtFormulaCells, objStore.Query("TemplateCells", strFilter, Nothing, "TemplateDesignID"), objStore.Query("TemplateFormulas", strFilter, Nothing, "FormulaID"))
+        Dim dtFormulas As DataTable = objStore.Query("TemplateFormulas", strFilter, Nothing, "FormulaID")
+        dtFormulas.Columns.Add("FormulaSheet")
+        dtFormulas.Columns.Add("Orientation")
+        For Each drFormula As DataRow In dtFormulas.Rows
+            drFormula("FormulaSheet") = drFormula("SheetName")
+            Dim arrGroups() As DataRow = objStore.Data.Tables("RepeatableGroups").Select("RepeatableGroupID=" & drFormula("RepeatableGroupid"))
+            If arrGroups.Length > 0 Then drFormula("Orientation") = arrGroups(0)("Orientation")
+        Next
+        Return NewDataSet(dtGroups, dtFormulaCells, objStore.Query("TemplateFormulaCells", strFilter, "FormulaCells", "FormulaID"), dtFormulas)
     End Function
 
     Public Function GetMissingDocuments(ByVal ApplicationID As Integer) As DataSet
@@ -341,7 +350,9 @@ Public Class AddInsServiceHandler
     End Function
 
     Public Function GetDocumentLists(ByVal ApplicationID As Integer) As DataSet
-        Return NewDataSet(objStore.Query("Files", "ApplicationID=" & ApplicationID, "Documents", "ApplicationFileID").DefaultView.ToTable("Documents", False, "ApplicationFileID", "FileName", "FileType", "NoOfPages"))
+        Dim dtDocuments As DataTable = objStore.Query("Files", "ApplicationID=" & ApplicationID, "Documents", "ApplicationFileID").DefaultView.ToTable("Documents", False, "ApplicationFileID", "FileName", "FileType", "NoOfPages")
+        dtDocuments.Columns("FileName").ColumnName = "DocName"
+        Return NewDataSet(dtDocuments)
     End Function
 
 #End Region

@@ -35,8 +35,9 @@ Public Class Store
         ' data of earlier years' forms (K-1) that GetBackDatedOutputFaxFormData hands out.
         AddTable("OutputFields", "ApplicationID:Int32", "SubmissionQueueID:Int32", "YearType", "TaxYear:Int32", "OriginalTaxYear:Int32", "FaxFormID:Int32", "PYFaxFormID:Int32", "FaxFormDWPCode", "FaxFormName", _
                  "GroupName", "FaxFormSetID:Int32", "ApplicationFaxFormID:Int32", "ApplicationFaxFormSetID:Int32", "FaxFormFieldID:Int32", "ApplicationFaxFormFieldID:Int32", "FaxFieldName", "FaxDWPCode", _
-                 "FaxDWPCodeYear", "FFValue", "DataType", "AutoVerified", "FilePageNo:Int32", "ApplicationFileID:Int32", "BackDated:Boolean")
-        AddTable("MissingDocuments", "ApplicationID:Int32", "DocumentName", "TaxYear:Int32")
+                 "FaxDWPCodeYear", "FFValue", "DataType", "AutoVerified", "FilePageNo:Int32", "ApplicationFileID:Int32", "BackDated:Boolean", _
+                 "FieldTaxyear:Int32", "FieldOriginalTaxyear:Int32", "blFaxFormChecked:Int32", "blFaxFormFieldChecked:Int32", "MissingDocPage2:Int32")
+        AddTable("MissingDocuments", "ApplicationID:Int32", "MissingDocs", "Comment", "TaxYear:Int32")
         Data.ReadXml(strSeedFile, XmlReadMode.IgnoreSchema)
         For Each dtTable As DataTable In Data.Tables
             For Each drRow As DataRow In dtTable.Rows
