@@ -8,18 +8,19 @@ Imports Xunit
 Public Class StandInFixture
     Implements IDisposable
 
-    Public ReadOnly Server As WcfStandIn.WcfServer
+    Private strFolder As String
 
     Public Sub New()
-        Dim strFolder As String = IO.Path.Combine(IO.Path.GetTempPath(), "wcfstandin-" & Guid.NewGuid().ToString("N"))
+        strFolder = IO.Path.Combine(IO.Path.GetTempPath(), "wcfstandin-" & Guid.NewGuid().ToString("N"))
         IO.Directory.CreateDirectory(strFolder)
         IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "wcf-seed.xml"), IO.Path.Combine(strFolder, "wcf-seed.xml"))
-        Server = WcfStandIn.WcfServer.Start(strFolder)
+        WcfStandIn.WcfServer.Start(strFolder)
         TemplateDesignerData.setUrl(JaldaTro.ApplicationSettings.LoadWSUrl())
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         WcfStandIn.WcfServer.Stop()
+        IO.Directory.Delete(strFolder, True)
     End Sub
 End Class
 
