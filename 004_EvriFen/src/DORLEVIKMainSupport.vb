@@ -38,7 +38,7 @@ Public Class DORLEVIKMainSupport
                 strServiceCenter = "False"
             Else : strServiceCenter = "True"
             End If
-            wsSPService.CheckAuthentication(Guid, objEng.ID, objEng.DomainID, strServiceCenter, objEng.UserID)
+            Return wsSPService.CheckAuthentication(Guid, objEng.ID, objEng.DomainID, strServiceCenter, objEng.UserID)
         Catch ex As Exception
             Debug.WriteLine(ex.Message)
         Finally
@@ -61,7 +61,7 @@ Public Class DORLEVIKMainSupport
                 strServiceCenter = "False"
             Else : strServiceCenter = "True"
             End If
-            wsSPService.CheckAuthentication(Guid, EngagementID, DomainID, FromServicecenter, UserID)
+            Return wsSPService.CheckAuthentication(Guid, EngagementID, DomainID, FromServicecenter, UserID)
         Catch ex As Exception
             Debug.WriteLine(ex.Message)
         Finally

@@ -1,5 +1,6 @@
 ' The SOAP stand-in server's start (stubs/Server): serves the .asmx services of 004_EvriFen's proxies on
-' http://localhost:PORT/ (PORT from the command line, 8085 when none is given), seeded from seed.xml beside it.
+' http://localhost:PORT/ (PORT from the command line, 8085 when none is given), seeded from seed.xml beside it,
+' and prints the session GUID it hands out.
 Imports System.IO
 Imports System.Threading
 
@@ -11,6 +12,7 @@ Module Program
         Dim objServer As New SoapServer(New ServiceHandlers(Path.Combine(strFolder, "seed.xml"), strFolder))
         objServer.Start(intPort)
         Console.WriteLine("SOAP stand-in server listening on http://localhost:" & intPort & "/")
+        Console.WriteLine("Session GUID it hands out (launch parameter SPEGUID): " & objServer.Services.SessionGuid)
         Thread.Sleep(Timeout.Infinite)
     End Sub
 End Module

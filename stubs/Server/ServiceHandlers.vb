@@ -4,6 +4,7 @@
 Imports System.Drawing.Imaging
 Imports System.IO
 Imports System.Reflection
+Imports System.Text.RegularExpressions
 Imports PVPLibrary
 
 Public Class ServiceHandlers
@@ -49,19 +50,21 @@ Public Class ServiceHandlers
         Dim objHandler As MethodInfo = Me.GetType().GetMethods(BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.DeclaredOnly) _
             .FirstOrDefault(Function(m) m.Name = objContract.Name AndAlso m.GetParameters().Length = arrArgs.Length)
         If objHandler Is Nothing Then Return Keep(objContract, arrArgs)
-        Return objHandler.Invoke(Me, arrArgs)
+        Return Reply(objContract, objHandler.Invoke(Me, arrArgs))
     End Function
 
     ''' <summary>
     ''' The plain answer: what a Save/Update/Add/Insert call is sent is kept under its subject (the name
-    ''' without the verb) and engagement; a Get/Populate call of that subject gets back the kept argument of
-    ''' its return type. Anything else answers the empty value of the declared return type.
+    ''' without the verb) and engagement, and a kept Boolean save answers True; a Get/Populate call of that
+    ''' subject gets back the kept argument of its return type, or else the data set seeded under its subject
+    ''' (and engagement), rows filtered by the arguments named like their columns. Anything else answers the
+    ''' empty value of the declared return type, packed as the wrapper unpacks it.
     ''' </summary>
     Public Function Keep(ByVal objContract As MethodInfo, ByVal arrArgs() As Object) As Object
         Dim arrParams() As ParameterInfo = objContract.GetParameters()
         Dim strEng As String = ""
         For i As Integer = 0 To arrParams.Length - 1
-            If arrParams(i).Name.IndexOf("eng", StringComparison.OrdinalIgnoreCase) >= 0 AndAlso TypeOf arrArgs(i) Is Integer Then
+            If arrParams(i).Name.IndexOf("eng", StringComparison.OrdinalIgnoreCase) >= 0 AndAlso (TypeOf arrArgs(i) Is Integer OrElse TypeOf arrArgs(i) Is Long) Then
                 strEng = CStr(arrArgs(i))
                 Exit For
             End If
@@ -71,13 +74,31 @@ Public Class ServiceHandlers
         SyncLock htKept
             If Not strKeepVerb Is Nothing Then
                 htKept(objContract.Name.Substring(strKeepVerb.Length) & "|" & strEng) = arrArgs
+                If objContract.ReturnType Is GetType(Boolean) Then Return True
             ElseIf Not strReturnVerb Is Nothing AndAlso htKept.ContainsKey(objContract.Name.Substring(strReturnVerb.Length) & "|" & strEng) Then
                 For Each objArg As Object In htKept(objContract.Name.Substring(strReturnVerb.Length) & "|" & strEng)
                     If Not objArg Is Nothing AndAlso Not TypeOf objArg Is String AndAlso objContract.ReturnType.IsInstanceOfType(objArg) Then Return objArg
                 Next
             End If
         End SyncLock
-        Return EmptyValue(objContract.ReturnType)
+        If strReturnVerb Is Nothing Then Return Reply(objContract, Nothing)
+        Dim strSubject As String = objContract.Name.Substring(strReturnVerb.Length)
+        If objSeed.DataSets.ContainsKey(strSubject & "|" & strEng) Then strSubject = strSubject & "|" & strEng
+        If Not objSeed.DataSets.ContainsKey(strSubject) Then Return Reply(objContract, Nothing)
+        Dim ds As DataSet = objSeed.DataSets(strSubject).Copy()
+        For Each dt As DataTable In ds.Tables
+            For i As Integer = 0 To arrParams.Length - 1
+                Dim strColumn As String = Regex.Replace(arrParams(i).Name, "^(int|lng|str|bln)(?=[A-Z])", "")
+                If dt.Columns.Contains(strColumn) Then
+                    Dim strArg As String = CStr(arrArgs(i))
+                    For Each dr As DataRow In dt.Select().Where(Function(r) CStr(r(strColumn)) <> strArg).ToArray()
+                        dt.Rows.Remove(dr)
+                    Next
+                End If
+            Next
+        Next
+        ds.AcceptChanges()
+        Return Reply(objContract, ds)
     End Function
 
     Public Shared Function EmptyValue(ByVal objType As Type) As Object
