@@ -39,6 +39,7 @@ Partial Public Class RENVIVANContainer
                     Dim objPage As RENVIVANPage = arrPage_arr(i)
 
                     Dim arrReference_Arr = From p In objPage.arrRENVIVANReference
+                                           Where p IsNot Nothing
                                            Where (p.FaxFormFieldID = CurrFaxFormFieldID)
                                            Select p
 

@@ -578,6 +578,7 @@ Partial Public Class UCSPVTextBox
                 ' ProbableDuplicates is a string, so Contains is a substring test. An identifier
                 ' that appears inside a longer identifier in that string also matches.
                 Dim objReference As IEnumerable(Of RENVIVANReference) = From objRENVIVANRef In CommonCode.objRENVIVAN.objEngagement.arrRENVIVANPage(CommonCode.objRENVIVAN.SelectedPageIndex).arrRENVIVANReference _
+                                                                        Where objRENVIVANRef IsNot Nothing _
                                                                         Where objRENVIVANRef.FaxRowNumber = objTemplateRef.GroupInstance _
                                                                         Where objTemplateRef.ProbableDuplicates.Contains(objRENVIVANRef.PSIdentifier) _
                                                                  Select objRENVIVANRef

@@ -31,7 +31,7 @@ Public Class LoadTests
 
     ''' <summary>
     ''' The server's seed with what the window reads of it: a saved zoom, template fields named by the control the
-    ''' input form builds (UCTextBox, UCComboBox) and their rule types.
+    ''' input form builds (UCTextBox, UCComboBox), their rule types and the row (group instance) of their references.
     ''' </summary>
     Private Shared Function WindowSeed(ByVal folder As String) As String
         Dim seed As XDocument = XDocument.Load(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "seed.xml"))
@@ -39,6 +39,8 @@ Public Class LoadTests
             If eng.@intZoomPercentage Is Nothing Then eng.@intZoomPercentage = "100"
         Next
         For Each fld As XElement In seed.Descendants("RENVIVANTemplateField")
+            Dim rowOfCode = From r In seed.Descendants("RENVIVANReference") Where r.@strFaxDWPCode = fld.@strFaxDWPCode Select r.@intFaxRowNumber
+            If fld.@intGroupInstance Is Nothing Then fld.@intGroupInstance = If(rowOfCode.FirstOrDefault(), "1")
             If fld.@strControlType = "TextBox" Then fld.@strName = "UCTextBox"
             If fld.@strControlType = "DropDown" Then fld.@strName = "UCComboBox"
             For i As Integer = 1 To 10
@@ -62,6 +64,15 @@ Public Class LoadTests
         Return intCount
     End Function
 
+    Private Shared Function FirstDropDown(ByVal ctl As Control) As UCSPVDropDown
+        For Each child As Control In ctl.Controls
+            If TypeOf child Is UCSPVDropDown Then Return child
+            Dim found As UCSPVDropDown = FirstDropDown(child)
+            If found IsNot Nothing Then Return found
+        Next
+        Return Nothing
+    End Function
+
     <Fact>
     Public Sub LoadFillsTheEngagementAndBuildsThePagesControls()
         Dim frm As RENVIVANContainer = CommonCode.OpenVerification("?EngId=1001&UserId=7&UserName=demo&UserDomain=DEMO&WSP=" & url & "&SPEGUID=t-1&Operation=E")
@@ -77,6 +88,10 @@ Public Class LoadTests
             Assert.Equal(1, frm.objSD.SourceDocCurPageIndex)
             Assert.Equal(11, frm.SelectedOCRTemplate.ID)
             Assert.Equal(4, FieldControls(frm.objIF))
+            ' The payer field shows its reference's verified value.
+            Dim payer As UCSPVDropDown = FirstDropDown(frm.objIF)
+            Assert.Equal(9001, CType(payer.Tag, PVPLibrary.RENVIVANReference).ID)
+            Assert.Equal("First Bank", payer.Controls(0).Text)
             ' Closing afterwards leaves the loading screen closed.
             Assert.Null(CommonCode.frmGIF)
         Finally
