@@ -15,6 +15,7 @@ Public Class frmLogin
         If txtUserName.Text = "" OrElse TextBox2.Text = "" Then
             MsgBox("Please enter proper inputs")
         Else
+            TemplateDesignerData.setUrl(ApplicationSettings.LoadWSUrl())
             Dim objAuth As AlriDorNew.Authentication = objAuthentication.LoginAuthentication(txtUserName.Text, TextBox2.Text)
             Dim obj As New Add_Ins_Helper.Marshalling()
             Dim enc1 As String
