@@ -129,11 +129,11 @@ Partial Class GalleVik
     ''' </summary>
     Private Sub tbDesignTemplate_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs)
         Try
+            RepetableGroupTaskPane.Visible = tbDesignTemplate.Checked
             If tbDesignTemplate.Checked Then
                 objFormFieldData.FillTaxYear()
                 objFormFieldData.LoadFormFieldData()
             End If
-            RepetableGroupTaskPane.Visible = tbDesignTemplate.Checked
         Catch ex As Exception
             CommonFnct.WriteToErrorLog(ex.Message, ex.StackTrace, "GalleVik AddinsError")
             MsgBox(ex.Message.ToString)
