@@ -67,7 +67,7 @@ Partial Public Class ServiceHandlers
         Select Case strFormat
             Case "WSReturn"
                 Dim objRet As WSReturn = TryCast(objValue, WSReturn)
-                If objRet Is Nothing Then objRet = New WSReturn With {.DatasetObject = TryCast(objValue, DataSet), .GetStringData = TryCast(objValue, String)}
+                If objRet Is Nothing Then objRet = New WSReturn With {.DatasetObject = If(TryCast(objValue, DataSet), New DataSet()), .GetStringData = TryCast(objValue, String)}
                 Return objMarshal.PackWSReturn_ByteArray(objRet)
             Case "CompressedDataSet"
                 Return objMarshal.CompressDataSet(If(objValue, New DataSet()))
