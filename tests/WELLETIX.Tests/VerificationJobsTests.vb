@@ -1,0 +1,136 @@
+Imports System.IO
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Reflection
+Imports PVPLibrary
+Imports StandInServer
+Imports WELLETIX
+Imports Xunit
+
+''' <summary>
+''' The verification window's jobs, each from the program's start (OpenVerification, as Main runs it) against the
+''' SOAP stand-in server started in this process on a free port, checked in what the server then holds.
+''' </summary>
+<Collection("CommonCode")>
+Public Class VerificationJobsTests
+    Implements IDisposable
+
+    Private ReadOnly server As SoapServer
+    Private ReadOnly url As String
+    Private ReadOnly strArea As String = Path.Combine(Path.GetTempPath(), "welletix-jobs-" & Guid.NewGuid().ToString("N"))
+    ''' <summary>
+    ''' The text of each message box the program showed, in order, and how the dialogs are answered.
+    ''' </summary>
+    Private ReadOnly lstMessages As New List(Of String)
+    Private strAnswer As String = "Yes"
+    Private WithEvents tmrDialogs As New Timer With {.Interval = 50}
+    Private objOnDialog As Func(Of Form, Boolean)
+
+    Public Sub New()
+        Dim probe As New TcpListener(IPAddress.Loopback, 0)
+        probe.Start()
+        Dim port As Integer = DirectCast(probe.LocalEndpoint, IPEndPoint).Port
+        probe.Stop()
+        Directory.CreateDirectory(strArea)
+        server = New SoapServer(New ServiceHandlers(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "seed.xml"), strArea))
+        server.Start(port)
+        url = "http://localhost:" & port & "/"
+        tmrDialogs.Start()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        tmrDialogs.Stop()
+        server.Stop()
+        Directory.Delete(strArea, True)
+    End Sub
+
+    ''' <summary>
+    ''' Answers the open message box with the button strAnswer names (OK where it has no such button), and hands
+    ''' any other dialog to objOnDialog.
+    ''' </summary>
+    Private Sub tmrDialogs_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles tmrDialogs.Tick
+        For Each frm As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+            If frm.GetType().Name = "MessageBoxForm" AndAlso frm.Visible Then
+                Dim fld As FieldInfo = frm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                lstMessages.Add(CStr(fld.GetValue(frm)))
+                Dim buttons = frm.Controls.OfType(Of Button)()
+                Dim btn As Button = If(buttons.FirstOrDefault(Function(b) b.Text.Replace("&", "") = strAnswer), buttons.First())
+                btn.PerformClick()
+            ElseIf frm.Modal AndAlso objOnDialog IsNot Nothing AndAlso frm.Visible Then
+                If objOnDialog(frm) Then objOnDialog = Nothing
+            End If
+        Next
+    End Sub
+
+    Private Function Start(Optional ByVal strOperation As String = "E") As RENVIVANContainer
+        Dim frm As RENVIVANContainer = CommonCode.OpenVerification("?EngId=1001&UserId=7&UserName=demo&UserDomain=DEMO&WSP=" & url & "&SPEGUID=t-1&Operation=" & strOperation & "#|" & url & "|" & strArea & "|K")
+        frm.Show()
+        Application.DoEvents()
+        Return frm
+    End Function
+
+    ''' <summary>
+    ''' The engagement as the server now holds it.
+    ''' </summary>
+    Private Function Stored() As Engagement
+        Return New EvriFen.SPVerification With {.SetUrl = url}.PopulateEngagement("t-1", 7, 1001)
+    End Function
+
+    Private Shared Sub Close(ByVal frm As RENVIVANContainer)
+        frm.blnSaved = True
+        frm.Close()
+        frm.Dispose()
+    End Sub
+
+    Private Shared Function Invoke(ByVal obj As Object, ByVal strHandler As String) As Object
+        Return obj.GetType().GetMethod(strHandler, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(obj, New Object() {obj, EventArgs.Empty})
+    End Function
+
+    ''' <summary>
+    ''' A designer control of a form, by its name.
+    ''' </summary>
+    Private Shared Function Ctl(Of T As Control)(ByVal parent As Control, ByVal strName As String) As T
+        Return DirectCast(parent.Controls.Find(strName, True).Single(), T)
+    End Function
+
+    <Fact>
+    Public Sub PageIdentificationIsSavedWithThePages()
+        Dim frm As RENVIVANContainer = Start()
+        Try
+            ' Page 1 is re-identified as a 1099-DIV: the INT references have no place on it and go.
+            Dim intDiv As Integer = Ctl(Of ComboBox)(frm.objIV, "cmbFormType").FindStringExact("1099-DIV Dividends")
+            Ctl(Of ComboBox)(frm.objIV, "cmbFormType").SelectedIndex = intDiv
+            Assert.Equal("Do you want to transfer data from this Form to another?" & vbCrLf & "Click Yes to continue,No to cancel", lstMessages.Single())
+            Assert.Equal(12, frm.SelectedOCRTemplate.ID)
+            ' Page 2 is marked superseded; its fields are frozen.
+            frm.NextPage()
+            Ctl(Of ComboBox)(frm.objIV, "cmbSuperSeded").SelectedValue = 1
+            Assert.True(frm.objEngagement.arrRENVIVANPage(2).IsSuperseded)
+            ' Page 3 is reviewed (the options dialog asks once, kept in the user's settings file) and sent for data entry.
+            frm.NextPage()
+            objOnDialog = Function(dlg As Form)
+                              Ctl(Of RadioButton)(dlg, "RbtnDoNot").Checked = True
+                              Ctl(Of Button)(dlg, "btnOk").PerformClick()
+                              Return True
+                          End Function
+            Ctl(Of CheckBox)(frm.objIV, "chkReview").CheckState = CheckState.Checked
+            Assert.Contains("DoNotMoveNext", File.ReadAllText(Path.Combine(strArea, "WELLETIX_PageSettings_demo.xml")))
+            Assert.Equal(3, frm.SelectedPageIndex)
+            Invoke(frm.objIV, "lblSendForDataEntry_Click")
+            ' A second send is refused.
+            Invoke(frm.objIV, "lblSendForDataEntry_Click")
+            Assert.Equal("This page has already been sent for Data entry.", lstMessages.Last())
+            frm.SaveData()
+
+            Dim objEng As Engagement = Stored()
+            Assert.Equal(12, objEng.arrRENVIVANPage(1).TemplateID)
+            Assert.Equal(0, UBound(objEng.arrRENVIVANPage(1).arrRENVIVANReference))
+            Assert.Equal(RENVIVANPage.RENVIVANPageType.Superseded, objEng.arrRENVIVANPage(2).PageType)
+            Assert.True(objEng.arrRENVIVANPage(2).IsSuperseded)
+            Assert.Equal(7, objEng.arrRENVIVANPage(3).ReviewedBySP)
+            Assert.Equal(2, CInt(objEng.arrRENVIVANPage(3).Status))
+        Finally
+            Close(frm)
+        End Try
+    End Sub
+End Class
