@@ -193,7 +193,13 @@ Partial Public Class RENVIVANContainer
         objIF.HightlightReference(intRefID, False)
     End Sub
 
+    ''' <summary>
+    ''' Shows the page's review mark without running the check box's handler, which would review the page.
+    ''' </summary>
     Public Sub SetCheckBox(ByVal blnReviewed As Boolean)
+        RemoveHandler objIV.chkReview.CheckStateChanged, AddressOf objIV.chkReview_CheckStateChanged
+        objIV.chkReview.Checked = blnReviewed
+        AddHandler objIV.chkReview.CheckStateChanged, AddressOf objIV.chkReview_CheckStateChanged
     End Sub
 
     Private Sub RENVIVANContainer_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing

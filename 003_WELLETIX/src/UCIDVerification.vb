@@ -1104,9 +1104,10 @@ Public Class UCIDVerification
             blnIsSupersededComboLoading = False
         End If
         ' The loading flag is already False here. If the page's type differs from the one shown,
-        ' the change handler runs, applies it and marks the page Modify.
+        ' the change handler runs, applies it and marks the page Modify. The type goes in as the list's Int32 (Mono
+        ' matches no enum value to it and would clear the page's type).
         Try
-            cmbSuperSeded.SelectedValue = CommonCode.objRENVIVAN.objEngagement.arrRENVIVANPage(CommonCode.objRENVIVAN.SelectedPageIndex).PageType
+            cmbSuperSeded.SelectedValue = CInt(CommonCode.objRENVIVAN.objEngagement.arrRENVIVANPage(CommonCode.objRENVIVAN.SelectedPageIndex).PageType)
         Catch ex As Exception
             blnIsSupersededComboLoading = False
         End Try

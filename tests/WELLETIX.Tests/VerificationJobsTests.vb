@@ -116,6 +116,11 @@ Public Class VerificationJobsTests
             Ctl(Of CheckBox)(frm.objIV, "chkReview").CheckState = CheckState.Checked
             Assert.Contains("DoNotMoveNext", File.ReadAllText(Path.Combine(strArea, "WELLETIX_PageSettings_demo.xml")))
             Assert.Equal(3, frm.SelectedPageIndex)
+            ' Each page shows its own review mark.
+            frm.PreviousPage()
+            Assert.False(Ctl(Of CheckBox)(frm.objIV, "chkReview").Checked)
+            frm.NextPage()
+            Assert.True(Ctl(Of CheckBox)(frm.objIV, "chkReview").Checked)
             Invoke(frm.objIV, "lblSendForDataEntry_Click")
             ' A second send is refused.
             Invoke(frm.objIV, "lblSendForDataEntry_Click")
