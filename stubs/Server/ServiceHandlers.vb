@@ -191,32 +191,6 @@ Public Class ServiceHandlers
     Public Function GetForeignTax(ByVal strGuid As String) As DataSet
         Return SeededDataSet("ForeignTax", 0)
     End Function
-
-    ''' <summary>
-    ''' The names of the fax form's fields, from the templates of the engagement.
-    ''' </summary>
-    Public Function GetFaxFormFieldName(ByVal strGUID As String, ByVal intEngagementID As Integer, ByVal intFaxFormID As Integer, ByVal intTaxYear As Integer) As DataSet
-        LoadEngagement(intEngagementID)
-        Dim ds As New DataSet()
-        Dim dt As DataTable = ds.Tables.Add("FaxFormFieldName")
-        dt.Columns.Add("FaxDWPCode", GetType(String))
-        dt.Columns.Add("FaxFieldName", GetType(String))
-        For Each objTemplate As SPVOCRTemplate In htSeeded(intEngagementID).arrSPVOCRTemplate
-            If Not objTemplate Is Nothing Then
-                For Each objForm As RENVIVANTemplate In objTemplate.arrRENVIVANTemplate
-                    If Not objForm Is Nothing Then
-                        For Each objField As RENVIVANTemplateField In objForm.arrRENVIVANTemplateField
-                            If Not objField Is Nothing AndAlso objField.FaxFormID = intFaxFormID AndAlso dt.Select("FaxDWPCode = '" & objField.FaxDWPCode.Replace("'", "''") & "'").Length = 0 Then
-                                dt.Rows.Add(objField.FaxDWPCode, objField.Name)
-                            End If
-                        Next
-                    End If
-                Next
-            End If
-        Next
-        ds.AcceptChanges()
-        Return ds
-    End Function
 #End Region
 
 #Region "VerificationWizard"

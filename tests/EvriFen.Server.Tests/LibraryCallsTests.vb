@@ -57,7 +57,7 @@ Public Class LibraryCallsTests
     ''' Runs the call while a timer answers each error dialog that opens with the next of the buttons
     ''' given (the last one again once they run out); returns the message each dialog showed.
     ''' </summary>
-    Private Function AnswerDialogs(ByVal call_ As Action, ByVal ParamArray buttons() As String) As List(Of String)
+    Private Function AnswerDialogs(ByVal work As Action, ByVal ParamArray buttons() As String) As List(Of String)
         Dim seen As New List(Of String)
         Dim tmr As New Timer With {.Interval = 200}
         AddHandler tmr.Tick, Sub()
@@ -71,7 +71,7 @@ Public Class LibraryCallsTests
                              End Sub
         tmr.Start()
         Try
-            call_()
+            work()
         Finally
             tmr.Dispose()
         End Try
