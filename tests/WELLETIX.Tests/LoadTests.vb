@@ -30,19 +30,12 @@ Public Class LoadTests
     End Sub
 
     ''' <summary>
-    ''' The server's seed with what the window reads of it: a saved zoom, template fields named by the control the
-    ''' input form builds (UCTextBox, UCComboBox), their rule types and the row (group instance) of their references.
+    ''' The server's seed with the template fields' rule types, which the drop-downs read as numbers (the seed
+    ''' leaves them empty).
     ''' </summary>
     Private Shared Function WindowSeed(ByVal folder As String) As String
         Dim seed As XDocument = XDocument.Load(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "seed.xml"))
-        For Each eng As XElement In seed.Root.Elements("Engagement")
-            If eng.@intZoomPercentage Is Nothing Then eng.@intZoomPercentage = "100"
-        Next
         For Each fld As XElement In seed.Descendants("RENVIVANTemplateField")
-            Dim rowOfCode = From r In seed.Descendants("RENVIVANReference") Where r.@strFaxDWPCode = fld.@strFaxDWPCode Select r.@intFaxRowNumber
-            If fld.@intGroupInstance Is Nothing Then fld.@intGroupInstance = If(rowOfCode.FirstOrDefault(), "1")
-            If fld.@strControlType = "TextBox" Then fld.@strName = "UCTextBox"
-            If fld.@strControlType = "DropDown" Then fld.@strName = "UCComboBox"
             For i As Integer = 1 To 10
                 If fld.Attribute("strRuleType" & i) Is Nothing Then fld.SetAttributeValue("strRuleType" & i, "0")
             Next
