@@ -23,7 +23,8 @@ Public Class LoginTests
                 Dim book = f.OpenBook()
                 Dim loginShown As Boolean
                 Dim message As String = Nothing
-                Dim messageBoxType = GetType(Form).Assembly.GetType("System.Windows.Forms.MessageBox+MessageBoxForm")
+                ' MsgBox shows Mono's message box form, which keeps its text in msgbox_text.
+        Dim messageBoxType = GetType(Form).Assembly.GetType("System.Windows.Forms.MessageBox+MessageBoxForm")
                 Dim timer As New Timer With {.Interval = 200}
                 ' Plays the user: on the Login form types an e-mail only and presses Login, reads the
                 ' message that comes up, closes it and then the form.
