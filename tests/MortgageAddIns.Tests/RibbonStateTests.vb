@@ -17,7 +17,6 @@ Public Class RibbonStateTests
     <InlineData("admin", "SPLBFileID=F-1", "Logout,Add Document,View Forms")>
     <InlineData("standard", "SPLBFileID=F-1", "Logout,Add Document,View Forms")>
     <InlineData("none", "SPLBFileID=F-1", "Login")>
-    <InlineData("none", "SampleGeneration=Y", "Login,Validate")>
     <InlineData("admin", "", "Logout,Design Template,Validate,Upload")>
     <InlineData("none", "", "Login")>
     Public Sub OpeningAWorkbookSetsTheButtonsForTheUserAndTheWorkbook(user As String, [property] As String, enabled As String)

@@ -43,8 +43,8 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
         End Property
 
-        ''' <summary>Opens an .xlsx file (or activates it when it is open already), then raises WorkbookOpen and
-        ''' WorkbookActivate.</summary>
+        ''' <summary>Opens an .xlsx file (or activates it when it is open already), makes it the active workbook, then
+        ''' raises WorkbookOpen and WorkbookActivate.</summary>
         Public Function Open(Filename As String, Optional UpdateLinks As Object = Nothing, Optional [ReadOnly] As Object = Nothing,
                              Optional Format As Object = Nothing, Optional Password As Object = Nothing,
                              Optional WriteResPassword As Object = Nothing, Optional IgnoreReadOnlyRecommended As Object = Nothing,
@@ -60,8 +60,11 @@ Namespace Microsoft.Office.Interop.Excel
             If Not IO.File.Exists(full) Then Throw Application.ExcelError("'" & Filename & "' could not be found.")
             Dim wb As New Workbook(_app, New XLWorkbook(full), full)
             _books.Add(wb)
+            ' As in Excel, the opened workbook is already the active one while WorkbookOpen runs.
+            If _active IsNot Nothing Then _app.OnWindowDeactivate(_active)
+            _active = wb
             _app.OnWorkbookOpen(wb)
-            Activate(wb)
+            _app.OnWorkbookActivate(wb)
             Return wb
         End Function
 
