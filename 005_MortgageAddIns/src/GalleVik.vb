@@ -242,11 +242,10 @@ Partial Public Class GalleVik
 
                     If tokens(x).Subtype = ExcelFormulaParser.ExcelFormulaTokenSubtype.Currency Then
                         watch = tokens(x).Value
-                    ElseIf tokens(x).Subtype = ExcelFormulaParser.ExcelFormulaTokenSubtype.Text Then
-                        Continue For
                     ElseIf tokens(x).Subtype = ExcelFormulaParser.ExcelFormulaTokenSubtype.Logical Then
-                        ' The "<>" operator is not collected. Every other Logical-subtype token is
-                        ' wrapped as LB("value").
+                        Continue For
+                    ElseIf tokens(x).Subtype = ExcelFormulaParser.ExcelFormulaTokenSubtype.Text Then
+                        ' A "<>" text is not collected. Every other text token is wrapped as LB("value").
                         If tokens(x).Value <> "<>" Then
                             result(result.Length - 1) = "LB(" & ControlChars.Quote.ToString & tokens(x).Value & ControlChars.Quote.ToString & ")"
                             Array.Resize(result, result.Length + 1)

@@ -201,12 +201,12 @@ Public Class frmMessage
           If (tokens1(i).Subtype = ExcelFormulaParser.ExcelFormulaTokenSubtype.Start) Then
             [function] = tokens1(i).Value
           ElseIf (tokens1(i).Subtype = ExcelFormulaParser.ExcelFormulaTokenSubtype.Stop) Then
-          ElseIf (tokens1(i).Subtype = ExcelFormulaParser.ExcelFormulaTokenSubtype.Logical) Then
+          ElseIf (tokens1(i).Subtype = ExcelFormulaParser.ExcelFormulaTokenSubtype.Text) Then
             If (tokens1(i).Value <> "<>") Then
               strarray(strarray.Length - 1) = "LB(" + ControlChars.Quote + tokens1(i).Value + ControlChars.Quote + ")"
               ReDim Preserve strarray(strarray.Length)
             End If
-          ElseIf (tokens1(i).Subtype = ExcelFormulaParser.ExcelFormulaTokenSubtype.Text) Then
+          ElseIf (tokens1(i).Subtype = ExcelFormulaParser.ExcelFormulaTokenSubtype.Logical) Then
             [function] = Nothing
           End If
         Next
