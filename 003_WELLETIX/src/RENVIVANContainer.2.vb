@@ -250,6 +250,13 @@ Partial Public Class RENVIVANContainer
         Me.Text = "GalleVik Verification (ApplicationID : " & objEngagement.ID & ", AccountID : " & _
                     objEngagement.Domain & ", Username : " & objEngagement.ClientNumber & ", Taxyear : " & _
                      objEngagement.TaxYear & " )"
+        If blnRefresh Then
+            ' A refresh replaces the controls of the last load, as LoadControls does.
+            For Each pnl As Panel In New Panel() {pnlToolbar, pnlIDVerification, pnlSourceDoc, pnlInputForm}
+                DisposeAllControls(pnl)
+                pnl.Controls.Clear()
+            Next
+        End If
         CommonCode.SetLoadingMessage("Loading toolbar control...")
         objTB = New UCSPVToolbar
         pnlToolbar.Controls.Add(objTB)

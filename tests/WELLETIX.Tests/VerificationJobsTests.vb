@@ -93,6 +93,52 @@ Public Class VerificationJobsTests
         Return DirectCast(parent.Controls.Find(strName, True).Single(), T)
     End Function
 
+    ''' <summary>
+    ''' Types each value into the page's field of that code, as a user would, and leaves the field (Validating).
+    ''' </summary>
+    Private Shared Sub Enter(ByVal frm As RENVIVANContainer, ByVal htValues As Dictionary(Of String, String))
+        For Each fld As UCSPVTextBox In Fields(frm.objIF)
+            Dim objRef As RENVIVANReference = TryCast(fld.Tag, RENVIVANReference)
+            If objRef IsNot Nothing AndAlso htValues.ContainsKey(objRef.FaxDWPCode) Then
+                Dim txt As TextBox = fld.Controls.OfType(Of TextBox)().First()
+                txt.Text = htValues(objRef.FaxDWPCode)
+                GetType(Control).GetMethod("OnValidating", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(txt, New Object() {New ComponentModel.CancelEventArgs()})
+            End If
+        Next
+    End Sub
+
+    Private Shared Function Fields(ByVal ctl As Control) As IEnumerable(Of UCSPVTextBox)
+        Return ctl.Controls.Cast(Of Control)().SelectMany(Function(c) If(TypeOf c Is UCSPVTextBox, {DirectCast(c, UCSPVTextBox)}, Fields(c)))
+    End Function
+
+    <Fact>
+    Public Sub SubmitRefusesBlankFieldsAndClosesWhenComplete()
+        Dim frm As RENVIVANContainer = Start()
+        Try
+            frm.SubmitEngagement(False)
+            Assert.Equal({"Are you sure you want to submit the engagement?", "There are some blank fields to verify. Please check."}, lstMessages)
+            Assert.True(frm.Visible)
+            ' Page 1's values, then Refresh (save and load again): the window shows what the server now holds.
+            Enter(frm, New Dictionary(Of String, String) From {{"INT_EIN", "12-3456789"}, {"INT_AMT", "1250.75"}})
+            frm.objTB.GetType().GetMethod("RefreshEMA", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm.objTB, Nothing)
+            Assert.Equal("1250.75", frm.objEngagement.arrRENVIVANPage(1).arrRENVIVANReference(3).VerifiedValue)
+            Assert.Equal(1, frm.objSD.SourceDocCurPageIndex)
+            Assert.Same(frm.objIF, Ctl(Of Panel)(frm, "pnlInputForm").Controls.Cast(Of Control)().Single())
+            Assert.Same(frm.objTB, Ctl(Of Panel)(frm, "pnlToolbar").Controls.Cast(Of Control)().Single())
+            frm.NextPage()
+            Enter(frm, New Dictionary(Of String, String) From {{"DIV_FTP", "3.5"}})
+            frm.NextPage()
+            Enter(frm, New Dictionary(Of String, String) From {{"W2_DATE", "01/31/2012"}})
+            frm.SubmitEngagement(False)
+            Assert.True(frm.IsDisposed OrElse Not frm.Visible)
+            Dim objEng As Engagement = Stored()
+            Assert.Equal("3.5", objEng.arrRENVIVANPage(2).arrRENVIVANReference(2).VerifiedValue)
+            Assert.Equal("01/31/2012", objEng.arrRENVIVANPage(3).arrRENVIVANReference(2).VerifiedValue)
+        Finally
+            Close(frm)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub PageIdentificationIsSavedWithThePages()
         Dim frm As RENVIVANContainer = Start()
