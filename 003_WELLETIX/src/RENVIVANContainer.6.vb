@@ -436,7 +436,9 @@ SubmitData:
                 Finally
                     objSV = Nothing
                     objSVWizard = Nothing
-                    CommonCode.objRENVIVAN.ShowSavingFormInStatus(False, "")
+                    ' Not once the window has closed: under Mono the status's DoEvents would take the quit message of the
+                    ' closed main window, and the program would not end.
+                    If Not IsDisposed Then CommonCode.objRENVIVAN.ShowSavingFormInStatus(False, "")
 
                     Cursor.Current = Cursors.Default
 

@@ -130,7 +130,7 @@ Public Class VerificationJobsTests
             frm.NextPage()
             Enter(frm, New Dictionary(Of String, String) From {{"W2_DATE", "01/31/2012"}})
             frm.SubmitEngagement(False)
-            Assert.True(frm.IsDisposed OrElse Not frm.Visible)
+            Assert.True(frm.IsDisposed)
             Dim objEng As Engagement = Stored()
             Assert.Equal("3.5", objEng.arrRENVIVANPage(2).arrRENVIVANReference(2).VerifiedValue)
             Assert.Equal("01/31/2012", objEng.arrRENVIVANPage(3).arrRENVIVANReference(2).VerifiedValue)
