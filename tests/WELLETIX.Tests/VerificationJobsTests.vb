@@ -2,6 +2,7 @@ Imports System.IO
 Imports System.Net
 Imports System.Net.Sockets
 Imports System.Reflection
+Imports System.Xml.Linq
 Imports PVPLibrary
 Imports StandInServer
 Imports WELLETIX
@@ -15,8 +16,8 @@ Imports Xunit
 Public Class VerificationJobsTests
     Implements IDisposable
 
-    Private ReadOnly server As SoapServer
-    Private ReadOnly url As String
+    Private server As SoapServer
+    Private url As String
     Private ReadOnly strArea As String = Path.Combine(Path.GetTempPath(), "welletix-jobs-" & Guid.NewGuid().ToString("N"))
     ''' <summary>
     ''' The text of each message box the program showed, in order, and how the dialogs are answered.
@@ -27,15 +28,24 @@ Public Class VerificationJobsTests
     Private objOnDialog As Func(Of Form, Boolean)
 
     Public Sub New()
+        Directory.CreateDirectory(strArea)
+        Serve(XDocument.Load(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "seed.xml")))
+        tmrDialogs.Start()
+    End Sub
+
+    ''' <summary>
+    ''' Starts the stand-in server on a free port with this seed, in place of the one running.
+    ''' </summary>
+    Private Sub Serve(ByVal seed As XDocument)
+        If server IsNot Nothing Then server.Stop()
         Dim probe As New TcpListener(IPAddress.Loopback, 0)
         probe.Start()
         Dim port As Integer = DirectCast(probe.LocalEndpoint, IPEndPoint).Port
         probe.Stop()
-        Directory.CreateDirectory(strArea)
-        server = New SoapServer(New ServiceHandlers(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "seed.xml"), strArea))
+        seed.Save(Path.Combine(strArea, "seed.xml"))
+        server = New SoapServer(New ServiceHandlers(Path.Combine(strArea, "seed.xml"), strArea))
         server.Start(port)
         url = "http://localhost:" & port & "/"
-        tmrDialogs.Start()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -134,6 +144,40 @@ Public Class VerificationJobsTests
             Dim objEng As Engagement = Stored()
             Assert.Equal("3.5", objEng.arrRENVIVANPage(2).arrRENVIVANReference(2).VerifiedValue)
             Assert.Equal("01/31/2012", objEng.arrRENVIVANPage(3).arrRENVIVANReference(2).VerifiedValue)
+        Finally
+            Close(frm)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AutoSaveIsOfferedAtTheNextStartAndClosingAsksToSave()
+        ' Auto-save runs only for an engagement that is not in RENVIVAN.
+        Dim seed As XDocument = XDocument.Load(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "seed.xml"))
+        seed.Root.Element("Engagement").@strInSPVerification = "N"
+        seed.Root.Element("Engagement").@enmSylaNexStatus = "InPreparation"
+        seed.Root.Element("Engagement").@intAutoSaveInterval = "1"
+        Serve(seed)
+        Dim strFile As String = Path.Combine(strArea, "~VW~1001.eng")
+        Dim frm As RENVIVANContainer = Start()
+        Enter(frm, New Dictionary(Of String, String) From {{"INT_EIN", "12-3456789"}})
+        Invoke(frm, "Timer_AutoSave_Tick")
+        For i As Integer = 1 To 100
+            If File.Exists(strFile) Then Exit For
+            Threading.Thread.Sleep(50)
+        Next
+        Assert.True(File.Exists(strFile))
+        ' The program ends without closing (as when it fails); the next start offers what was auto-saved.
+        frm.Dispose()
+        frm = Start()
+        Try
+            Assert.StartsWith("GalleVik has recovered the following Application:", lstMessages.Single())
+            Assert.Equal("12-3456789", frm.objEngagement.arrRENVIVANPage(1).arrRENVIVANReference(2).VerifiedValue)
+            Assert.Equal("", Stored().arrRENVIVANPage(1).arrRENVIVANReference(2).VerifiedValue)
+            ' Closing asks to save; Yes saves, and the auto-save file goes.
+            frm.Close()
+            Assert.Equal("Do you want to save the changes before closing?", lstMessages.Last())
+            Assert.Equal("12-3456789", Stored().arrRENVIVANPage(1).arrRENVIVANReference(2).VerifiedValue)
+            Assert.False(File.Exists(strFile))
         Finally
             Close(frm)
         End Try
