@@ -228,7 +228,9 @@ Partial Public Class RENVIVANContainer
             SaveScreenSettings(blnDualMonitorMode)
         Catch ex As Exception
         Finally
-            If objEngagement.ErrorDescription IsNot Nothing AndAlso objEngagement.ErrorDescription.Length > 0 Then
+            If objEngagement Is Nothing Then
+                ' The queue-waiting screen holds no engagement (RetrieveData loads one only in verification).
+            ElseIf objEngagement.ErrorDescription IsNot Nothing AndAlso objEngagement.ErrorDescription.Length > 0 Then
                 ClassAutoSave.SaveData(objEngagement, ClassAutoSave.ApplicationType.Verification_Wizard)
                 WriteErrorInFile(New Exception(objEngagement.ErrorDescription), True, 0)
             Else

@@ -184,6 +184,26 @@ Public Class VerificationJobsTests
     End Sub
 
     <Fact>
+    Public Sub QueueWaitingScreenRefreshesAndCloses()
+        Dim frm As RENVIVANContainer = Start("R")
+        Try
+            Assert.Equal("Referencing Application[User : demo (DEMO)]", frm.Text)
+            Dim queue As Control = Ctl(Of Control)(frm, "UCSPVQueueWaiting")
+            Assert.True(queue.Visible)
+            Assert.False(Ctl(Of Panel)(frm, "pnlToolbar").Visible)
+            ' Refresh loads again and, with no work, comes back to the waiting screen, ready for the next refresh.
+            Ctl(Of Button)(queue, "btnRefresh").PerformClick()
+            Assert.Same(queue, Ctl(Of Control)(frm, "UCSPVQueueWaiting"))
+            Assert.False(DirectCast(queue, UCSPVQueueWaiting).blnLoadingControls)
+            Ctl(Of Button)(queue, "btnClose").PerformClick()
+            Assert.True(frm.IsDisposed)
+            Assert.Empty(lstMessages)
+        Finally
+            Close(frm)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub PageIdentificationIsSavedWithThePages()
         Dim frm As RENVIVANContainer = Start()
         Try
