@@ -204,6 +204,24 @@ Public Class VerificationJobsTests
     End Sub
 
     <Fact>
+    Public Sub ExtraViewerShowsTheSamePage()
+        Dim frm As RENVIVANContainer = Start()
+        Try
+            frm.NextPage()
+            Dim btn As Label = frm.objTB.GetObject("MultiMonitor")
+            frm.objTB.GetType().GetMethod("Label_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm.objTB, New Object() {btn, EventArgs.Empty})
+            Dim viewer As SourceDocImageViewerForVW = Application.OpenForms.OfType(Of SourceDocImageViewerForVW)().Single()
+            Assert.Equal(2, viewer.CurrentDisplayPageIndex)
+            Assert.Equal(502, viewer.objSD.SourceDocCurPageID)
+            Assert.Equal("1099-DIV Dividends", DirectCast(viewer.GetType().GetField("cmbFormType", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(viewer), ComboBox).Text)
+            Assert.Equal(2, frm.SourceDocChildren.Count)
+            viewer.Close()
+        Finally
+            Close(frm)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub PageIdentificationIsSavedWithThePages()
         Dim frm As RENVIVANContainer = Start()
         Try
