@@ -225,6 +225,11 @@ Public Class VerificationJobsTests
     Public Sub PageIdentificationIsSavedWithThePages()
         Dim frm As RENVIVANContainer = Start()
         Try
+            ' Page 1 marked superseded and unmarked again: its references are frozen, then free.
+            Ctl(Of ComboBox)(frm.objIV, "cmbSuperSeded").SelectedValue = 1
+            Assert.True(frm.objEngagement.arrRENVIVANPage(1).arrRENVIVANReference(2).FreezeData)
+            Ctl(Of ComboBox)(frm.objIV, "cmbSuperSeded").SelectedValue = 0
+            Assert.False(frm.objEngagement.arrRENVIVANPage(1).IsSuperseded Or frm.objEngagement.arrRENVIVANPage(1).arrRENVIVANReference(2).FreezeData)
             ' Page 1 is re-identified as a 1099-DIV: the INT references have no place on it and go.
             Dim intDiv As Integer = Ctl(Of ComboBox)(frm.objIV, "cmbFormType").FindStringExact("1099-DIV Dividends")
             Ctl(Of ComboBox)(frm.objIV, "cmbFormType").SelectedIndex = intDiv
