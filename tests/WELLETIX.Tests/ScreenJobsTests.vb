@@ -1,6 +1,8 @@
+Imports System.ComponentModel
 Imports System.IO
 Imports System.Net
 Imports System.Net.Sockets
+Imports System.Reflection
 Imports StandInServer
 Imports WELLETIX
 Imports Xunit
@@ -20,6 +22,39 @@ Public Class ScreenJobsTests
     Private ReadOnly strLaunch As String
     Private frm As RENVIVANContainer
 
+    ''' <summary>The text of each message box the program showed; a timer answers them with their first button.</summary>
+    Private ReadOnly lstMessages As New List(Of String)
+    Private WithEvents tmrDialogs As New Timer With {.Interval = 50, .Enabled = True}
+
+    Private Sub tmrDialogs_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles tmrDialogs.Tick
+        For Each dlg As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+            If dlg.GetType().Name = "MessageBoxForm" AndAlso dlg.Visible Then
+                lstMessages.Add(CStr(dlg.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dlg)))
+                dlg.Controls.OfType(Of Button)().First().PerformClick()
+            End If
+        Next
+    End Sub
+
+    ''' <summary>The input form's control of a field.</summary>
+    Private Shared Function Field(ByVal ctl As Control, ByVal strCode As String) As Control
+        For Each child As Control In ctl.Controls
+            If TypeOf child Is UCSPVTextBox AndAlso CType(child, UCSPVTextBox).objTemplateField.FaxDWPCode = strCode Then Return child
+            If TypeOf child Is UCSPVCheckBox AndAlso CType(child, UCSPVCheckBox).objTemplateField.FaxDWPCode = strCode Then Return child
+            Dim found As Control = Field(child, strCode)
+            If found IsNot Nothing Then Return found
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>Types strText into a field and leaves it (the box's Validating handlers run); returns what stays.</summary>
+    Private Function Enter(ByVal strCode As String, ByVal strText As String) As String
+        Dim txt As TextBox = CType(Field(frm.objIF, strCode), UCSPVTextBox).ObjTextBox
+        txt.Text = strText
+        GetType(Control).GetMethod("OnValidating", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(txt, {New CancelEventArgs})
+        Application.DoEvents()
+        Return txt.Text
+    End Function
+
     Public Sub New()
         Dim probe As New TcpListener(IPAddress.Loopback, 0)
         probe.Start()
@@ -36,6 +71,7 @@ Public Class ScreenJobsTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        tmrDialogs.Stop()
         frm.blnSaved = True
         frm.Close()
         server.Stop()
@@ -80,5 +116,27 @@ Public Class ScreenJobsTests
         frm.Show()
         Assert.True(frm.blnDualMonitorMode)
         Assert.Equal(DockStyle.Left, frm.Controls.Find("pnlInputForm", True)(0).Dock)
+    End Sub
+
+    <Fact>
+    Public Sub FieldEntryTakesGoodValuesAndRefusesBadOnesWithTheCodesMessage()
+        Assert.Equal("1,250.75", Enter("INT_AMT", "1250.75"))
+        Assert.Equal("1250.75", frm.objEngagement.arrRENVIVANPage(1).arrRENVIVANReference(3).VerifiedValue)
+        Assert.Equal("", Enter("INT_AMT", "12abc"))
+        Assert.Equal("12-3456789", Enter("INT_EIN", "123456789"))
+        Assert.Equal("", Enter("INT_EIN", "12-34"))
+        frm.GoToPage(2)
+        Assert.Equal("", Enter("DIV_FTP", "x5"))
+        frm.GoToPage(3)
+        Assert.Equal("01/31/2012", Enter("W2_DATE", "1/31/2012"))
+        Assert.Equal("", Enter("W2_DATE", "13/45/2020"))
+        Assert.Equal("123-45-6789", Enter("W2_SSN", "123456789"))
+        Assert.Equal("", Enter("W2_SSN", "12345"))
+        Assert.Equal("", Enter("W2_BOX12_QTY", "4.5"))
+        Assert.Equal("", Enter("W2_START", "13/2011"))
+        Assert.Equal({"Invalid Amount", "Value must be EIN: ##-#######", "Invalid Percentage", "Invalid Date: MM/DD/YYYY", "Value must be SSN: ###-##-####", "Invalid Integer Field", "Invalid Date: MM/YYYY"}, lstMessages)
+        Dim chk As UCSPVCheckBox = Field(frm.objIF, "W2_RETPLAN")
+        chk.ObjCheckBox.Checked = True
+        Assert.Contains(frm.objEngagement.arrRENVIVANPage(3).arrRENVIVANReference, Function(r) r IsNot Nothing AndAlso r.FaxDWPCode = "W2_RETPLAN")
     End Sub
 End Class
