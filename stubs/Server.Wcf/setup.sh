@@ -20,4 +20,7 @@ if [ ! -f "$DIR/server.pem" ]; then
 fi
 openssl x509 -in "$DIR/server.pem" -outform DER -out "$LISTENER/443.cer"
 openssl rsa -in "$DIR/server.key" -outform PVK -pvk-none -out "$LISTENER/443.pvk" 2>/dev/null
+# Twice: a new certificate has the old one's subject, so the first run writes it under the same file name in Mono's
+# BTLS store and then removes that file as the old certificate's; the second run adds it back.
+cert-sync --user --quiet "$DIR/server.pem"
 cert-sync --user --quiet "$DIR/server.pem"

@@ -43,11 +43,14 @@ Public Class JobsFixture
                 Try
                     pump = New Control()
                     pump.CreateControl()
+                    ' An exception a click leaves unhandled fails the step instead of waiting on Mono's error dialog.
+                    AddHandler Application.ThreadException, Sub(sender, e) unhandled = e.Exception
                     Dim timer As New System.Windows.Forms.Timer With {.Interval = 150}
                     AddHandler timer.Tick, Sub() PlayTick()
                     timer.Start()
                     Host = New ExcelHost.AddInHost()
                     Host.LoadAddIn(AddInPath)
+                    StopIntervalWorker()
                 Catch ex As Exception
                     failure = ex
                 End Try
@@ -86,6 +89,8 @@ Public Class JobsFixture
                                    Catch ex As Exception
                                        failure = ex
                                    End Try
+                                   If failure Is Nothing Then failure = unhandled
+                                   unhandled = Nothing
                                End Sub))
         If failure IsNot Nothing Then ExceptionDispatchInfo.Capture(failure).Throw()
     End Sub
@@ -98,6 +103,13 @@ Public Class JobsFixture
         addIn.GetType("MortgageAddIns.Globals").GetField("_ThisRibbonCollection", BindingFlags.Static Or BindingFlags.NonPublic).SetValue(Nothing, Nothing)
         Host = New ExcelHost.AddInHost()
         Host.LoadAddIn(AddInPath)
+        StopIntervalWorker()
+    End Sub
+
+    ''' <summary>The add-in's interval worker checks the login and the server's output data every 10 s from a thread
+    ''' of its own and would race the steps; it is told the application closed, so it ends after its first sleep.</summary>
+    Private Sub StopIntervalWorker()
+        Host.AddIn.GetType().GetField("isApplicationClosed", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(Host.AddIn, True)
     End Sub
 
     ''' <summary>
@@ -120,6 +132,7 @@ Public Class JobsFixture
         Return messages
     End Function
 
+    Private unhandled As Exception
     Private playing As Action(Of Form, List(Of String))
     Private answering As Func(Of String, String)
     Private shown As New List(Of String)
@@ -138,6 +151,8 @@ Public Class JobsFixture
                 Dim pick = buttons.FirstOrDefault(Function(b) b.Text.Replace("&", "") = wanted)
                 If pick Is Nothing Then pick = buttons.FirstOrDefault(Function(b) b.Text.Replace("&", "") = "OK" OrElse b.Text.Replace("&", "") = "Yes")
                 open.BeginInvoke(New Action(AddressOf pick.PerformClick))
+            ElseIf unhandled IsNot Nothing AndAlso open.Modal Then
+                open.BeginInvoke(New Action(AddressOf open.Close))
             ElseIf playing IsNot Nothing AndAlso open.Visible AndAlso Not TypeOf open Is ExcelHost.HostWindow Then
                 playing(open, shown)
             End If
@@ -207,15 +222,15 @@ Public Class JobsFixture
         Return ribbons.GetType().GetProperty("TDS", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(ribbons)
     End Function
 
-    ''' <summary>A field of an add-in object, however it is declared.</summary>
+    ''' <summary>A field of an add-in object, however it is declared (a WithEvents field is a property).</summary>
     Public Shared Function Field(owner As Object, name As String) As Object
-        Return owner.GetType().GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(owner)
+        Dim flags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
+        Dim member = owner.GetType().GetField(name, flags)
+        If member Is Nothing Then Return owner.GetType().GetProperty(name, flags).GetValue(owner) ' WithEvents fields are properties
+        Return member.GetValue(owner)
     End Function
 
-    ''' <summary>Closes Excel; the add-in's interval worker, which nothing else ends in a test process, is told the
-    ''' application closed.</summary>
     Private Sub Close()
-        Host.AddIn.GetType().GetField("isApplicationClosed", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(Host.AddIn, True)
         Host.Close()
     End Sub
 
