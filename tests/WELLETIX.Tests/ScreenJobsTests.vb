@@ -139,4 +139,45 @@ Public Class ScreenJobsTests
         chk.ObjCheckBox.Checked = True
         Assert.Contains(frm.objEngagement.arrRENVIVANPage(3).arrRENVIVANReference, Function(r) r IsNot Nothing AndAlso r.FaxDWPCode = "W2_RETPLAN")
     End Sub
+
+    Private Shared Sub Raise(ByVal ctl As Control, ByVal strMethod As String, ByVal e As EventArgs)
+        GetType(Control).GetMethod(strMethod, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, {e})
+    End Sub
+
+    <Fact>
+    Public Sub ReferencesAreAddedOnTheImageRemovedAndListedInTheGrid()
+        ' Add: the field's add-reference button, then a click on the page image.
+        frm.GoToPage(3)
+        Dim ssn As UCSPVTextBox = Field(frm.objIF, "W2_SSN")
+        GetType(UCSPVTextBox).GetMethod("AddReference", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ssn, {ssn, EventArgs.Empty})
+        Dim objPB As Control = frm.objSD.Controls.Find("PictureBox1", True)(0)
+        Raise(objPB, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 150, 600, 0))
+        Raise(objPB, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 150, 600, 0))
+        Dim objNew As PVPLibrary.RENVIVANReference = frm.objEngagement.arrRENVIVANPage(3).arrRENVIVANReference.Last()
+        Assert.Equal("W2_SSN", objNew.FaxDWPCode)
+        Assert.True(objNew.ID > 9008 AndAlso objNew.Left > 0)
+        Assert.Same(objNew, ssn.Tag)
+        ' Remove it again.
+        frm.RemoveReference(objNew)
+        Assert.Equal(PVPLibrary.RENVIVANReference.OperationEnum.Deleted, objNew.Operation)
+        frm.GoToPage(1)
+        ' The references grid, from its toolbar button: field names from the server, then a filter.
+        Dim lstNames As New List(Of String)
+        Dim intFiltered As Integer = -1
+        AddHandler tmrDialogs.Tick, Sub()
+                                        Dim grid As frmRefGrid = Application.OpenForms.OfType(Of frmRefGrid)().FirstOrDefault()
+                                        If grid Is Nothing OrElse Not grid.Visible OrElse intFiltered >= 0 Then Exit Sub
+                                        Dim dgv As DataGridView = grid.Controls.Find("dgvReferences", True)(0)
+                                        For Each row As DataGridViewRow In dgv.Rows
+                                            lstNames.Add(CStr(row.Cells("FaxFieldName").Value))
+                                        Next
+                                        CType(grid.Controls.Find("cmbFaxDWPCode", True)(0), ComboBox).SelectedItem = "INT_EIN"
+                                        intFiltered = CInt(grid.Controls.Find("lblFilteredRefCnt", True)(0).Text)
+                                        grid.Close()
+                                    End Sub
+        Dim lbl As Label = frm.objTB.Controls.OfType(Of Label)().Single(Function(l) CStr(l.Tag) = "References")
+        GetType(UCSPVToolbar).GetMethod("Label_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm.objTB, {lbl, EventArgs.Empty})
+        Assert.Equal({"Payer name", "Payer EIN", "Interest income"}, lstNames)
+        Assert.Equal(1, intFiltered)
+    End Sub
 End Class
