@@ -81,6 +81,7 @@ Public Class UCSPVToolbar
             AddButton("MultiMonitor", "", "multiple_monitors.gif", "Open new Source document", 24, 24, blnEnable)
             AddSeperator(10, True)
             AddButton("Delete", "", "del1.gif", "Delete Page Data", 24, 24, blnEnable)
+            AddButton("StickyNote", "SN", "", "Add Sticky Note", 24, 24, blnEnable)
 
             If CommonCode.objRENVIVAN.FromServiceCenter Then
                 AddButton("References", "", "PartialPage_O.gif", "Show all references in seperate Grid", 24, 24, blnEnable)

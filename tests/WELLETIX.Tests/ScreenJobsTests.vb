@@ -180,4 +180,35 @@ Public Class ScreenJobsTests
         Assert.Equal({"Payer name", "Payer EIN", "Interest income"}, lstNames)
         Assert.Equal(1, intFiltered)
     End Sub
+
+    Private Shared Function AllControls(ByVal ctl As Control) As IEnumerable(Of Control)
+        Return ctl.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(AllControls(c)))
+    End Function
+
+    ''' <summary>The sticky notes of page 1 as the server holds them.</summary>
+    Private Function ServerNotes() As PVPLibrary.RENVIVANReference()
+        Dim eng As PVPLibrary.Engagement = New EvriFen.SPVerification With {.SetUrl = url}.PopulateEngagement("s-3", 7, 1001)
+        Return eng.arrRENVIVANPage(1).arrRENVIVANReference.Where(Function(r) r IsNot Nothing AndAlso r.RefType = PVPLibrary.RENVIVANReference.ReferenceTypeEnum.StickyNote).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub StickyNoteIsPlacedEditedDeletedAndSavedWithTheEngagement()
+        Dim lbl As Label = frm.objTB.Controls.OfType(Of Label)().Single(Function(l) CStr(l.Tag) = "StickyNote")
+        GetType(UCSPVToolbar).GetMethod("Label_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm.objTB, {lbl, EventArgs.Empty})
+        Dim objPB As Control = frm.objSD.Controls.Find("PictureBox1", True)(0)
+        Raise(objPB, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 300, 500, 0))
+        Dim note As UCSPVStickyNote = objPB.Controls.OfType(Of UCSPVStickyNote)().Single()
+        Application.DoEvents()
+        Dim txt As TextBox = AllControls(note).OfType(Of TextBox)().Single()
+        txt.Text = "Call the client about box 3"
+        Raise(txt, "OnLeave", EventArgs.Empty)
+        Dim objRef As PVPLibrary.RENVIVANReference = note.Tag
+        Assert.Equal("Call the client about box 3", objRef.Value)
+        frm.SaveData()
+        Assert.Equal("Call the client about box 3", ServerNotes().Single().Value)
+        frm.RemoveReference(frm.objEngagement.arrRENVIVANPage(1).arrRENVIVANReference.Single(Function(r) r IsNot Nothing AndAlso r.RefType = PVPLibrary.RENVIVANReference.ReferenceTypeEnum.StickyNote))
+        Assert.Empty(objPB.Controls.OfType(Of UCSPVStickyNote)())
+        frm.SaveData()
+        Assert.Empty(ServerNotes())
+    End Sub
 End Class
