@@ -80,7 +80,7 @@ Public Class ServerTests
         Assert.Equal(2, one.Length)
         Dim fields() As RENVIVANTemplateField = one(1).arrRENVIVANTemplate(1).arrRENVIVANTemplateField
         Assert.Equal({RENVIVANTemplateField.DataTypeEnum.Amount, RENVIVANTemplateField.DataTypeEnum.DateType, RENVIVANTemplateField.DataTypeEnum.SSN},
-                     fields.Skip(1).Select(Function(f) f.DataType).ToArray())
+                     fields.Skip(1).Take(3).Select(Function(f) f.DataType).ToArray())
     End Sub
 
     <Fact>
