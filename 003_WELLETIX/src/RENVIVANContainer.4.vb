@@ -129,14 +129,17 @@ Partial Public Class RENVIVANContainer
 
     ''' <summary>
     ''' The index of the first later page that still holds a reference to check, or the current
-    ''' page index when there is none.
+    ''' page index when there is none. That page's first such reference in display order is kept in
+    ''' objNextReference, which Timer_PageChange selects once the page is shown.
     ''' </summary>
     Private Function GetNextPageWithUncertainRef() As Integer
         For intPage As Integer = intSelectedPageIndex + 1 To UBound(objEngagement.arrRENVIVANPage)
             With objEngagement.arrRENVIVANPage(intPage)
                 If .IsDeleted <> "Y" And .IsPermanentlyDeleted <> "Y" And Not .IsSuperseded And Not .arrRENVIVANReference Is Nothing Then
+                    DoSortNew(.arrRENVIVANReference)
                     For intRef As Integer = 1 To UBound(.arrRENVIVANReference)
                         Dim objRef As RENVIVANReference = .arrRENVIVANReference(intRef)
+                        objNextReference = objRef
                         If objRef.Operation <> RENVIVANReference.OperationEnum.Deleted And objRef.RefType <> RENVIVANReference.ReferenceTypeEnum.Comment Then
                             If objRENVIVAN.OperationType <> OperationTypeEnum.DataEntry Then
                                 If objRef.UnCertainChar > 0 And objRef.Verified = "N" Or (objRef.Dignostics <> "" And objRef.ForCorrection = "Y") Then Return intPage
@@ -148,6 +151,7 @@ Partial Public Class RENVIVANContainer
                 End If
             End With
         Next
+        objNextReference = Nothing
         Return intSelectedPageIndex
     End Function
 
