@@ -105,7 +105,7 @@ Public Class frmMessage
       End If
       ' With an Excel path on drive C: and a ".xlsm" workbook, this gives
       ' "C:\SampleFileFolder\SampleFile.xlsm".
-      destinationFolder = IO.Path.GetPathRoot(Globals.ThisAddIn.Application.Path) & "SampleFileFolder\SampleFile" + strExtension
+      destinationFolder = IO.Path.Combine(IO.Path.GetPathRoot(Globals.ThisAddIn.Application.Path), "SampleFileFolder", "SampleFile" + strExtension)
       Dim file As New System.IO.FileInfo(destinationFolder)
       If file.Exists Then
         Try

@@ -1,9 +1,11 @@
+Imports System.IO
 Imports Xunit
 Imports XL = Microsoft.Office.Interop.Excel
 
 ''' <summary>
 ''' Job 4, Validate: the ribbon's Validate button checks the template's LB fields and shows frmMessage: a cell that
-''' holds two fields is not valid, a template of single fields is.
+''' holds two fields is not valid, a template of single fields is. Its Generate Sample saves a copy with each field
+''' replaced by 10 as SampleFileFolder/SampleFile at the root of Excel's drive and opens it.
 ''' </summary>
 <Collection("Jobs")>
 Public Class ValidateTests
@@ -14,13 +16,13 @@ Public Class ValidateTests
         f = fixture
     End Sub
 
-    Private Function Validate() As String
+    Private Function Validate(Optional button As String = "Button2") As String
         Dim shown As String = Nothing
         f.PlayUser(Sub() f.Host.Click(f.Host.RibbonControl("Validate")),
                    Sub(form, messages)
                        If form.Name = "frmMessage" AndAlso f.Once(form) Then
                            shown = JobsFixture.Find(Of Label)(form, "lblMessage").Text
-                           JobsFixture.Press(form, "Button2")
+                           JobsFixture.Press(form, button)
                        End If
                    End Sub)
         Return shown
@@ -40,6 +42,38 @@ Public Class ValidateTests
                 sheet.Range("B3").Value = "LB(""W2.002_CY"")"
                 Assert.StartsWith("Data is Valid.", Validate())
                 book.Close(False)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub GenerateSampleSavesACopyWithTheFieldsReplacedAndOpensIt()
+        Dim sample = Path.Combine(Path.GetPathRoot(AppDomain.CurrentDomain.BaseDirectory), "SampleFileFolder", "SampleFile.xlsx")
+        f.Run(
+            Sub()
+                f.Logout()
+                Dim book = f.OpenBook()
+                Dim original = book.FullName
+                Assert.Empty(f.Login("admin@demo.example", "Admin#2015"))
+                Dim sheet As XL.Worksheet = book.ActiveSheet
+                sheet.Range("B2").Value = "LB(""W2.001_CY"")"
+                sheet.Range("B3").Formula = "=LB(""W2.002_CY"")*2"
+                Assert.StartsWith("Data is Valid.", Validate("Button1"))
+                Dim opened = f.Host.ExcelApplication.ActiveWorkbook
+                Assert.Equal(sample, opened.FullName)
+                Assert.Equal("Validate", f.EnabledButtons().Replace("Logout,", ""))
+                Dim copy As XL.Worksheet = opened.Worksheets("Sheet1")
+                Assert.Equal("10", copy.Range("B2").Formula)
+                Assert.Equal("=10*2", copy.Range("B3").Formula)
+                For Each open As XL.Workbook In f.Host.ExcelApplication.Workbooks
+                    open.Close(False)
+                Next
+                Dim maker As New XL.Application()
+                Dim kept = maker.Workbooks.Open(original)
+                Assert.Equal("=LB(""W2.002_CY"")*2", kept.Worksheets("Sheet1").Range("B3").Formula)
+                Assert.DoesNotContain("SampleGeneration", CType(kept.CustomDocumentProperties, IEnumerable).Cast(Of Object)().Select(Function(p) CStr(p.Name)))
+                kept.Close(False)
+                File.Delete(sample)
+                Directory.Delete(Path.GetDirectoryName(sample))
             End Sub)
     End Sub
 
