@@ -239,15 +239,16 @@ Public Class VerificationJobsTests
             frm.NextPage()
             Ctl(Of ComboBox)(frm.objIV, "cmbSuperSeded").SelectedValue = 1
             Assert.True(frm.objEngagement.arrRENVIVANPage(2).IsSuperseded)
-            ' Page 3 is reviewed (the options dialog asks once, kept in the user's settings file) and sent for data entry.
+            ' Page 3, the last, is reviewed (the options dialog asks once, kept in the user's settings file) and sent for
+            ' data entry.
             frm.NextPage()
             objOnDialog = Function(dlg As Form)
-                              Ctl(Of RadioButton)(dlg, "RbtnDoNot").Checked = True
+                              Ctl(Of RadioButton)(dlg, "RbtnMoveNext").Checked = True
                               Ctl(Of Button)(dlg, "btnOk").PerformClick()
                               Return True
                           End Function
             Ctl(Of CheckBox)(frm.objIV, "chkReview").CheckState = CheckState.Checked
-            Assert.Contains("DoNotMoveNext", File.ReadAllText(Path.Combine(strArea, "WELLETIX_PageSettings_demo.xml")))
+            Assert.Contains(">MoveNext<", File.ReadAllText(Path.Combine(strArea, "WELLETIX_PageSettings_demo.xml")))
             Assert.Equal(3, frm.SelectedPageIndex)
             ' Each page shows its own review mark.
             frm.PreviousPage()
@@ -267,6 +268,23 @@ Public Class VerificationJobsTests
             Assert.True(objEng.arrRENVIVANPage(2).IsSuperseded)
             Assert.Equal(7, objEng.arrRENVIVANPage(3).ReviewedBySP)
             Assert.Equal(2, CInt(objEng.arrRENVIVANPage(3).Status))
+
+            ' At the next start the saved option is read back: reviewing page 1 asks nothing and moves on; the Reviewed
+            ' link shows the option.
+            Close(frm)
+            frm = Start()
+            frm.FirstPage()
+            Dim lstShown As New List(Of Boolean)
+            objOnDialog = Function(dlg As Form)
+                              lstShown.Add(Ctl(Of RadioButton)(dlg, "RbtnMoveNext").Checked)
+                              Ctl(Of Button)(dlg, "btnCancel").PerformClick()
+                              Return True
+                          End Function
+            Ctl(Of CheckBox)(frm.objIV, "chkReview").CheckState = CheckState.Checked
+            Assert.Equal(2, frm.SelectedPageIndex)
+            Assert.Empty(lstShown)
+            frm.objIV.GetType().GetMethod("lblReviewed_LinkClicked", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm.objIV, New Object() {frm.objIV, Nothing})
+            Assert.Equal({True}, lstShown)
         Finally
             Close(frm)
         End Try
