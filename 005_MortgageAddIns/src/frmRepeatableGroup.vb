@@ -171,7 +171,7 @@ Public Class frmRepeatableGroup
 
             Dim objvalidaterepeatablegroup As New Add_Ins_Helper.ValidateReptableGroup
             Dim strReptableGroupname As String = Nothing
-            strReptableGroupname = objvalidaterepeatablegroup.ValidateRangeName(Trim(Me.txtrange.Text), Globals.ThisAddIn.Application.ActiveSheet.Name)
+            strReptableGroupname = objvalidaterepeatablegroup.ValidateRangeName(Replace(Trim(Me.txtrange.Text), "$", ""), Globals.ThisAddIn.Application.ActiveSheet.Name)
             If objvalidaterepeatablegroup.ValidateName(Trim(Me.txtName.Text)) AndAlso strReptableGroupname Is Nothing Then
                 Dim targetRange As Excel.Range = Me.worksheet.Range(Me.txtrange.Text)
                 Try
@@ -234,7 +234,7 @@ Public Class frmRepeatableGroup
 
                     Dim objvalidaterepeatablegroup As New Add_Ins_Helper.ValidateReptableGroup
                     Dim strReptableGroupname As String = Nothing
-                    strReptableGroupname = objvalidaterepeatablegroup.ValidateRangeName(Trim(Me.txtrange.Text), Globals.ThisAddIn.Application.ActiveSheet.Name)
+                    strReptableGroupname = objvalidaterepeatablegroup.ValidateRangeName(Replace(Trim(Me.txtrange.Text), "$", ""), Globals.ThisAddIn.Application.ActiveSheet.Name)
                     If objvalidaterepeatablegroup.ValidateName(Trim(Me.txtName.Text)) AndAlso strReptableGroupname Is Nothing Then
                         formResult = Me.txtName.Text
                         Dim targetRange As Excel.Range = Me.worksheet.Range(Me.txtrange.Text)

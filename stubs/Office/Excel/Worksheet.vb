@@ -119,6 +119,12 @@ Namespace Microsoft.Office.Interop.Excel
                     Case XlSheetVisibility.xlSheetVeryHidden : X.Visibility = XLWorksheetVisibility.VeryHidden
                     Case Else : X.Visibility = XLWorksheetVisibility.Visible
                 End Select
+                ' Hiding the active sheet activates the next visible sheet (or the last one before it), as Excel does.
+                If X.Visibility <> XLWorksheetVisibility.Visible AndAlso _book.ActiveSheet Is Me Then
+                    Dim shown = _book.OrderedSheets().Where(Function(s) s.Visibility = XLWorksheetVisibility.Visible).ToList()
+                    Dim [next] = If(shown.FirstOrDefault(Function(s) s.Position > X.Position), shown.LastOrDefault())
+                    If [next] IsNot Nothing Then _book.SetActiveSheet(_book.Wrap([next]))
+                End If
             End Set
         End Property
 
