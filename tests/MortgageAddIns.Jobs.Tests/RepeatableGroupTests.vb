@@ -24,7 +24,8 @@ Public Class RepeatableGroupTests
         Assert.Empty(f.Login("admin@demo.example", "Admin#2015"))
         ' The add-in's display timer loads the workbook's groups 100 ms after the login; a user is slower than that.
         Dim timer = DirectCast(JobsFixture.Field(f.Host.AddIn, "timerDisplay"), Timer)
-        While timer.Enabled
+        Dim giveUp = DateTime.Now.AddSeconds(5)
+        While timer.Enabled AndAlso DateTime.Now < giveUp
             Application.DoEvents()
             Threading.Thread.Sleep(20)
         End While
