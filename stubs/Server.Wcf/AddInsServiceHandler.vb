@@ -140,14 +140,17 @@ Public Class AddInsServiceHandler
     End Sub
 
     ''' <summary>
-    ''' The saved design as ucRefreshToolbar reads it: 0 cells, 1 repeatable groups, 2 formulas, 3 formula cells, 4
-    ''' comments. Only the template's latest version is kept.
+    ''' The saved design as ucRefreshToolbar reads it: 0 cells, 1 repeatable groups, 2 formulas (their address, row and
+    ''' column named CellAddress, CellRow, CellColumn), 3 formula cells, 4 comments. Only the latest version is kept.
     ''' </summary>
     Public Function GetTemplateDesignData(ByVal intTemplateID As Integer, ByVal intVersionID As Integer) As DataSet
         Dim strFilter As String = "TemplateID=" & intTemplateID
+        Dim dtFormulas As DataTable = objStore.Query("TemplateFormulas", strFilter, Nothing, "FormulaID")
+        dtFormulas.Columns("FormulaAddress").ColumnName = "CellAddress"
+        dtFormulas.Columns("FormulaCellRow").ColumnName = "CellRow"
+        dtFormulas.Columns("FormulaCellColumn").ColumnName = "CellColumn"
         Return NewDataSet(objStore.Query("TemplateCells", strFilter, Nothing, "TemplateDesignID"), objStore.Query("RepeatableGroups", strFilter, Nothing, "RepeatableGroupID"), _
-                          objStore.Query("TemplateFormulas", strFilter, Nothing, "FormulaID"), objStore.Query("TemplateFormulaCells", strFilter, Nothing, "FormulaID"), _
-                          objStore.Query("TemplateComments", strFilter))
+                          dtFormulas, objStore.Query("TemplateFormulaCells", strFilter, Nothing, "FormulaID"), objStore.Query("TemplateComments", strFilter))
     End Function
 
 #End Region
@@ -277,18 +280,23 @@ Public Class AddInsServiceHandler
     End Function
 
     ''' <summary>
-    ''' 0 the latest output fields, 1 the same as fax-code data, 2 the output file of SubmissionQueueID (row 0) and of
-    ''' the latest submission (row 1).
+    ''' 0 the latest output fields of the files the output of SubmissionQueueID did not read (the add-in adds them to
+    ''' the workbook's values), 1 all the latest output fields as fax-code data (the formulas are written anew from
+    ''' them), 2 the output file of SubmissionQueueID (row 0) and of the latest submission (row 1).
     ''' </summary>
     Public Function GetUpdatedOutputFaxFormData(ByVal ApplicationID As Integer, ByVal SubmissionQueueID As Integer) As DataSet
         Dim intLatest As Integer = LatestOutput(ApplicationID)
+        Dim strNewFiles As String = OutputFilter(ApplicationID, intLatest)
+        For Each drRead As DataRow In objStore.Query("OutputFields", OutputFilter(ApplicationID, SubmissionQueueID)).DefaultView.ToTable(True, "ApplicationFileID").Rows
+            strNewFiles &= " AND ApplicationFileID<>" & drRead("ApplicationFileID")
+        Next
         Dim dtFiles As New DataTable("OutputFile")
         dtFiles.Columns.Add("OutputFileNo", GetType(Integer))
         For Each intQueue As Integer In New Integer() {SubmissionQueueID, intLatest}
             Dim arrRows() As DataRow = objStore.Data.Tables("Submissions").Select("SubmissionQueueID=" & intQueue)
             dtFiles.Rows.Add(If(arrRows.Length = 0, 1, arrRows(0)("OutputFileNo")))
         Next
-        Return NewDataSet(objStore.Query("OutputFields", OutputFilter(ApplicationID, intLatest), Nothing, "ApplicationFaxFormFieldID"), _
+        Return NewDataSet(objStore.Query("OutputFields", strNewFiles, Nothing, "ApplicationFaxFormFieldID"), _
                           objStore.Query("OutputFields", OutputFilter(ApplicationID, intLatest), "FaxCodeData", "ApplicationFaxFormFieldID"), dtFiles)
     End Function
 

@@ -110,7 +110,8 @@ Public Class AddInsTests
         Assert.Equal(2, objSupport.IsOutputFaxFormDataUpdated(501, 1))
         Assert.Equal(0, objSupport.IsOutputFaxFormDataUpdated(501, 2))
         Dim dsFaxData As DataSet = objSupport.GetUpdatedOutputFaxFormData(501, 1)
-        Assert.Equal("53040.00", dsFaxData.Tables(0).Select("FaxDWPCodeYear='W2.001_CY'")(0)("FFValue"))
+        Assert.Equal("2.51", dsFaxData.Tables(0).Rows.Cast(Of DataRow)().Single()("FFValue"))
+        Assert.Equal(7, dsFaxData.Tables(1).Rows.Count)
         Assert.Equal(2, dsFaxData.Tables(2).Rows.Count)
         Assert.Equal(0, objSupport.GetBackDatedOutputFaxFormData(501, 1).Tables.Count)
     End Sub

@@ -44,7 +44,7 @@ Public Class AddDocumentTests
                     Dim row = store.Tables("Files").Select("ApplicationID=501 AND FileName='" & IO.Path.GetFileName(picked) & "'").Single()
                     Assert.Equal(IO.File.ReadAllBytes(picked), IO.File.ReadAllBytes(CStr(row("StoredPath"))))
                 Next
-                Assert.Equal(3, CInt(store.Tables("Applications").Select("ApplicationID=501").Single()("FileCount")))
+                Assert.Equal(4, CInt(store.Tables("Applications").Select("ApplicationID=501").Single()("FileCount")))
                 Assert.Contains(store.Tables("Submissions").Select("ApplicationID=501 AND ActionID=5"), Function(s) CInt(s("FilesAddedCount")) = 2)
                 book.Close(False)
             End Sub)

@@ -1,0 +1,102 @@
+Imports System.Reflection
+Imports Microsoft.Office.Core
+Imports Telerik.WinControls.UI
+Imports Xunit
+Imports XL = Microsoft.Office.Interop.Excel
+
+''' <summary>
+''' Job 8, Refresh: the interval worker's check finds output data on AddInsService.svc newer than the workbook's
+''' SubmissionQueueID and shows the refresh pane; its Refresh button writes the fields, formulas, comments and document
+''' lists into the workbook and takes the new SubmissionQueueID.
+''' </summary>
+<Collection("Jobs")>
+Public Class RefreshTests
+
+    Private ReadOnly f As JobsFixture
+
+    Public Sub New(fixture As JobsFixture)
+        f = fixture
+    End Sub
+
+    <Fact>
+    Public Sub NewerOutputDataShowsThePaneAndRefreshWritesTheWorkbook()
+        f.Run(
+            Sub()
+                f.Logout()
+                Dim book = f.Host.OpenWorkbook(OutputBook())
+                Assert.Empty(f.Login("user@demo.example", "User#2015"))
+                Dim pane = f.Host.TaskPanes().Where(Function(p) p.Title = "Information").Last()
+                Assert.False(pane.Visible)
+                IntervalTick()
+                Assert.True(pane.Visible)
+                Dim shown = f.PlayUser(Sub() JobsFixture.Find(Of RadButton)(pane.Control, "btnRefreshData").PerformClick())
+                Assert.Empty(shown)
+                Dim sheet As XL.Worksheet = book.Worksheets("Sheet1")
+                Assert.Equal({52000.0, 6100.0, 127.91, 52127.91}, {"B2", "B3", "B4", "B6"}.Select(Function(a) CDbl(sheet.Range(a).Value)))
+                Assert.Equal("=52000.00+127.91", sheet.Range("B6").Formula)
+                Assert.StartsWith("Value : 127.91", sheet.Range("B4").Comment.Text())
+                Assert.EndsWith("=125.40+2.51", sheet.Range("B4").Comment.Text().Split({vbCr, vbLf}, StringSplitOptions.None)(0))
+                For Each a In {"B4", "B6"}
+                    Assert.Contains("Value: 2.51", sheet.Range(a).Comment.Text())
+                    Assert.Contains("File: INT-2015-B.pdf, PageNo: 1", sheet.Range(a).Comment.Text())
+                Next
+                Assert.Contains("Value: 52000.00", sheet.Range("B6").Comment.Text())
+                Dim cover As XL.Worksheet = book.Worksheets("Cover Page")
+                Assert.Equal({"1. W2-2015.pdf", "2. INT-2015-B.pdf", "1. 1099-DIV 2015"}, {"LBDoc1", "LBDoc2", "LBMissingDoc1"}.Select(Function(n) CStr(cover.Range(n).Value)))
+                Assert.Equal("Dividends reported on the 2015 return", cover.Range("LBMissingDoc1").Comment.Text())
+                Assert.Equal("2", CStr(book.CustomDocumentProperties("SubmissionQueueID").Value))
+                IntervalTick()
+                Assert.False(pane.Visible)
+                book.Close(False)
+            End Sub)
+    End Sub
+
+    ''' <summary>What the add-in's 10-second worker does at each tick (IntervalWorker_ProgressChanged): the refresh
+    ''' worker, run to its end while the add-in's thread handles its messages.</summary>
+    Private Sub IntervalTick()
+        Dim addIn = f.Host.AddIn
+        Dim flags = BindingFlags.Instance Or BindingFlags.NonPublic
+        addIn.GetType().GetMethod("RefreshWorkerStart", flags).Invoke(addIn, Nothing)
+        Dim worker = DirectCast(addIn.GetType().GetField("RefreshWorker", flags).GetValue(addIn), ComponentModel.BackgroundWorker)
+        Dim giveUp = DateTime.Now.AddSeconds(30)
+        While worker.IsBusy AndAlso DateTime.Now < giveUp
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        End While
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>The output workbook of application 501 as submission 1 left it: its fields and formula cells named
+    ''' as the template design gives them, the cover page's document lists, the loan's custom properties.</summary>
+    Private Function OutputBook() As String
+        Dim file = IO.Path.Combine(f.Folder, "Output501.xlsx")
+        Dim maker As New XL.Application()
+        Dim book = maker.Workbooks.Add()
+        Dim sheet As XL.Worksheet = book.Worksheets(1)
+        sheet.Name = "Sheet1"
+        sheet.Range("B2").Value = 52000
+        sheet.Range("B3").Value = 6100
+        sheet.Range("B4").Value = 125.4
+        sheet.Range("B2").AddComment("Value: 52000.00" & vbLf & "File: W2-2015.pdf, PageNo: 1" & vbLf & "Form Type: W-2" & vbLf & "Wages, tips, other compensation")
+        sheet.Range("B3").AddComment("Value: 6100.00" & vbLf & "File: W2-2015.pdf, PageNo: 1" & vbLf & "Form Type: W-2" & vbLf & "Federal income tax withheld")
+        sheet.Range("B4").AddComment("Value: 125.40" & vbLf & "File: W2-2015.pdf, PageNo: 2" & vbLf & "Form Type: 1099-INT" & vbLf & "Interest income")
+        sheet.Range("B6").Formula = "=52000.00+125.40"
+        sheet.Range("B6").AddComment(sheet.Range("B2").Comment.Text() & vbLf & sheet.Range("B4").Comment.Text())
+        book.Names.Add("LB_FC_W2.001.CY", "=Sheet1!$B$2")
+        book.Names.Add("LB_FC_W2.002.CY", "=Sheet1!$B$3")
+        book.Names.Add("LB_FC_INT.001.CY", "=Sheet1!$B$4")
+        book.Names.Add("LBF_1", "=Sheet1!$B$6")
+        Dim cover As XL.Worksheet = book.Worksheets.Add()
+        cover.Name = "Cover Page"
+        cover.Range("A1").Value = "Documents"
+        book.Names.Add("DocumentList", "='Cover Page'!$A$1")
+        cover.Range("A4").Value = "Missing documents"
+        book.Names.Add("MissingDocs", "='Cover Page'!$A$4")
+        book.CustomDocumentProperties.Add("SPLBFileID", False, MsoDocProperties.msoPropertyTypeString, "LBF-2015-0501")
+        book.CustomDocumentProperties.Add("SubmissionQueueID", False, MsoDocProperties.msoPropertyTypeString, "1")
+        book.SaveAs(file)
+        book.Close(False)
+        Return file
+    End Function
+
+End Class
