@@ -2,7 +2,8 @@ Imports Xunit
 
 ''' <summary>
 ''' Job 6, Add Document: frmAddNewDocs lists the picked files (AddFileToList, what the file dialog's choice feeds);
-''' Submit sends them to AddInsService.svc, which keeps both files' bytes, the file count and the submission.
+''' Submit sends them to AddInsService.svc, which keeps both files' bytes, the file count and the submission; the
+''' application is then in process, and a second Add Document is refused with nothing sent.
 ''' </summary>
 <Collection("Jobs")>
 Public Class AddDocumentTests
@@ -14,7 +15,7 @@ Public Class AddDocumentTests
     End Sub
 
     <Fact>
-    Public Sub TwoPickedFilesReachTheServerInFull()
+    Public Sub TwoPickedFilesReachTheServerInFullThenTheApplicationInProcessRefusesMore()
         f.Run(
             Sub()
                 f.Logout()
@@ -24,20 +25,22 @@ Public Class AddDocumentTests
                 IO.File.WriteAllBytes(first, Enumerable.Range(0, 3000).Select(Function(i) CByte(i Mod 251)).ToArray())
                 IO.File.WriteAllBytes(second, Enumerable.Range(0, 1500).Select(Function(i) CByte(i Mod 7)).ToArray())
                 Dim told As New List(Of String)
-                Dim shown = f.PlayUser(Sub() f.Host.Click(f.Host.RibbonControl("Add Document")),
-                                       Sub(form, messages)
-                                           If form.Name = "frmAddNewDocs" AndAlso f.Once(form) Then
-                                               form.GetType().GetMethod("AddFileToList", {GetType(String), GetType(String)}).Invoke(form, {first, "0"})
-                                               form.GetType().GetMethod("AddFileToList", {GetType(String), GetType(String)}).Invoke(form, {second, "0"})
-                                               JobsFixture.Press(form, "btnSubmit")
-                                           ElseIf form.Name = "AddDocMessage" AndAlso f.Once(form) Then
-                                               told.Add(JobsFixture.Find(Of Label)(form, "lblMessage").Text.Trim())
-                                               form.BeginInvoke(New Action(AddressOf form.Close))
-                                           ElseIf form.Name = "frmAddNewDocs" AndAlso told.Count > 0 AndAlso f.Once(form, "close") Then
-                                               form.BeginInvoke(New Action(AddressOf form.Close))
-                                           End If
-                                       End Sub)
-                Assert.Empty(shown)
+                Dim addDocument = Function(files As String()) f.PlayUser(
+                    Sub() f.Host.Click(f.Host.RibbonControl("Add Document")),
+                    Sub(form, messages)
+                        If form.Name = "frmAddNewDocs" AndAlso f.Once(form) Then
+                            For Each picked In files
+                                form.GetType().GetMethod("AddFileToList", {GetType(String), GetType(String)}).Invoke(form, {picked, "0"})
+                            Next
+                            JobsFixture.Press(form, "btnSubmit")
+                        ElseIf form.Name = "AddDocMessage" AndAlso f.Once(form) Then
+                            told.Add(JobsFixture.Find(Of Label)(form, "lblMessage").Text.Trim())
+                            form.BeginInvoke(New Action(AddressOf form.Close))
+                        ElseIf form.Name = "frmAddNewDocs" AndAlso told.Count > 0 AndAlso f.Once(form, "close") Then
+                            form.BeginInvoke(New Action(AddressOf form.Close))
+                        End If
+                    End Sub)
+                Assert.Empty(addDocument({first, second}))
                 Assert.Equal({"File(s) added successfully."}, told)
                 Dim store = f.Server.Store.Data
                 For Each picked In {first, second}
@@ -46,6 +49,16 @@ Public Class AddDocumentTests
                 Next
                 Assert.Equal(4, CInt(store.Tables("Applications").Select("ApplicationID=501").Single()("FileCount")))
                 Assert.Contains(store.Tables("Submissions").Select("ApplicationID=501 AND ActionID=5"), Function(s) CInt(s("FilesAddedCount")) = 2)
+
+                ' The submission put the application in process on the server: more files are refused, and none is sent.
+                Dim late = IO.Path.Combine(f.Folder, "late.pdf"), submissions = store.Tables("Submissions").Rows.Count
+                IO.File.WriteAllBytes(late, {1, 2, 3})
+                told.Clear()
+                Assert.Empty(addDocument({late}))
+                Assert.Equal({"This application is currently in process!"}, told)
+                Assert.Empty(store.Tables("Files").Select("FileName='late.pdf'"))
+                Assert.Equal(3, CInt(store.Tables("Applications").Select("ApplicationID=501").Single()("FileCount")))
+                Assert.Equal(submissions, store.Tables("Submissions").Rows.Count)
                 book.Close(False)
             End Sub)
     End Sub

@@ -6,7 +6,7 @@ Imports XL = Microsoft.Office.Interop.Excel
 ''' <summary>
 ''' Job 2, the template designer pane: Design Template shows the pane with the account's tax years and the forms and
 ''' fields of the year from AddInsService.svc; a search marks the field; Insert Field writes its LB("code") token into
-''' the selected cell, and a field dropped onto a cell is added to what it holds.
+''' the selected cell, Copy Field puts it on the clipboard, and a field dropped onto a cell is added to what it holds.
 ''' </summary>
 <Collection("Jobs")>
 Public Class DesignerPaneTests
@@ -52,7 +52,8 @@ Public Class DesignerPaneTests
                 designer.GetType().GetMethod("rmiInsertField_MouseDown", flags).Invoke(designer, {Nothing, EventArgs.Empty})
                 Assert.Equal("LB(""W2.001_CY"")", sheet.Range("C3").Formula)
                 tree.SelectedNode = nodes.First(Function(n) n.Text = "Interest income - INT.001_CY")
-                ' Copy Field (rmiCopyField_MouseDown) is left out: Mono's X11 clipboard holds the test host at its exit.
+                designer.GetType().GetMethod("rmiCopyField_MouseDown", flags).Invoke(designer, {Nothing, EventArgs.Empty})
+                Assert.Equal("LB(""INT.001_CY"")", Clipboard.GetText())
 
                 ' The drop: the tree's drag sets the flag once Excel has written the dropped text into the cell.
                 f.Host.AddIn.GetType().GetField("dragTriggered", flags).SetValue(f.Host.AddIn, True)
