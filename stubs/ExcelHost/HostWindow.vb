@@ -138,6 +138,13 @@ Public Class HostWindow
     ''' <summary>The cells from A1 to a little past the used range (at most 500 rows and 50 columns), with each
     ''' cell's shown text, fill and comment.</summary>
     Private Sub ShowCells(sheet As XL.Worksheet)
+        ' Rebuilding the grid moves its current cell (to A1); that is no user's choice, so Excel's active cell stays.
+        RemoveHandler _grid.CellEnter, AddressOf CellEntered
+        ShowCellsOf(sheet)
+        AddHandler _grid.CellEnter, AddressOf CellEntered
+    End Sub
+
+    Private Sub ShowCellsOf(sheet As XL.Worksheet)
         _grid.Rows.Clear()
         _grid.Columns.Clear()
         If sheet Is Nothing Then Return
@@ -167,9 +174,7 @@ Public Class HostWindow
         Next
         Dim active = _host.ExcelApplication.ActiveCell
         If active IsNot Nothing AndAlso active.Row <= rows AndAlso active.Column <= cols Then
-            RemoveHandler _grid.CellEnter, AddressOf CellEntered
             _grid.CurrentCell = _grid.Rows(active.Row - 1).Cells(active.Column - 1)
-            AddHandler _grid.CellEnter, AddressOf CellEntered
         End If
     End Sub
 
