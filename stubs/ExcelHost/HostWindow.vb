@@ -60,6 +60,8 @@ Public Class HostWindow
         Catch ex As Exception
             MessageBox.Show(Me, ex.Message, control.Label)
         End Try
+        ' The click's dialogs have ended; Mono leaves this window disabled after a modal dialog that ended by hiding.
+        Enabled = True
         _dirty = True
         RefreshAll()
     End Sub

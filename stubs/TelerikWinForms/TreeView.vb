@@ -287,11 +287,13 @@ Namespace Telerik.WinControls.UI
         End Function
 
         ''' <summary>
-        ''' Handles a mouse-down on the tree: raises NodeMouseDown for the node under the mouse. True where there is one.
+        ''' Handles a mouse-down on the tree: selects the node under the mouse (not on its expander; either button, so a
+        ''' node's menu and a drag from it act on the selected node) and raises NodeMouseDown. True where there is one.
         ''' </summary>
         Protected Friend Overridable Function ProcessMouseDown(ByVal e As MouseEventArgs) As Boolean
             Dim node As RadTreeNode = GetNodeAt(e.Location)
             If node Is Nothing Then Return False
+            If _tree.HitTest(e.Location).Location <> TreeViewHitTestLocations.PlusMinus Then _tree.SelectedNode = node
             _tree.RaiseNodeMouseDown(New RadTreeViewMouseEventArgs(node, e))
             Return True
         End Function
