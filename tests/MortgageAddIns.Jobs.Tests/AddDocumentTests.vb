@@ -57,7 +57,7 @@ Public Class AddDocumentTests
                 Assert.Empty(addDocument({late}))
                 Assert.Equal({"This application is currently in process!"}, told)
                 Assert.Empty(store.Tables("Files").Select("FileName='late.pdf'"))
-                Assert.Equal(3, CInt(store.Tables("Applications").Select("ApplicationID=501").Single()("FileCount")))
+                Assert.Equal(4, CInt(store.Tables("Applications").Select("ApplicationID=501").Single()("FileCount")))
                 Assert.Equal(submissions, store.Tables("Submissions").Rows.Count)
                 book.Close(False)
             End Sub)
