@@ -6,8 +6,8 @@ Imports XL = Microsoft.Office.Interop.Excel
 
 ''' <summary>
 ''' Job 8, Refresh: the interval worker's check finds output data on AddInsService.svc newer than the workbook's
-''' SubmissionQueueID and shows the refresh pane; its Refresh button writes the fields, formulas, comments and document
-''' lists into the workbook and takes the new SubmissionQueueID.
+''' SubmissionQueueID and shows the refresh pane; its Refresh button adds the new document's fields (and a block of its
+''' repeatable group), writes the formulas anew, the comments and the document lists, and takes the new SubmissionQueueID.
 ''' </summary>
 <Collection("Jobs")>
 Public Class RefreshTests
@@ -41,6 +41,9 @@ Public Class RefreshTests
                     Assert.Contains("File: INT-2015-B.pdf, PageNo: 1", sheet.Range(a).Comment.Text())
                 Next
                 Assert.Contains("Value: 52000.00", sheet.Range("B6").Comment.Text())
+                Assert.Equal("=Sheet1!$A$11:$B$11", book.Names.Item("LB_RG_Interest_20_2_2").RefersTo)
+                Assert.Equal({"Interest", "2.51", "Total"}, {"A11", "B11", "A13"}.Select(Function(a) CStr(sheet.Range(a).Value)))
+                Assert.Contains("File: INT-2015-B.pdf, PageNo: 1", sheet.Range("B11").Comment.Text())
                 Dim cover As XL.Worksheet = book.Worksheets("Cover Page")
                 Assert.Equal({"1. W2-2015.pdf", "2. INT-2015-B.pdf", "1. 1099-DIV 2015"}, {"LBDoc1", "LBDoc2", "LBMissingDoc1"}.Select(Function(n) CStr(cover.Range(n).Value)))
                 Assert.Equal("Dividends reported on the 2015 return", cover.Range("LBMissingDoc1").Comment.Text())
@@ -81,6 +84,11 @@ Public Class RefreshTests
         sheet.Range("B3").AddComment("Value: 6100.00" & vbLf & "File: W2-2015.pdf, PageNo: 1" & vbLf & "Form Type: W-2" & vbLf & "Federal income tax withheld")
         sheet.Range("B4").AddComment("Value: 125.40" & vbLf & "File: W2-2015.pdf, PageNo: 2" & vbLf & "Form Type: 1099-INT" & vbLf & "Interest income")
         sheet.Range("B6").Formula = "=52000.00+125.40"
+        sheet.Range("A10").Value = "Interest"
+        sheet.Range("B10").Value = 125.4
+        sheet.Range("B10").AddComment(sheet.Range("B4").Comment.Text())
+        book.Names.Add("LB_RG_Interest_20_1_1", "=Sheet1!$A$10:$B$10")
+        sheet.Range("A12").Value = "Total"
         sheet.Range("B6").AddComment(sheet.Range("B2").Comment.Text() & vbLf & sheet.Range("B4").Comment.Text())
         book.Names.Add("LB_FC_W2.001.CY", "=Sheet1!$B$2")
         book.Names.Add("LB_FC_W2.002.CY", "=Sheet1!$B$3")

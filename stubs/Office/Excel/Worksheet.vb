@@ -222,6 +222,7 @@ Namespace Microsoft.Office.Interop.Excel
 
         Friend Function Resolve(reference As Object) As Range
             If TypeOf reference Is Range Then Return DirectCast(reference, Range)
+            If TypeOf reference Is Name Then Return DirectCast(reference, Name).RefersToRange ' a Name stands for its cells
             Return RangeAddress.Resolve(Me, CStr(reference))
         End Function
 
