@@ -26,8 +26,8 @@ Public Class AddInsTests
         Dim dsForms As DataSet = objSupport.PopulateForms(dtYears.Rows(1)("TaxYear"), TemplateDesignerData.intAccountid)
         Assert.Equal(4, dsForms.Tables.Count)
         Assert.Equal(2, dsForms.Tables(0).DefaultView.ToTable(True, "FaxFormID", "FAXFORMNAME").Rows.Count)
-        Assert.Single(dsForms.Tables(0).Select("faxdwpcodeyear='W2.001_CY'"))
-        Assert.Single(dsForms.Tables(1).Select("faxdwpcodeyear='W2.001_PY'"))
+        Assert.Single(dsForms.Tables(0).Select("faxdwpcodeyear='W2.001.CY'"))
+        Assert.Single(dsForms.Tables(1).Select("faxdwpcodeyear='W2.001.PY'"))
         Assert.Single(dsForms.Tables(2).Rows)
     End Sub
 
@@ -53,14 +53,14 @@ Public Class AddInsTests
         Dim intGroupID As Integer = New ValidateReptableGroup().ReturnRepeatableGroupid("B11", dsGroups, "Sheet1")
         Assert.True(intGroupID > 0)
 
-        objDesign.AddTemplateDesignerData("B11", 11, 2, "LB(""W2.001_CY"")", "LB(""W2.001_CY"")", intGroupID, "Sheet1", "", "16777215")
-        objDesign.AddFormulaData("=B11*2", "D11", 11, 4, "Sheet1", 1, "B11", 11, 2, "LB(""W2.001_CY"")", intGroupID, "Sheet1", intGroupID, "", "", "", "")
+        objDesign.AddTemplateDesignerData("B11", 11, 2, "LB(""W2.001.CY"")", "LB(""W2.001.CY"")", intGroupID, "Sheet1", "", "16777215")
+        objDesign.AddFormulaData("=B11*2", "D11", 11, 4, "Sheet1", 1, "B11", 11, 2, "LB(""W2.001.CY"")", intGroupID, "Sheet1", intGroupID, "", "", "", "")
         objDesign.AddCommentData("B11", 11, 2, "Sheet1", "wages", intGroupID)
         objSupport.SaveTemplateDesign(intTemplateID, objDesign.GetTemplateDesignerDataset())
 
         Dim dsSaved As DataSet = objSupport.GetTemplateDesignData(intTemplateID, 1)
         Dim drCell As DataRow = dsSaved.Tables(0).Rows.Cast(Of DataRow).Single()
-        Assert.Equal("LB(""W2.001_CY"")", drCell("CellData"))
+        Assert.Equal("LB(""W2.001.CY"")", drCell("CellData"))
         Assert.Equal(10, drCell("FaxFormSetID"))
         Assert.Equal(intGroupID, drCell("RepeatableGroupid"))
         Assert.Equal("B10:C12", dsSaved.Tables(1).Rows(0)("Range"))

@@ -37,9 +37,9 @@ Public Class DesignerPaneTests
                 Assert.Equal("2015", years.SelectedValue.ToString())
                 Dim tree = DirectCast(JobsFixture.Field(designer, "rtvFormFields"), RadTreeView)
                 Dim nodes = AllNodes(tree.Nodes.Cast(Of RadTreeNode)()).ToList()
-                Dim wages = nodes.First(Function(n) n.Text = "Wages, tips, other compensation - W2.001_CY")
+                Dim wages = nodes.First(Function(n) n.Text = "Wages, tips, other compensation - W2.001.CY")
                 Assert.Equal("W-2", wages.Parent.Text)
-                Assert.Contains(nodes, Function(n) n.Text = "Interest income - INT.001_CY")
+                Assert.Contains(nodes, Function(n) n.Text = "Interest income - INT.001.CY")
 
                 DirectCast(JobsFixture.Field(designer, "txtSearch1"), Control).Text = wages.Text
                 DirectCast(JobsFixture.Field(designer, "btnSearch"), Button).PerformClick()
@@ -50,15 +50,15 @@ Public Class DesignerPaneTests
                 tree.SelectedNode = wages
                 Dim flags = BindingFlags.Instance Or BindingFlags.NonPublic
                 designer.GetType().GetMethod("rmiInsertField_MouseDown", flags).Invoke(designer, {Nothing, EventArgs.Empty})
-                Assert.Equal("LB(""W2.001_CY"")", sheet.Range("C3").Formula)
-                tree.SelectedNode = nodes.First(Function(n) n.Text = "Interest income - INT.001_CY")
+                Assert.Equal("LB(""W2.001.CY"")", sheet.Range("C3").Formula)
+                tree.SelectedNode = nodes.First(Function(n) n.Text = "Interest income - INT.001.CY")
                 designer.GetType().GetMethod("rmiCopyField_MouseDown", flags).Invoke(designer, {Nothing, EventArgs.Empty})
-                Assert.Equal("LB(""INT.001_CY"")", Clipboard.GetText())
+                Assert.Equal("LB(""INT.001.CY"")", Clipboard.GetText())
 
                 ' The drop: the tree's drag sets the flag once Excel has written the dropped text into the cell.
                 f.Host.AddIn.GetType().GetField("dragTriggered", flags).SetValue(f.Host.AddIn, True)
-                sheet.Range("C3").Value = "LB(""W2.002_CY"")"
-                Assert.Equal("LB(""W2.001_CY"")+LB(""W2.002_CY"")", sheet.Range("C3").Formula)
+                sheet.Range("C3").Value = "LB(""W2.002.CY"")"
+                Assert.Equal("LB(""W2.001.CY"")+LB(""W2.002.CY"")", sheet.Range("C3").Formula)
 
                 f.Host.Click(f.Host.RibbonControl("Design Template"))
                 Assert.False(pane.Visible)

@@ -30,8 +30,8 @@ Public Class RepeatableGroupTests
             Threading.Thread.Sleep(20)
         End While
         Dim sheet As XL.Worksheet = book.ActiveSheet
-        sheet.Range("B2").Value = "LB(""W2.001_CY"")"
-        sheet.Range("C2").Value = "LB(""W2.002_CY"")"
+        sheet.Range("B2").Value = "LB(""W2.001.CY"")"
+        sheet.Range("C2").Value = "LB(""W2.002.CY"")"
         f.Host.Click(f.Host.RibbonControl("Design Template"))
         Dim designer = f.Host.TaskPanes().Single(Function(p) p.Title = "GalleVik Template Designer").Control
         DirectCast(JobsFixture.Field(designer, "RadTabStrip1"), RadTabStrip).SelectItem(DirectCast(JobsFixture.Field(designer, "TabItem2"), TabItem))
@@ -132,8 +132,8 @@ Public Class RepeatableGroupTests
                               "Please select an area that doesn’t overlap with any other repeatable group."}, Group(designer, "btnAdd", "Other", 0))
                 sheet.Range("F3:G5").Select()
                 Assert.Equal({"Name Wages is already exist"}, Group(designer, "btnAdd", "Wages", 0))
-                sheet.Range("F2").Value = "LB(""W2.001_CY"")"
-                sheet.Range("G2").Value = "LB(""INT.001_CY"")"
+                sheet.Range("F2").Value = "LB(""W2.001.CY"")"
+                sheet.Range("G2").Value = "LB(""INT.001.CY"")"
                 sheet.Range("F2:G2").Select()
                 Assert.Equal({"Repeatable groups may not contain fields from more than one tax form"}, Group(designer, "btnAdd", "Mixed", 0))
                 Assert.Equal({"Wages=Sheet1!$B$2:$C$4"}, Names(book))

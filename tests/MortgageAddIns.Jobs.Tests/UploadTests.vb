@@ -23,7 +23,7 @@ Public Class UploadTests
                 Dim name = book.Name
                 Assert.Empty(f.Login("admin@demo.example", "Admin#2015"))
                 Dim sheet As XL.Worksheet = book.ActiveSheet
-                sheet.Range("B2").Value = "LB(""W2.001_CY"")"
+                sheet.Range("B2").Value = "LB(""W2.001.CY"")"
                 sheet.Range("B4").Formula = "=B2*2"
                 Dim shown = f.PlayUser(Sub() f.Host.Click(f.Host.RibbonControl("Upload")))
                 Assert.Equal({IO.Path.GetFileNameWithoutExtension(name) & " is uploaded successfully"}, shown)
@@ -33,7 +33,7 @@ Public Class UploadTests
                 Dim saved = IO.File.ReadAllBytes(CStr(template("FilePath")))
                 Assert.Equal(IO.File.ReadAllBytes(f.Host.ExcelApplication.ActiveWorkbook.FullName), saved)
                 Dim cells = store.Tables("TemplateCells").Select("TemplateID=" & template("TemplateID").ToString())
-                Assert.Contains(cells, Function(c) c("CellAddress").ToString() = "B2" AndAlso c("CellData").ToString() = "LB(""W2.001_CY"")")
+                Assert.Contains(cells, Function(c) c("CellAddress").ToString() = "B2" AndAlso c("CellData").ToString() = "LB(""W2.001.CY"")")
 
                 shown = f.PlayUser(Sub() f.Host.Click(f.Host.RibbonControl("Upload")), answer:=Function(text) "No")
                 Assert.Contains("Do you want to replace it", shown(0))

@@ -36,10 +36,10 @@ Public Class ValidateTests
                 Dim book = f.OpenBook()
                 Assert.Empty(f.Login("admin@demo.example", "Admin#2015"))
                 Dim sheet As XL.Worksheet = book.ActiveSheet
-                sheet.Range("B2").Value = "LB(""W2.001_CY"")"
-                sheet.Range("B3").Value = "LB(""W2.001_CY"")+LB(""W2.002_CY"")"
+                sheet.Range("B2").Value = "LB(""W2.001.CY"")"
+                sheet.Range("B3").Value = "LB(""W2.001.CY"")+LB(""W2.002.CY"")"
                 Assert.Equal("Data is not valid. Please Correct.", Validate())
-                sheet.Range("B3").Value = "LB(""W2.002_CY"")"
+                sheet.Range("B3").Value = "LB(""W2.002.CY"")"
                 Assert.StartsWith("Data is Valid.", Validate())
                 book.Close(False)
             End Sub)
@@ -55,8 +55,8 @@ Public Class ValidateTests
                 Dim original = book.FullName
                 Assert.Empty(f.Login("admin@demo.example", "Admin#2015"))
                 Dim sheet As XL.Worksheet = book.ActiveSheet
-                sheet.Range("B2").Value = "LB(""W2.001_CY"")"
-                sheet.Range("B3").Formula = "=LB(""W2.002_CY"")*2"
+                sheet.Range("B2").Value = "LB(""W2.001.CY"")"
+                sheet.Range("B3").Formula = "=LB(""W2.002.CY"")*2"
                 Assert.StartsWith("Data is Valid.", Validate("Button1"))
                 Dim opened = f.Host.ExcelApplication.ActiveWorkbook
                 Assert.Equal(sample, opened.FullName)
@@ -69,7 +69,7 @@ Public Class ValidateTests
                 Next
                 Dim maker As New XL.Application()
                 Dim kept = maker.Workbooks.Open(original)
-                Assert.Equal("=LB(""W2.002_CY"")*2", kept.Worksheets("Sheet1").Range("B3").Formula)
+                Assert.Equal("=LB(""W2.002.CY"")*2", kept.Worksheets("Sheet1").Range("B3").Formula)
                 Assert.DoesNotContain("SampleGeneration", CType(kept.CustomDocumentProperties, IEnumerable).Cast(Of Object)().Select(Function(p) CStr(p.Name)))
                 kept.Close(False)
                 File.Delete(sample)
