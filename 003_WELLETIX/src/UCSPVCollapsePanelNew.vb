@@ -262,7 +262,7 @@ Imports PVPLibrary
                         ' PopulateRowPanel later passes to GetRefOfControl.
                         objElement.objCtrl.Tag = objElement.ObjCtrlRef
                         'Purpose : To set the fact dwp code property of control.
-                        If LCase(objElement.objCtrl.GetType.Name) = LCase("UCRenvivanTextBox") Then
+                        If LCase(objElement.objCtrl.GetType.Name) = LCase("UCSPVTextBox") Then
                             CType(objElement.objCtrl, UCSPVTextBox).FaxDwpCode = objElement.ObjTemplateField.FaxDWPCode
                         ElseIf LCase(objElement.objCtrl.GetType.Name) = LCase("UCSPVDropDown") Then
                             CType(objElement.objCtrl, UCSPVDropDown).FaxDwpCode = objElement.ObjTemplateField.FaxDWPCode
@@ -1221,19 +1221,19 @@ Imports PVPLibrary
                     ObjCollection = ObjColPnlSub.GetControlCollection(ObjColPnlSub.ObjFaxRowArr(intFaxRowNumber).ToString) 'Block Starts here
 
                     ' A row is drawn only if at least one of its text box, drop-down or check box
-                    ' fields has a reference whose Operation is not UNCHANGED. Otherwise it is
+                    ' fields has a reference that is not deleted. Otherwise it is
                     ' flagged IsDeleted and skipped, and nothing here clears that flag.
                     Dim IsSome As Boolean = False
 
 
                     For Each ObjControl In ObjCollection
                         If Not ObjControl Is Nothing Then
-                            If LCase(ObjControl.GetType.Name) = LCase("UCRenvivanTextBox") Then
+                            If LCase(ObjControl.GetType.Name) = LCase("UCSPVTextBox") Then
 
                                 ObjControlRef = ObjPnlFaxRow.GetRefOfControl(CType(ObjControl, UCSPVTextBox).FaxDwpCode)
                                 If Not ObjControlRef Is Nothing Then
                                     If Not ObjControlRef.ObjCtrlRef Is Nothing Then
-                                        If Not ObjControlRef.ObjCtrlRef.Operation = RENVIVANReference.OperationEnum.Unaffected Then
+                                        If Not ObjControlRef.ObjCtrlRef.Operation = RENVIVANReference.OperationEnum.Deleted Then
                                             IsSome = True
                                         End If
                                     End If
@@ -1242,7 +1242,7 @@ Imports PVPLibrary
                                 ObjControlRef = ObjPnlFaxRow.GetRefOfControl(CType(ObjControl, UCSPVDropDown).FaxDwpCode)
                                 If Not ObjControlRef Is Nothing Then
                                     If Not ObjControlRef.ObjCtrlRef Is Nothing Then
-                                        If Not ObjControlRef.ObjCtrlRef.Operation = RENVIVANReference.OperationEnum.Unaffected Then
+                                        If Not ObjControlRef.ObjCtrlRef.Operation = RENVIVANReference.OperationEnum.Deleted Then
                                             IsSome = True
                                         End If
                                     End If
@@ -1251,7 +1251,7 @@ Imports PVPLibrary
                                 ObjControlRef = ObjPnlFaxRow.GetRefOfControl(CType(ObjControl, UCSPVCheckBox).FaxDwpCode)
                                 If Not ObjControlRef Is Nothing Then
                                     If Not ObjControlRef.ObjCtrlRef Is Nothing Then
-                                        If Not ObjControlRef.ObjCtrlRef.Operation = RENVIVANReference.OperationEnum.Unaffected Then
+                                        If Not ObjControlRef.ObjCtrlRef.Operation = RENVIVANReference.OperationEnum.Deleted Then
                                             IsSome = True
                                         End If
                                     End If
@@ -1310,7 +1310,7 @@ Imports PVPLibrary
 
                             If Not ObjControl Is Nothing Then
 
-                                If LCase(ObjControl.GetType.Name) = LCase("UCRenvivanTextBox") Then
+                                If LCase(ObjControl.GetType.Name) = LCase("UCSPVTextBox") Then
                                     ObjControlRef = ObjPnlFaxRow.GetRefOfControl(CType(ObjControl, UCSPVTextBox).FaxDwpCode)
                                     If Not ObjControlRef Is Nothing Then
                                         ObjTextBox = New UCSPVTextBox(ObjControlRef.ObjCtrlRef, ObjControlRef.ObjTemplateField.Width, ObjControlRef.ObjTemplateField.Height, CType(ObjControl, UCSPVTextBox).BlnMulti, CInt(ObjControlRef.ObjTemplateField.DataType), ObjControlRef.ObjTemplateField)
@@ -2002,7 +2002,7 @@ Imports PVPLibrary
                     For Each ObjControl In ObjCollection
                         If Not ObjControl Is Nothing Then
 
-                            If LCase(ObjControl.GetType.Name) = LCase("UCRenvivanTextBox") Then
+                            If LCase(ObjControl.GetType.Name) = LCase("UCSPVTextBox") Then
 
                                 ObjControlRef = ObjPnlFaxRow.GetRefOfControl(CType(ObjControl, UCSPVTextBox).FaxDwpCode)
                                 If Not ObjControlRef Is Nothing Then
@@ -2116,7 +2116,7 @@ Imports PVPLibrary
                 For Each objCtrl1 In arr
                     If Not objCtrl1 Is Nothing Then
 
-                        If LCase(objCtrl1.GetType.Name) = LCase("UCRenvivanTextBox") Then
+                        If LCase(objCtrl1.GetType.Name) = LCase("UCSPVTextBox") Then
 
 
                             ControlProperties = ObjFaxRow.GetRefOfControl(CType(objCtrl1, UCSPVTextBox).Tag.ToString.Trim)
@@ -2164,7 +2164,7 @@ Imports PVPLibrary
                 For Each objCtrl1 In arr
                     If Not objCtrl1 Is Nothing Then
 
-                        If LCase(objCtrl1.GetType.Name) = LCase("UCRenvivanTextBox") Then
+                        If LCase(objCtrl1.GetType.Name) = LCase("UCSPVTextBox") Then
 
 
                             ControlProperties = ObjFaxRow.GetRefOfControl(CType(objCtrl1, UCSPVTextBox).FaxDwpCode)

@@ -161,7 +161,7 @@ Public Class LibraryCallsTests
         Assert.Equal("Export", Xml.Linq.XElement.Load(New MemoryStream(bytes)).Name.LocalName)
         Assert.Equal(bytes, main.GetLacIDFile("SAMPLE2011.xml", 1001))
         Dim rows()() As Object = main.GetAllUltraExportFile(session, 1001, "SAMPLE2011.xml")
-        Assert.Equal(8, rows.Length)
+        Assert.Equal(12, rows.Length)
         Assert.Equal(New Object() {"INT_PAYER", "First Bank"}, rows(0))
         Dim proxy As New EvriFen.development.SPDatabaseService With {.Url = url & "spdatabaseservice.asmx"}
         Assert.Equal(bytes.Length, proxy.TransferAxFile(session, "SAMPLE2011.xml", 1001))

@@ -211,4 +211,52 @@ Public Class ScreenJobsTests
         frm.SaveData()
         Assert.Empty(ServerNotes())
     End Sub
+
+    ''' <summary>Points a field of the row at a place on the page image, as its add-reference button and a click do.</summary>
+    Private Sub PlaceReference(ByVal txt As UCSPVTextBox, ByVal x As Integer, ByVal y As Integer)
+        GetType(UCSPVTextBox).GetMethod("AddReference", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(txt, {txt, EventArgs.Empty})
+        Dim objPB As Control = frm.objSD.Controls.Find("PictureBox1", True)(0)
+        Raise(objPB, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, x, y, 0))
+        Raise(objPB, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, x, y, 0))
+    End Sub
+
+    <Fact>
+    Public Sub RowsOfAPanelAreAddedDeletedMovedToAnotherPanelAndSaved()
+        frm.GoToPage(3)
+        Dim box12 As UCSPVCollapsePanelNew = frm.objIF.ObjHtColPnl("BOX12")
+        Dim rows As Control = box12.Controls(1).Controls(1)
+        Dim RowField = Function(intRow As Integer, strCode As String) rows.Controls(intRow).Controls.OfType(Of UCSPVTextBox)().First(Function(t) t.objTemplateField.FaxDWPCode = strCode AndAlso t.Top = 0)
+        ' The two seeded rows and the blank row; a reference placed from the blank row opens row 3.
+        Assert.Equal({"D", "DD", ""}, rows.Controls.Cast(Of Control)().Select(Function(r) RowField(rows.Controls.IndexOf(r), "W2_B12_CODE").ObjTextBox.Text))
+        PlaceReference(RowField(2, "W2_B12_CODE"), 500, 690)
+        Assert.Equal(4, rows.Controls.Count)
+        Dim TypeIn = Sub(txt As TextBox, strText As String)
+                         txt.Text = strText
+                         Raise(txt, "OnValidating", New CancelEventArgs)
+                     End Sub
+        TypeIn(RowField(2, "W2_B12_CODE").ObjTextBox, "W")
+        PlaceReference(RowField(2, "W2_B12_AMT"), 650, 690)
+        TypeIn(RowField(2, "W2_B12_AMT").ObjTextBox, "310.5")
+        ' Delete row 1: its box, Delete, Yes.
+        Raise(rows.Controls(0).Controls.OfType(Of CheckBox)().Single(), "OnClick", EventArgs.Empty)
+        box12.Controls(1).Controls(0).Controls.OfType(Of Button)().Single(Function(b) b.Name = "Delete").PerformClick()
+        ' Move the seeded row 2 (now first) to box 14.
+        Raise(rows.Controls(0).Controls.OfType(Of CheckBox)().Single(), "OnClick", EventArgs.Empty)
+        Dim lstTargets As New List(Of String)
+        AddHandler tmrDialogs.Tick, Sub()
+                                        Dim dlg As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Text = "Move Items" AndAlso f.Visible)
+                                        If dlg Is Nothing OrElse lstTargets.Count > 0 Then Exit Sub
+                                        Dim tv As TreeView = dlg.Controls.OfType(Of TreeView)().Single()
+                                        lstTargets.AddRange(tv.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
+                                        tv.SelectedNode = tv.Nodes(0)
+                                        Dim btnOk As Button = dlg.Controls.OfType(Of Button)().First()
+                                        dlg.BeginInvoke(New MethodInvoker(AddressOf btnOk.PerformClick))
+                                    End Sub
+        box12.BtnMoveTo.PerformClick()
+        Assert.Equal({"Box 14"}, lstTargets)
+        frm.SaveData()
+        Dim eng As PVPLibrary.Engagement = New EvriFen.SPVerification With {.SetUrl = url}.PopulateEngagement("s-3", 7, 1001)
+        Dim lstRows As List(Of String) = eng.arrRENVIVANPage(3).arrRENVIVANReference.Where(Function(r) r IsNot Nothing AndAlso r.FaxDWPCode Like "W2_B1[24]_*").Select(Function(r) r.FaxDWPCode & " " & r.FaxRowNumber & " " & r.VerifiedValue).ToList()
+        Assert.Equal({"W2_B14_DESC 2 DD", "W2_B14_AMT 2 2,300.00", "W2_B12_CODE 4 W", "W2_B12_AMT 4 310.50"}, lstRows)
+    End Sub
 End Class
