@@ -94,6 +94,8 @@ Partial Public Class RENVIVANContainer
                 pnlMain.Controls.Add(pnlSourceDoc)
 
                 Splitter1.Dock = DockStyle.Left
+                ' Mono's Splitter keeps the width it had while docked top (the whole page); Windows sets 3.
+                Splitter1.Width = 3
                 pnlMain.Controls.Add(Splitter1)
 
                 pnlInputForm.Dock = DockStyle.Left

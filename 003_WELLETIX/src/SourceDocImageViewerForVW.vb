@@ -255,6 +255,7 @@ Public Class SourceDocImageViewerForVW
         AddHandler objLabelMain.Click, AddressOf Label_Click
         AddHandler objLabelMain.MouseEnter, AddressOf Label_MouseEnter
         AddHandler objLabelMain.MouseLeave, AddressOf Label_MouseLeave
+        AddHandler objLabelMain.Paint, AddressOf Label_Paint
         objTBSDPanel.Controls.Add(objLabelMain)
         objLabelMain.Visible = blnVisible
         intLeft += (objLabelMain.Width + 1)
@@ -892,7 +893,7 @@ Public Class SourceDocImageViewerForVW
     Private Sub Label_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
             Dim objLabel As Label = sender
-            objLabel.BorderStyle = BorderStyle.FixedSingle
+            objLabel.Invalidate()
         Catch ex As Exception
             CommonCode.WriteErrorInFile(ex, True, 0)
         End Try
@@ -900,10 +901,16 @@ Public Class SourceDocImageViewerForVW
     Private Sub Label_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
             Dim objLabel As Label = sender
-            objLabel.BorderStyle = BorderStyle.None
+            objLabel.Invalidate()
         Catch ex As Exception
             CommonCode.WriteErrorInFile(ex, True, 0)
         End Try
+    End Sub
+    ' The hover border is drawn here: under Mono a change of BorderStyle recreates the label's window, which
+    ' raised MouseLeave/MouseEnter again and again and lost clicks that came meanwhile.
+    Private Sub Label_Paint(ByVal sender As Object, ByVal e As PaintEventArgs)
+        Dim objLabel As Label = sender
+        If objLabel.ClientRectangle.Contains(objLabel.PointToClient(Cursor.Position)) Then ControlPaint.DrawBorder(e.Graphics, objLabel.ClientRectangle, SystemColors.WindowFrame, ButtonBorderStyle.Solid)
     End Sub
     ''' <summary>
     ''' ActivateMeSD runs first so every command below works on this window's document. Paging and

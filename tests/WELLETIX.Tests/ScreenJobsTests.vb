@@ -109,6 +109,7 @@ Public Class ScreenJobsTests
         ' Dual monitor layout: saved to the screen settings file and read back at the next start.
         frm.DualMonitorLoad(False)
         Assert.True(frm.blnDualMonitorMode)
+        Assert.Equal(3, frm.Controls.Find("Splitter1", True)(0).Width) ' the page image shows beside the input form
         frm.blnSaved = True
         frm.Close()
         Assert.Contains("<LastMode>DualMode</LastMode>", File.ReadAllText(Path.Combine(folder, "area", "WELLETIX_ScreenSettingsdemo.xml")))
@@ -116,6 +117,7 @@ Public Class ScreenJobsTests
         frm.Show()
         Assert.True(frm.blnDualMonitorMode)
         Assert.Equal(DockStyle.Left, frm.Controls.Find("pnlInputForm", True)(0).Dock)
+        Assert.Equal(3, frm.Controls.Find("Splitter1", True)(0).Width)
     End Sub
 
     <Fact>
