@@ -1,7 +1,7 @@
 ' The window of the program that plays Excel for a VSTO add-in: the add-in's ribbon controls (label, image, Enabled
 ' state; a click raises the control's Click), the visible task panes docked where the add-in put them, and the active
-' sheet's cells (an edit enters the text as Excel does and raises SheetChange). Closing it closes the workbooks and
-' shuts the add-in down.
+' sheet's cells (an edit or a text dropped on a cell enters the text as Excel does and raises SheetChange; the cells
+' selected are Excel's selection). Closing it closes the workbooks and shuts the add-in down.
 Imports Microsoft.Office.Core
 Imports Microsoft.Office.Tools
 Imports Microsoft.Office.Tools.Ribbon
@@ -20,6 +20,8 @@ Public Class HostWindow
     Private ReadOnly _timer As New Timer With {.Interval = 400}
     Private _shown As String
     Private _dirty As Boolean = True
+    Private _anchor As Point
+    Private _dialog As Boolean
 
     Public Sub New(host As AddInHost)
         _host = host
@@ -33,7 +35,13 @@ Public Class HostWindow
         Next
         AddHandler host.ExcelApplication.SheetChange, Sub(sh, target) _dirty = True
         AddHandler _grid.CellEndEdit, AddressOf CellEdited
-        AddHandler _grid.CellEnter, AddressOf CellEntered
+        AddHandler _grid.SelectionChanged, AddressOf CellsSelected
+        AddHandler _grid.CellMouseMove, AddressOf CellsDragged
+        ' As in Excel a click selects and typing or F2 edits: Mono's grid begins an edit on a mouse-down on the current cell.
+        AddHandler _grid.CellBeginEdit, Sub(sender, e) e.Cancel = (Control.MouseButtons = MouseButtons.Left)
+        _grid.AllowDrop = True
+        AddHandler _grid.DragEnter, Sub(sender, e) e.Effect = If(e.Data.GetDataPresent(DataFormats.Text), DragDropEffects.Copy, DragDropEffects.None)
+        AddHandler _grid.DragDrop, AddressOf TextDropped
         AddHandler _timer.Tick, Sub() RefreshAll()
         RefreshAll()
         _timer.Start()
@@ -60,14 +68,22 @@ Public Class HostWindow
         Catch ex As Exception
             MessageBox.Show(Me, ex.Message, control.Label)
         End Try
-        ' The click's dialogs have ended; Mono leaves this window disabled after a modal dialog that ended by hiding.
-        Enabled = True
         _dirty = True
         RefreshAll()
     End Sub
 
     ''' <summary>Shows what the add-in has set: each control's state, the visible panes, the sheets and the cells.</summary>
     Private Sub RefreshAll()
+        ' Mono's ShowDialog disables this window and enables it again only when the dialog closes, not when it ends by
+        ' hiding (as frmRepeatableGroup and Add Document's dialog do), and with no window manager nothing activates it
+        ' again, so it gets no keys: once no dialog is open, it is enabled and sent WM_ACTIVATE as a window manager would.
+        Dim dialog = Application.OpenForms.Cast(Of Form)().Any(Function(f) f.Modal)
+        If Not dialog AndAlso (_dialog OrElse Not Enabled) Then
+            Enabled = True
+            Dim m = Message.Create(Handle, &H6, New IntPtr(1), IntPtr.Zero)
+            WndProc(m)
+        End If
+        _dialog = dialog
         For Each kv In _buttons
             Dim control = kv.Key, shown = kv.Value
             shown.Text = control.Label
@@ -140,10 +156,11 @@ Public Class HostWindow
     ''' <summary>The cells from A1 to a little past the used range (at most 500 rows and 50 columns), with each
     ''' cell's shown text, fill and comment.</summary>
     Private Sub ShowCells(sheet As XL.Worksheet)
-        ' Rebuilding the grid moves its current cell (to A1); that is no user's choice, so Excel's active cell stays.
-        RemoveHandler _grid.CellEnter, AddressOf CellEntered
+        ' Rebuilding the grid moves its current cell (to A1); that is no user's choice, so Excel's selection stays.
+        RemoveHandler _grid.SelectionChanged, AddressOf CellsSelected
         ShowCellsOf(sheet)
-        AddHandler _grid.CellEnter, AddressOf CellEntered
+        AddHandler _grid.SelectionChanged, AddressOf CellsSelected
+        ShowSelection()
     End Sub
 
     Private Sub ShowCellsOf(sheet As XL.Worksheet)
@@ -177,7 +194,22 @@ Public Class HostWindow
         Dim active = _host.ExcelApplication.ActiveCell
         If active IsNot Nothing AndAlso active.Row <= rows AndAlso active.Column <= cols Then
             _grid.CurrentCell = _grid.Rows(active.Row - 1).Cells(active.Column - 1)
+            _anchor = New Point(active.Column - 1, active.Row - 1)
         End If
+    End Sub
+
+    ''' <summary>Marks Excel's selection in the grid.</summary>
+    Private Sub ShowSelection()
+        If _grid.RowCount = 0 Then Return
+        RemoveHandler _grid.SelectionChanged, AddressOf CellsSelected
+        _grid.ClearSelection()
+        Dim selected As XL.Range = _host.ExcelApplication.Selection
+        For r = selected.Row To Math.Min(_grid.RowCount, selected.Row + selected.Rows.Count - 1)
+            For c = selected.Column To Math.Min(_grid.ColumnCount, selected.Column + selected.Columns.Count - 1)
+                _grid.Rows(r - 1).Cells(c - 1).Selected = True
+            Next
+        Next
+        AddHandler _grid.SelectionChanged, AddressOf CellsSelected
     End Sub
 
     Private Function ActiveSheet() As XL.Worksheet
@@ -199,9 +231,43 @@ Public Class HostWindow
         BeginInvoke(New MethodInvoker(AddressOf RefreshAll))
     End Sub
 
-    Private Sub CellEntered(sender As Object, e As DataGridViewCellEventArgs)
+    ''' <summary>A click selects the cell; Shift+arrows or Shift+click select the rectangle from the cell where the
+    ''' selection began to the current one, as Excel's selection.</summary>
+    Private Sub CellsSelected(sender As Object, e As EventArgs)
+        If _grid.CurrentCell Is Nothing Then Return
+        If (ModifierKeys And Keys.Shift) = 0 Then _anchor = New Point(_grid.CurrentCell.ColumnIndex, _grid.CurrentCell.RowIndex)
+        SelectTo(_grid.CurrentCell.RowIndex, _grid.CurrentCell.ColumnIndex)
+    End Sub
+
+    ''' <summary>Dragging the mouse selects the rectangle from where it was pressed to the cell under it (Mono's grid
+    ''' selects no range by dragging).</summary>
+    Private Sub CellsDragged(sender As Object, e As DataGridViewCellMouseEventArgs)
+        If e.Button = MouseButtons.Left AndAlso e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 Then SelectTo(e.RowIndex, e.ColumnIndex)
+    End Sub
+
+    Private Sub SelectTo(rowIndex As Integer, columnIndex As Integer)
         Dim sheet = ActiveSheet()
-        If sheet IsNot Nothing Then sheet.Cells(e.RowIndex + 1, e.ColumnIndex + 1).Select()
+        If sheet Is Nothing Then Return
+        sheet.Range(sheet.Cells(_anchor.Y + 1, _anchor.X + 1), sheet.Cells(rowIndex + 1, columnIndex + 1)).Select()
+        ShowSelection()
+    End Sub
+
+    ''' <summary>A text dropped on a cell is entered there as typed once the drag is over, as Excel does: the code
+    ''' that started the drag has returned when SheetChange is raised (Mono raises DragDrop inside DoDragDrop, so the
+    ''' entry waits for the next Idle).</summary>
+    Private Sub TextDropped(sender As Object, e As DragEventArgs)
+        Dim at = _grid.PointToClient(New Point(e.X, e.Y))
+        Dim hit = _grid.HitTest(at.X, at.Y)
+        If hit.RowIndex < 0 OrElse hit.ColumnIndex < 0 Then Return
+        Dim text = Convert.ToString(e.Data.GetData(DataFormats.Text))
+        Dim enter As EventHandler = Nothing
+        enter = Sub()
+                    RemoveHandler Application.Idle, enter
+                    _grid.CurrentCell = _grid.Rows(hit.RowIndex).Cells(hit.ColumnIndex)
+                    _grid.CurrentCell.Value = text
+                    CellEdited(_grid, New DataGridViewCellEventArgs(hit.ColumnIndex, hit.RowIndex))
+                End Sub
+        AddHandler Application.Idle, enter
     End Sub
 
     ''' <summary>Closing closes the workbooks (the add-in may cancel) and then shuts the add-in down.</summary>
