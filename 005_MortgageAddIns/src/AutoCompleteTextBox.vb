@@ -47,6 +47,8 @@ Public Class AutoCompleteTextbox
         End If
 
         listBox.Dock = DockStyle.Fill
+        ' Mono's list box takes the panel's Transparent fore color, which draws its items unseen.
+        listBox.ForeColor = SystemColors.WindowText
         listBox.SelectionMode = SelectionMode.One
 
         AddHandler listBox.KeyDown, AddressOf listBox_KeyDown
@@ -60,7 +62,9 @@ Public Class AutoCompleteTextbox
         CurrentAutoCompleteList = New List(Of String)
 
         ' The list box stays bound to this one list instance. UpdateCurrentAutoCompleteList clears
-        ' and refills it in place, so the binding never has to be reset.
+        ' and refills it in place, so the binding never has to be reset. It has a binding context
+        ' of its own: Mono hands none down to it through the panel, which left it unbound.
+        listBox.BindingContext = New BindingContext()
         listBox.DataSource = CurrentAutoCompleteList
         oldText = Me.Text
     End Sub
@@ -310,15 +314,15 @@ Public Class AutoCompleteTextbox
                     If Not myControl.Controls.Contains(panel) Then
                         Try
                             myControl.Controls.Add(panel)
-                            ' A List(Of String) raises no change notifications, so the currency
-                            ' manager is refreshed to make the list box show the refilled
-                            ' contents.
-                            Dim cm = DirectCast(listBox.BindingContext(CurrentAutoCompleteList), CurrencyManager)
-                            cm.Refresh()
                         Catch ex As Exception
 
                         End Try
                     End If
+                    ' A List(Of String) raises no change notifications, so the currency
+                    ' manager is refreshed after each refill to make the list box show the
+                    ' refilled contents.
+                    Dim cm = DirectCast(listBox.BindingContext(CurrentAutoCompleteList), CurrencyManager)
+                    cm.Refresh()
                 End If
             Next
         End If

@@ -108,11 +108,15 @@ Public Class HostWindow
                 holder.SendToBack()
                 _ribbon.SendToBack()
             End If
+            ' VSTO gives a pane's Width in points. The add-in's pane scales with its font (AutoScaleMode.Font, designed at
+            ' Windows' 6 pixels a character); Mono's font is wider, so the pane widens by as much as its control did.
+            Dim pixels As Integer
+            Using g = CreateGraphics() : pixels = CInt(pane.Width * g.DpiX / 72 * DirectCast(pane.Control, ContainerControl).CurrentAutoScaleDimensions.Width / 6) : End Using
             Select Case pane.DockPosition
-                Case MsoCTPDockPosition.msoCTPDockPositionLeft : holder.Dock = DockStyle.Left : holder.Width = pane.Width
+                Case MsoCTPDockPosition.msoCTPDockPositionLeft : holder.Dock = DockStyle.Left : holder.Width = pixels
                 Case MsoCTPDockPosition.msoCTPDockPositionTop : holder.Dock = DockStyle.Top : holder.Height = pane.Height + 22
                 Case MsoCTPDockPosition.msoCTPDockPositionBottom : holder.Dock = DockStyle.Bottom : holder.Height = pane.Height + 22
-                Case Else : holder.Dock = DockStyle.Right : holder.Width = pane.Width
+                Case Else : holder.Dock = DockStyle.Right : holder.Width = pixels
             End Select
             holder.Visible = pane.Visible
         Next

@@ -41,7 +41,13 @@ Public Class DesignerPaneTests
                 Assert.Equal("W-2", wages.Parent.Text)
                 Assert.Contains(nodes, Function(n) n.Text = "Interest income - INT.001.CY")
 
-                DirectCast(JobsFixture.Field(designer, "txtSearch1"), Control).Text = wages.Text
+                ' Typing shows the matching fields, refilled as the text grows; a pick fills the box.
+                Dim search = DirectCast(JobsFixture.Field(designer, "txtSearch1"), Control)
+                search.Text = "Wag"
+                search.Text = "wages, t"
+                Dim suggestions = designer.Controls.Find("SuggestionListBox", True).Cast(Of ListBox)().Single()
+                Assert.Equal({wages.Text, "Wages, tips, other compensation - W2.001.PY"}, suggestions.Items.Cast(Of String)())
+                search.Text = suggestions.Items(0).ToString()
                 DirectCast(JobsFixture.Field(designer, "btnSearch"), Button).PerformClick()
                 Assert.Equal(Color.Yellow, wages.BackColor)
 

@@ -41,8 +41,8 @@ Public Class ViewFormsTests
                                            End If
                                        End Sub)
                 Assert.Empty(shown)
-                Assert.Equal("W-2 (2015)", current)
-                Assert.Equal("W-2 (2014)", prior)
+                Assert.Equal("W-2 (2015),1099-INT (2015),1099-INT (2015)", current)
+                Assert.Equal("W-2 (2014),1099-INT (2014)", prior)
                 Assert.Null(sheet.Range("B2").Value)
                 Assert.Equal(52000.0, sheet.Range("C2").Value)
                 Dim viewSheet As XL.Worksheet = book.Worksheets("ViewFormStructureSheet")
