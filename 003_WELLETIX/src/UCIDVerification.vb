@@ -736,13 +736,13 @@ Public Class UCIDVerification
     End Sub
 
     ''' <summary>
-    ''' The list holds a single entry, arrRENVIVANDocumentType(1). Value is Int16, so an ID outside
-    ''' -32768..32767 throws on assignment.
+    ''' The list holds a single entry, arrRENVIVANDocumentType(1). Value is Int32, as the callers set it
+    ''' (Mono matches no Int16 value to an Int32).
     ''' </summary>
     Private Sub FillCmbDocType()
         dtDocType = New DataTable("Data")
         Dim dcDocType1 As New DataColumn("Value")
-        dcDocType1.DataType = System.Type.GetType("System.Int16")
+        dcDocType1.DataType = System.Type.GetType("System.Int32")
         dtDocType.Columns.Add(dcDocType1)
         Dim dcDocType2 As New DataColumn("Display")
         dcDocType2.DataType = System.Type.GetType("System.String")

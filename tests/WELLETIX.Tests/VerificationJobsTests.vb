@@ -231,9 +231,15 @@ Public Class VerificationJobsTests
             Ctl(Of ComboBox)(frm.objIV, "cmbSuperSeded").SelectedValue = 0
             Assert.False(frm.objEngagement.arrRENVIVANPage(1).IsSuperseded Or frm.objEngagement.arrRENVIVANPage(1).arrRENVIVANReference(2).FreezeData)
             ' Page 1 is re-identified as a 1099-DIV: the INT references have no place on it and go.
+            ' No to the transfer question keeps the page's type and the list's entries.
             Dim intDiv As Integer = Ctl(Of ComboBox)(frm.objIV, "cmbFormType").FindStringExact("1099-DIV Dividends")
+            strAnswer = "No"
             Ctl(Of ComboBox)(frm.objIV, "cmbFormType").SelectedIndex = intDiv
-            Assert.Equal("Do you want to transfer data from this Form to another?" & vbCrLf & "Click Yes to continue,No to cancel", lstMessages.Single())
+            Assert.Equal({4, 11}, {Ctl(Of ComboBox)(frm.objIV, "cmbFormType").Items.Count, frm.SelectedOCRTemplate.ID})
+            Assert.Equal("1099-INT Interest Income", Ctl(Of ComboBox)(frm.objIV, "cmbFormType").Text)
+            strAnswer = "Yes"
+            Ctl(Of ComboBox)(frm.objIV, "cmbFormType").SelectedIndex = intDiv
+            Assert.Equal("Do you want to transfer data from this Form to another?" & vbCrLf & "Click Yes to continue,No to cancel", lstMessages.Distinct().Single())
             Assert.Equal(12, frm.SelectedOCRTemplate.ID)
             ' Page 2 is marked superseded; its fields are frozen.
             frm.NextPage()
