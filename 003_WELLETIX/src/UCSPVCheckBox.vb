@@ -378,11 +378,6 @@ Public Class UCSPVCheckBox
     End Sub
 
     ''' <summary>
-    ''' The first row is the unchecked value and the last row is the checked value, since each later
-    ''' row overwrites it. Any other input, including an empty string, shows as checked unless the
-    ''' unchecked value is empty.
-    ''' </summary>
-    ''' <summary>
     ''' Writes the box's state into its reference: the checked value of the field's list, or "X",
     ''' and the unchecked value, or "". A box without a reference gets one when it is checked.
     ''' </summary>
@@ -390,7 +385,7 @@ Public Class UCSPVCheckBox
         Try
             If Me.Tag Is Nothing Then
                 If ObjCheckBox.Checked Then CreateReference()
-                Exit Sub
+                If Me.Tag Is Nothing Then Exit Sub
             End If
             Dim strNewValue As String
             If ObjCheckBox.Checked Then
@@ -408,6 +403,11 @@ Public Class UCSPVCheckBox
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The first row is the unchecked value and the last row is the checked value, since each later
+    ''' row overwrites it. Any other input, including an empty string, shows as checked unless the
+    ''' unchecked value is empty.
+    ''' </summary>
     Public Sub SetCheckBox(ByVal argDV As DataView, ByVal strValue As String)
         Dim datdv As DataView
         datdv = argDV
@@ -594,6 +594,9 @@ Public Class UCSPVCheckBox
         Me.IntDatatp = intDataType
         If Not objRef Is Nothing Then
             Me.strRefValue = objRef.VerifiedValue
+            ' Checked exactly when the verified value is "X", as UCSPVSourceDoc reads it; a value list
+            ' (PopulateValue, below) decides instead.
+            Me.ObjCheckBox.Checked = (objRef.VerifiedValue = "X")
             If Me.Tag.Verified = "S" Then
                 Me.ObjCheckBox.ForeColor = Color.LightGreen
                 Me.ObjCheckBox.BackColor = SystemColors.Window

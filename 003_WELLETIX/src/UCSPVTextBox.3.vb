@@ -242,9 +242,10 @@ Partial Public Class UCSPVTextBox
                         objRENVIVAN.DisplayTotal(Tag.FaxFormFieldID)
                     End If
                 End If
-            ElseIf e.Shift Then
+            ElseIf e.KeyCode = Keys.ShiftKey Then
                 BoolShiftKeyPressed = True
             Else
+                BoolShiftKeyPressed = e.Shift
                 If Not Tag Is Nothing Then
                     If (Tag.DatatYpe = 2 Or Tag.DatatYpe = 3) Then
                         Dim Str As String = sender.text
@@ -269,12 +270,12 @@ Partial Public Class UCSPVTextBox
                 If objRENVIVAN.objEngagement.NeedsReference = Engagement.ReferenceSetting.AmountFields Then
                     If Not DataType = 1 Then
                         If Tag Is Nothing Then
-                            CreateReference()
+                            blnCreateReference = True
                         End If
                     End If
                 ElseIf objRENVIVAN.objEngagement.NeedsReference = Engagement.ReferenceSetting.NoFields Then
                     If Tag Is Nothing Then
-                        CreateReference()
+                        blnCreateReference = True
                     End If
                 End If
             End If
@@ -285,6 +286,17 @@ Partial Public Class UCSPVTextBox
         End Try
     End Sub
     Private Sub ObjTextBox_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+        If blnCreateReference Then
+            blnCreateReference = False
+            CreateReference()
+            ' A key in a panel's blank row opens a row, drawn anew: its character goes on in the new row's field.
+            If IsDisposed Then
+                Dim txtNew As TextBox = CType(PanelRow.ParentPanel.GetControl(Tag.ID), UCSPVTextBox).ObjTextBox
+                txtNew.Focus()
+                If Not Char.IsControl(e.KeyChar) Then txtNew.SelectedText = e.KeyChar
+                e.Handled = True
+            End If
+        End If
         If e.KeyChar = ChrW(Keys.Return) Then
 
             ' Marking the carriage return handled stops the TextBox from processing it further.

@@ -80,6 +80,9 @@ Partial Public Class UCSPVTextBox
     Public ObjRef As RENVIVANReference
     Private strFaxDwpCode As String = ""
     Private BoolShiftKeyPressed As Boolean = False
+    ''' <summary>Set by DetectKeyPress where a key should give the field a reference; the reference is made as the
+    ''' key's character arrives (ObjTextBox_KeyPress).</summary>
+    Private blnCreateReference As Boolean = False
     Private objInfLabel As System.Windows.Forms.Label
     Private _freeze As Boolean
     Private strString As String

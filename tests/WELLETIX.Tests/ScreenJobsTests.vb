@@ -126,6 +126,7 @@ Public Class ScreenJobsTests
         Assert.Equal("12-3456789", Enter("INT_EIN", "123456789"))
         Assert.Equal("", Enter("INT_EIN", "12-34"))
         frm.GoToPage(2)
+        Assert.Equal("830.10", CType(Field(frm.objIF, "DIV_ORD"), UCSPVTextBox).ObjTextBox.Text)
         Assert.Equal("", Enter("DIV_FTP", "x5"))
         frm.GoToPage(3)
         Assert.Equal("01/31/2012", Enter("W2_DATE", "1/31/2012"))
@@ -137,7 +138,7 @@ Public Class ScreenJobsTests
         Assert.Equal({"Invalid Amount", "Value must be EIN: ##-#######", "Invalid Percentage", "Invalid Date: MM/DD/YYYY", "Value must be SSN: ###-##-####", "Invalid Integer Field", "Invalid Date: MM/YYYY"}, lstMessages)
         Dim chk As UCSPVCheckBox = Field(frm.objIF, "W2_RETPLAN")
         chk.ObjCheckBox.Checked = True
-        Assert.Contains(frm.objEngagement.arrRENVIVANPage(3).arrRENVIVANReference, Function(r) r IsNot Nothing AndAlso r.FaxDWPCode = "W2_RETPLAN")
+        Assert.Equal("X", frm.objEngagement.arrRENVIVANPage(3).arrRENVIVANReference.Single(Function(r) r IsNot Nothing AndAlso r.FaxDWPCode = "W2_RETPLAN").VerifiedValue)
     End Sub
 
     Private Shared Sub Raise(ByVal ctl As Control, ByVal strMethod As String, ByVal e As EventArgs)
@@ -226,15 +227,16 @@ Public Class ScreenJobsTests
         Dim box12 As UCSPVCollapsePanelNew = frm.objIF.ObjHtColPnl("BOX12")
         Dim rows As Control = box12.Controls(1).Controls(1)
         Dim RowField = Function(intRow As Integer, strCode As String) rows.Controls(intRow).Controls.OfType(Of UCSPVTextBox)().First(Function(t) t.objTemplateField.FaxDWPCode = strCode AndAlso t.Top = 0)
-        ' The two seeded rows and the blank row; a reference placed from the blank row opens row 3.
+        ' The two seeded rows and the blank row; a key typed in the blank row (Shift+W) opens row 3 and stays in it.
         Assert.Equal({"D", "DD", ""}, rows.Controls.Cast(Of Control)().Select(Function(r) RowField(rows.Controls.IndexOf(r), "W2_B12_CODE").ObjTextBox.Text))
-        PlaceReference(RowField(2, "W2_B12_CODE"), 500, 690)
+        Raise(RowField(2, "W2_B12_CODE").ObjTextBox, "OnKeyDown", New KeyEventArgs(Keys.W Or Keys.Shift))
+        Raise(RowField(2, "W2_B12_CODE").ObjTextBox, "OnKeyPress", New KeyPressEventArgs("W"c))
         Assert.Equal(4, rows.Controls.Count)
+        Raise(RowField(2, "W2_B12_CODE").ObjTextBox, "OnValidating", New CancelEventArgs)
         Dim TypeIn = Sub(txt As TextBox, strText As String)
                          txt.Text = strText
                          Raise(txt, "OnValidating", New CancelEventArgs)
                      End Sub
-        TypeIn(RowField(2, "W2_B12_CODE").ObjTextBox, "W")
         PlaceReference(RowField(2, "W2_B12_AMT"), 650, 690)
         TypeIn(RowField(2, "W2_B12_AMT").ObjTextBox, "310.5")
         ' Delete row 1: its box, Delete, Yes.
@@ -257,6 +259,6 @@ Public Class ScreenJobsTests
         frm.SaveData()
         Dim eng As PVPLibrary.Engagement = New EvriFen.SPVerification With {.SetUrl = url}.PopulateEngagement("s-3", 7, 1001)
         Dim lstRows As List(Of String) = eng.arrRENVIVANPage(3).arrRENVIVANReference.Where(Function(r) r IsNot Nothing AndAlso r.FaxDWPCode Like "W2_B1[24]_*").Select(Function(r) r.FaxDWPCode & " " & r.FaxRowNumber & " " & r.VerifiedValue).ToList()
-        Assert.Equal({"W2_B14_DESC 2 DD", "W2_B14_AMT 2 2,300.00", "W2_B12_CODE 4 W", "W2_B12_AMT 4 310.50"}, lstRows)
+        Assert.Equal({"W2_B14_DESC 2 DD", "W2_B14_AMT 2 2,300.00", "W2_B12_CODE 3 W", "W2_B12_AMT 3 310.50"}, lstRows)
     End Sub
 End Class
