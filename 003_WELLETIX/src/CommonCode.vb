@@ -473,4 +473,12 @@ Public Module CommonCode
     End Sub
 #End Region
 
+    ''' <summary>Paint of a toolbar button's label (UCSPVToolbar, SourceDocImageViewerForVW): its hover border, drawn
+    ''' while the pointer is over it. Under Mono a change of BorderStyle recreates the label's window, which raised
+    ''' MouseLeave/MouseEnter again and again and lost clicks that came meanwhile.</summary>
+    Public Sub ToolbarLabel_Paint(ByVal sender As Object, ByVal e As PaintEventArgs)
+        Dim objLabel As Label = sender
+        If objLabel.ClientRectangle.Contains(objLabel.PointToClient(Cursor.Position)) Then ControlPaint.DrawBorder(e.Graphics, objLabel.ClientRectangle, SystemColors.WindowFrame, ButtonBorderStyle.Solid)
+    End Sub
+
 End Module

@@ -255,7 +255,7 @@ Public Class SourceDocImageViewerForVW
         AddHandler objLabelMain.Click, AddressOf Label_Click
         AddHandler objLabelMain.MouseEnter, AddressOf Label_MouseEnter
         AddHandler objLabelMain.MouseLeave, AddressOf Label_MouseLeave
-        AddHandler objLabelMain.Paint, AddressOf Label_Paint
+        AddHandler objLabelMain.Paint, AddressOf CommonCode.ToolbarLabel_Paint
         objTBSDPanel.Controls.Add(objLabelMain)
         objLabelMain.Visible = blnVisible
         intLeft += (objLabelMain.Width + 1)
@@ -905,12 +905,6 @@ Public Class SourceDocImageViewerForVW
         Catch ex As Exception
             CommonCode.WriteErrorInFile(ex, True, 0)
         End Try
-    End Sub
-    ' The hover border is drawn here: under Mono a change of BorderStyle recreates the label's window, which
-    ' raised MouseLeave/MouseEnter again and again and lost clicks that came meanwhile.
-    Private Sub Label_Paint(ByVal sender As Object, ByVal e As PaintEventArgs)
-        Dim objLabel As Label = sender
-        If objLabel.ClientRectangle.Contains(objLabel.PointToClient(Cursor.Position)) Then ControlPaint.DrawBorder(e.Graphics, objLabel.ClientRectangle, SystemColors.WindowFrame, ButtonBorderStyle.Solid)
     End Sub
     ''' <summary>
     ''' ActivateMeSD runs first so every command below works on this window's document. Paging and

@@ -110,7 +110,7 @@ Public Class UCSPVToolbar
         AddHandler objLabelMain.Click, AddressOf Label_Click
         AddHandler objLabelMain.MouseEnter, AddressOf Label_MouseEnter
         AddHandler objLabelMain.MouseLeave, AddressOf Label_MouseLeave
-        AddHandler objLabelMain.Paint, AddressOf Label_Paint
+        AddHandler objLabelMain.Paint, AddressOf CommonCode.ToolbarLabel_Paint
         Me.Controls.Add(objLabelMain)
         ' Visibility is applied after the label has been added to Controls.
         objLabelMain.Visible = blnVisible
@@ -493,12 +493,6 @@ Public Class UCSPVToolbar
         Catch ex As Exception
             WriteErrorInFile(ex, True, 0)
         End Try
-    End Sub
-    ' The hover border is drawn here: under Mono a change of BorderStyle recreates the label's window, which
-    ' raised MouseLeave/MouseEnter again and again and lost clicks that came meanwhile.
-    Private Sub Label_Paint(ByVal sender As Object, ByVal e As PaintEventArgs)
-        Dim objLabel As Label = sender
-        If objLabel.ClientRectangle.Contains(objLabel.PointToClient(Cursor.Position)) Then ControlPaint.DrawBorder(e.Graphics, objLabel.ClientRectangle, SystemColors.WindowFrame, ButtonBorderStyle.Solid)
     End Sub
 #End Region
 #Region "Go to ENG-Leave "
