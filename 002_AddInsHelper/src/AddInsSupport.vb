@@ -181,6 +181,9 @@ Public Class AddInsSupport
             proxyAddIns = New AddInsServiceReference.AddInsServiceClient(basicBinding, GetEndpointAddress("AddInsService.svc"))
             proxyAddIns.ClientCredentials.UserName.UserName = TemplateDesignerData.UserName
             proxyAddIns.ClientCredentials.UserName.Password = TemplateDesignerData.Password
+            ' Message credentials refused to open without a user name; Basic on the transport opens and fails each call
+            ' instead, so a proxy made while no one is logged in would be kept after the login.
+            If String.IsNullOrEmpty(TemplateDesignerData.UserName) Then Throw New InvalidOperationException("No user name for the service.")
             ' Opening here surfaces connection and credential errors inside this Try. Any such
             ' error leaves proxyAddIns as Nothing.
             If Not proxyAddIns.State = ServiceModel.CommunicationState.Opened Then

@@ -74,7 +74,9 @@ Public Class frmLogin
         Try
             If CheckProperty("SubmissionQueueID") Then
                 If Globals.ThisAddIn.dctFileRefreshStatus.ContainsKey(CustomLBProperty("SPLBFileID")) Then
-                    Globals.Ribbons.TDS.RefreshTaskPane.Visible = If(Globals.ThisAddIn.dctFileRefreshStatus(CustomLBProperty("SPLBFileID")) <> 0, True, False)
+                    If Not (Globals.Ribbons.TDS.RefreshTaskPane Is Nothing) Then
+                        Globals.Ribbons.TDS.RefreshTaskPane.Visible = If(Globals.ThisAddIn.dctFileRefreshStatus(CustomLBProperty("SPLBFileID")) <> 0, True, False)
+                    End If
 
                 Else
                     If Not (Globals.Ribbons.TDS.RefreshTaskPane Is Nothing) Then

@@ -48,6 +48,7 @@ Public Class ucFormFieldData
             btnEdit.Enabled = False
             rfAddForm.ShowDialog()
             strResult = rfAddForm.Result
+            rfAddForm.Dispose()
             ' The sheet is written only when the dialog returns a result, but the list is rebuilt
             ' either way.
             If Not strResult Is Nothing Then
@@ -134,6 +135,7 @@ Public Class ucFormFieldData
             frmEdit = New frmRepeatableGroup(OldName, strComments, strRange, intOffset, strOrientation)
             frmEdit.ShowDialog()
             Dim strResult As String = frmEdit.Result
+            frmEdit.Dispose()
             If Not strResult Is Nothing Then
                 If tempOldName <> strResult.ToString() Then
                 End If

@@ -115,4 +115,18 @@ Public Class AddInsTests
         Assert.Equal(2, dsFaxData.Tables(2).Rows.Count)
         Assert.Equal(0, objSupport.GetBackDatedOutputFaxFormData(501, 1).Tables.Count)
     End Sub
+
+    ''' <summary>
+    ''' The interval worker's first call may come while no one is logged in (no user name): that proxy is not kept, so
+    ''' the calls after the login carry the user.
+    ''' </summary>
+    <Fact>
+    Public Sub ProxyMadeWithoutAUserIsNotKept()
+        GetType(AddInsSupport).GetField("proxyAddIns", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).SetValue(Nothing, Nothing)
+        Dim strUserName As String = TemplateDesignerData.UserName
+        TemplateDesignerData.UserName = Nothing
+        Assert.Throws(Of NullReferenceException)(Sub() AddInsSupport.GetInstance(JaldaTro.ApplicationSettings.LoadWSUrl()).GetTaxYear(TemplateDesignerData.intAccountid))
+        TemplateDesignerData.UserName = strUserName
+        Assert.Equal(2, AddInsSupport.GetInstance(JaldaTro.ApplicationSettings.LoadWSUrl()).GetTaxYear(TemplateDesignerData.intAccountid).Tables(0).Rows.Count)
+    End Sub
 End Class

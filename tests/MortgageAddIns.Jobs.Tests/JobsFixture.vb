@@ -112,6 +112,21 @@ Public Class JobsFixture
         Host.AddIn.GetType().GetField("isApplicationClosed", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(Host.AddIn, True)
     End Sub
 
+    ''' <summary>What the add-in's 10-second worker does at each tick (IntervalWorker_ProgressChanged): the refresh
+    ''' worker, run to its end while the add-in's thread handles its messages.</summary>
+    Public Sub IntervalTick()
+        Dim addIn = Host.AddIn
+        Dim flags = BindingFlags.Instance Or BindingFlags.NonPublic
+        addIn.GetType().GetMethod("RefreshWorkerStart", flags).Invoke(addIn, Nothing)
+        Dim worker = DirectCast(addIn.GetType().GetField("RefreshWorker", flags).GetValue(addIn), System.ComponentModel.BackgroundWorker)
+        Dim giveUp = DateTime.Now.AddSeconds(30)
+        While worker.IsBusy AndAlso DateTime.Now < giveUp
+            Application.DoEvents()
+            Thread.Sleep(20)
+        End While
+        Application.DoEvents()
+    End Sub
+
     ''' <summary>
     ''' Runs steps while a timer plays the user: each message box is read into the list returned and answered with the
     ''' button answer gives for its text (OK or Yes when answer is Nothing or gives Nothing); every other open form is

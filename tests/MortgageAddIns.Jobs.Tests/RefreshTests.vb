@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports Microsoft.Office.Core
 Imports Telerik.WinControls.UI
 Imports Xunit
@@ -27,7 +26,7 @@ Public Class RefreshTests
                 Assert.Empty(f.Login("user@demo.example", "User#2015"))
                 Dim pane = f.Host.TaskPanes().Where(Function(p) p.Title = "Information").Last()
                 Assert.False(pane.Visible)
-                IntervalTick()
+                f.IntervalTick()
                 Assert.True(pane.Visible)
                 Dim shown = f.PlayUser(Sub() JobsFixture.Find(Of RadButton)(pane.Control, "btnRefreshData").PerformClick())
                 Assert.Empty(shown)
@@ -48,25 +47,10 @@ Public Class RefreshTests
                 Assert.Equal({"1. W2-2015.pdf", "2. INT-2015-B.pdf", "1. 1099-DIV 2015"}, {"LBDoc1", "LBDoc2", "LBMissingDoc1"}.Select(Function(n) CStr(cover.Range(n).Value)))
                 Assert.Equal("Dividends reported on the 2015 return", cover.Range("LBMissingDoc1").Comment.Text())
                 Assert.Equal("2", CStr(book.CustomDocumentProperties("SubmissionQueueID").Value))
-                IntervalTick()
+                f.IntervalTick()
                 Assert.False(pane.Visible)
                 book.Close(False)
             End Sub)
-    End Sub
-
-    ''' <summary>What the add-in's 10-second worker does at each tick (IntervalWorker_ProgressChanged): the refresh
-    ''' worker, run to its end while the add-in's thread handles its messages.</summary>
-    Private Sub IntervalTick()
-        Dim addIn = f.Host.AddIn
-        Dim flags = BindingFlags.Instance Or BindingFlags.NonPublic
-        addIn.GetType().GetMethod("RefreshWorkerStart", flags).Invoke(addIn, Nothing)
-        Dim worker = DirectCast(addIn.GetType().GetField("RefreshWorker", flags).GetValue(addIn), ComponentModel.BackgroundWorker)
-        Dim giveUp = DateTime.Now.AddSeconds(30)
-        While worker.IsBusy AndAlso DateTime.Now < giveUp
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        End While
-        Application.DoEvents()
     End Sub
 
     ''' <summary>The output workbook of application 501 as submission 1 left it: its fields and formula cells named

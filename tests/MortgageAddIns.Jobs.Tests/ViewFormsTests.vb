@@ -5,7 +5,7 @@ Imports XL = Microsoft.Office.Interop.Excel
 ''' <summary>
 ''' Job 7, View Forms: FrmView shows the loan application's current and prior year forms from AddInsService.svc; a
 ''' form unticked clears, on OK, the cells named after its fields for that year; OK writes the view-form sheets into
-''' the workbook.
+''' the workbook. The book is an output book (SubmissionQueueID) that the 10-second worker has seen before a new login.
 ''' </summary>
 <Collection("Jobs")>
 Public Class ViewFormsTests
@@ -21,14 +21,18 @@ Public Class ViewFormsTests
         f.Run(
             Sub()
                 f.Logout()
-                Dim book = f.OpenBook("SPLBFileID=LBF-2015-0501")
+                Assert.Empty(f.Login("user@demo.example", "User#2015"))
+                Dim book = f.OpenBook("SPLBFileID=LBF-2015-0501", "SubmissionQueueID=2")
                 Dim sheet As XL.Worksheet = book.ActiveSheet
                 ' The cells a refresh named after the W-2's wages, current and prior year.
                 book.Names.Add("LB_FC_W2.001.CY", sheet.Range("B2"))
                 book.Names.Add("LB_FC_W2.001.PY", sheet.Range("C2"))
                 sheet.Range("B2").Value = 53040
                 sheet.Range("C2").Value = 52000
+                f.IntervalTick()
+                f.Logout()
                 Assert.Empty(f.Login("user@demo.example", "User#2015"))
+                Assert.Equal("Logout,Add Document,View Forms", f.EnabledButtons())
                 Dim current As String = Nothing, prior As String = Nothing
                 Dim shown = f.PlayUser(Sub() f.Host.Click(f.Host.RibbonControl("View Forms")),
                                        Sub(form, messages)
