@@ -22,6 +22,7 @@ Public Class HostWindow
     Private _dirty As Boolean = True
     Private _anchor As Point
     Private _dialog As Boolean
+    Private _dpiX As Single
 
     Public Sub New(host As AddInHost)
         _host = host
@@ -126,8 +127,10 @@ Public Class HostWindow
             End If
             ' VSTO gives a pane's Width in points. The add-in's pane scales with its font (AutoScaleMode.Font, designed at
             ' Windows' 6 pixels a character); Mono's font is wider, so the pane widens by as much as its control did.
-            Dim pixels As Integer
-            Using g = CreateGraphics() : pixels = CInt(pane.Width * g.DpiX / 72 * DirectCast(pane.Control, ContainerControl).CurrentAutoScaleDimensions.Width / 6) : End Using
+            If _dpiX = 0 Then
+                Using g = CreateGraphics() : _dpiX = g.DpiX : End Using
+            End If
+            Dim pixels = CInt(pane.Width * _dpiX / 72 * DirectCast(pane.Control, ContainerControl).CurrentAutoScaleDimensions.Width / 6)
             Select Case pane.DockPosition
                 Case MsoCTPDockPosition.msoCTPDockPositionLeft : holder.Dock = DockStyle.Left : holder.Width = pixels
                 Case MsoCTPDockPosition.msoCTPDockPositionTop : holder.Dock = DockStyle.Top : holder.Height = pane.Height + 22
