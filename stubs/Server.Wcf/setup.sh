@@ -12,12 +12,23 @@ for h in $HOSTS; do
   awk -v h="$h" '$1 == "127.0.0.1" { for (i = 2; i <= NF; i++) if ($i == h) f = 1 } END { exit !f }' /etc/hosts \
     || echo "127.0.0.1 $h" >> /etc/hosts
 done
+# Mono's TLS refuses a key (HttpListener.Start logs "Assigning private key failed" and every handshake is reset) when
+# its private exponent, or a prime's exponent or the coefficient, is short enough that the fixed-size value Mono reads
+# from the .pvk begins with a zero byte that DER does not allow; such a key, made here or kept from before, is made
+# anew.
+refused() {
+  openssl rsa -in "$DIR/server.key" -noout -text 2>/dev/null | awk '
+    /^[a-zA-Z]/ { f = $1 } /^ / { n[f] += gsub(/[0-9a-f][0-9a-f]/, "") }
+    END { m = n["modulus:"] - 1; r = n["privateExponent:"] < m
+          split("prime1: prime2: exponent1: exponent2: coefficient:", h, " "); for (i in h) r = r || n[h[i]] < m / 2
+          exit !r }'
+}
 mkdir -p "$DIR" "$LISTENER"
-if [ ! -f "$DIR/server.pem" ]; then
+while [ ! -f "$DIR/server.pem" ] || refused; do
   SAN=$(for h in $HOSTS; do printf 'DNS:%s,' "$h"; done)
   openssl req -x509 -newkey rsa:2048 -nodes -days 3650 -subj "/CN=secure.host.example" \
     -addext "subjectAltName=${SAN%,}" -keyout "$DIR/server.key" -out "$DIR/server.pem" 2>/dev/null
-fi
+done
 openssl x509 -in "$DIR/server.pem" -outform DER -out "$LISTENER/443.cer"
 openssl rsa -in "$DIR/server.key" -outform PVK -pvk-none -out "$LISTENER/443.pvk" 2>/dev/null
 # Twice: a new certificate has the old one's subject, so the first run writes it under the same file name in Mono's
