@@ -113,7 +113,7 @@ Partial Public Class ucRefreshToolbar
                 Globals.ThisAddIn.dctFileRefreshStatus.Add(CustomLBProperty("SPLBFileID"), 0)
             End If
 
-            Globals.Ribbons.TDS.RefreshTaskPane.Visible = False
+            If Not Globals.Ribbons.TDS.RefreshTaskPane Is Nothing Then Globals.Ribbons.TDS.RefreshTaskPane.Visible = False
 
             dtAppendedFormula.Columns.Clear()
             dtFormulaData.Columns.Clear()

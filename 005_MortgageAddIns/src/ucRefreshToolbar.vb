@@ -153,7 +153,7 @@ Partial Public Class ucRefreshToolbar
                 ShowRefresh = True
             Else
                 ShowRefresh = False
-                Globals.Ribbons.TDS.RefreshTaskPane.Visible = False
+                If Not Globals.Ribbons.TDS.RefreshTaskPane Is Nothing Then Globals.Ribbons.TDS.RefreshTaskPane.Visible = False
             End If
 
         Catch ex As Exception

@@ -18,7 +18,7 @@ Public Class RefreshTests
     End Sub
 
     <Fact>
-    Public Sub NewerOutputDataShowsThePaneAndRefreshWritesTheWorkbook()
+    Public Sub NewerOutputDataShowsThePaneAndEachRefreshWritesTheWorkbook()
         f.Run(
             Sub()
                 f.Logout()
@@ -47,11 +47,53 @@ Public Class RefreshTests
                 Assert.Equal({"1. W2-2015.pdf", "2. INT-2015-B.pdf", "1. 1099-DIV 2015"}, {"LBDoc1", "LBDoc2", "LBMissingDoc1"}.Select(Function(n) CStr(cover.Range(n).Value)))
                 Assert.Equal("Dividends reported on the 2015 return", cover.Range("LBMissingDoc1").Comment.Text())
                 Assert.Equal("2", CStr(book.CustomDocumentProperties("SubmissionQueueID").Value))
+                Assert.Empty(f.PlayUser(Sub() JobsFixture.Find(Of RadButton)(pane.Control, "btnRefreshData").PerformClick()))
                 f.IntervalTick()
                 Assert.False(pane.Visible)
+                Dim added = AddSubmission()
+                Try
+                    f.IntervalTick()
+                    Assert.True(pane.Visible)
+                    Assert.Empty(f.PlayUser(Sub() JobsFixture.Find(Of RadButton)(pane.Control, "btnRefreshData").PerformClick()))
+                    Assert.Equal(130.91, CDbl(sheet.Range("B4").Value))
+                    Assert.Equal("=Sheet1!$A$12:$B$12", book.Names.Item("LB_RG_Interest_20_3_3").RefersTo)
+                    Assert.True(JobsFixture.Find(Of RadButton)(pane.Control, "btnRefreshData").Enabled)
+                    Assert.Equal(CStr(added(0)("SubmissionQueueID")), CStr(book.CustomDocumentProperties("SubmissionQueueID").Value))
+                Finally
+                    For Each row In added
+                        row.Delete()
+                    Next
+                End Try
                 book.Close(False)
             End Sub)
     End Sub
+
+    ''' <summary>A newer submission of application 501 reaches the stand-in with its output: submission 2's fields and
+    ''' one more 1099-INT (3.00) read from a file of its own. Its rows are returned, the submission's first.</summary>
+    Private Function AddSubmission() As List(Of DataRow)
+        Dim store = f.Server.Store
+        Dim added As New List(Of DataRow)
+        SyncLock store
+            Dim queue = store.NextID("Submissions", "SubmissionQueueID")
+            Dim file = store.NextID("Files", "ApplicationFileID")
+            added.Add(store.Data.Tables("Submissions").Rows.Add(queue, 501, 5, 0, False, 1, False, True, False, 1, 1))
+            added.Add(store.Data.Tables("Files").Rows.Add(file, 501, "INT-2015-C.pdf", "pdf", 1))
+            Dim output = store.Data.Tables("OutputFields")
+            Dim rows = output.Select("SubmissionQueueID=2").ToList()
+            rows.Add(rows.Last())
+            For Each row In rows
+                output.ImportRow(row)
+                added.Add(output.Rows(output.Rows.Count - 1))
+                added.Last()("SubmissionQueueID") = queue
+            Next
+            added.Last()("ApplicationFaxFormFieldID") = 14
+            added.Last()("ApplicationFaxFormID") = 204
+            added.Last()("ApplicationFaxFormSetID") = 3
+            added.Last()("ApplicationFileID") = file
+            added.Last()("FFValue") = "3.00"
+        End SyncLock
+        Return added
+    End Function
 
     ''' <summary>The output workbook of application 501 as submission 1 left it: its fields and formula cells named
     ''' as the template design gives them, the cover page's document lists, the loan's custom properties.</summary>
