@@ -15,7 +15,8 @@ done
 # Mono's TLS refuses a key (HttpListener.Start logs "Assigning private key failed" and every handshake is reset) when
 # its private exponent, or a prime's exponent or the coefficient, is short enough that the fixed-size value Mono reads
 # from the .pvk begins with a zero byte that DER does not allow; such a key, made here or kept from before, is made
-# anew.
+# anew. Counted as openssl prints them (00 before a set top bit), a taken value has at least its fixed size: the
+# modulus's bytes for the private exponent, half of them for the others.
 refused() {
   openssl rsa -in "$DIR/server.key" -noout -text 2>/dev/null | awk '
     /^[a-zA-Z]/ { f = $1 } /^ / { n[f] += gsub(/[0-9a-f][0-9a-f]/, "") }
