@@ -25,10 +25,11 @@ Public Class RefreshTests
                 Dim book = f.Host.OpenWorkbook(OutputBook())
                 Assert.Empty(f.Login("user@demo.example", "User#2015"))
                 Dim pane = f.Host.TaskPanes().Where(Function(p) p.Title = "Information").Last()
+                Dim refresh = JobsFixture.Find(Of RadButton)(pane.Control, "btnRefreshData")
                 Assert.False(pane.Visible)
                 f.IntervalTick()
                 Assert.True(pane.Visible)
-                Dim shown = f.PlayUser(Sub() JobsFixture.Find(Of RadButton)(pane.Control, "btnRefreshData").PerformClick())
+                Dim shown = f.PlayUser(Sub() refresh.PerformClick())
                 Assert.Empty(shown)
                 Dim sheet As XL.Worksheet = book.Worksheets("Sheet1")
                 Assert.Equal({52000.0, 6100.0, 127.91, 52127.91}, {"B2", "B3", "B4", "B6"}.Select(Function(a) CDbl(sheet.Range(a).Value)))
@@ -47,17 +48,17 @@ Public Class RefreshTests
                 Assert.Equal({"1. W2-2015.pdf", "2. INT-2015-B.pdf", "1. 1099-DIV 2015"}, {"LBDoc1", "LBDoc2", "LBMissingDoc1"}.Select(Function(n) CStr(cover.Range(n).Value)))
                 Assert.Equal("Dividends reported on the 2015 return", cover.Range("LBMissingDoc1").Comment.Text())
                 Assert.Equal("2", CStr(book.CustomDocumentProperties("SubmissionQueueID").Value))
-                Assert.Empty(f.PlayUser(Sub() JobsFixture.Find(Of RadButton)(pane.Control, "btnRefreshData").PerformClick()))
+                Assert.Empty(f.PlayUser(Sub() refresh.PerformClick()))
                 f.IntervalTick()
                 Assert.False(pane.Visible)
                 Dim added = AddSubmission()
                 Try
                     f.IntervalTick()
                     Assert.True(pane.Visible)
-                    Assert.Empty(f.PlayUser(Sub() JobsFixture.Find(Of RadButton)(pane.Control, "btnRefreshData").PerformClick()))
+                    Assert.Empty(f.PlayUser(Sub() refresh.PerformClick()))
                     Assert.Equal(130.91, CDbl(sheet.Range("B4").Value))
                     Assert.Equal("=Sheet1!$A$12:$B$12", book.Names.Item("LB_RG_Interest_20_3_3").RefersTo)
-                    Assert.True(JobsFixture.Find(Of RadButton)(pane.Control, "btnRefreshData").Enabled)
+                    Assert.True(refresh.Enabled)
                     Assert.Equal(CStr(added(0)("SubmissionQueueID")), CStr(book.CustomDocumentProperties("SubmissionQueueID").Value))
                 Finally
                     For Each row In added
@@ -80,7 +81,7 @@ Public Class RefreshTests
             added.Add(store.Data.Tables("Files").Rows.Add(file, 501, "INT-2015-C.pdf", "pdf", 1))
             Dim output = store.Data.Tables("OutputFields")
             Dim rows = output.Select("SubmissionQueueID=2").ToList()
-            rows.Add(rows.Last())
+            rows.Add(rows.Last()) ' imported twice: the second copy becomes the new document's 1099-INT below
             For Each row In rows
                 output.ImportRow(row)
                 added.Add(output.Rows(output.Rows.Count - 1))
