@@ -436,9 +436,10 @@ Public Class Userhelper
             If objUserService.State <> ServiceModel.CommunicationState.Opened Then
                 objUserService.Open()
             End If
-            ' Any exception in this block is caught, and the function then returns Nothing.
+            ' Any exception in this block is thrown on to the caller.
             Return objUserService
         Catch ex As Exception
+            Throw
         End Try
     End Function
 #End Region
@@ -467,13 +468,18 @@ Public Class Userhelper
             Dim strencrytedPassword As String
             strencrytedPassword = marshalling.Encrypt(strPassword, 0)
             Dim objUserService As Add_Ins_Helper.UserService.UserServiceClient = CrateUserInstance()
-            ' If CrateUserInstance returned Nothing, this call throws a NullReferenceException.
+            ' If CrateUserInstance fails, its exception is thrown on from the call above.
             ' That is not a SoapException, so it passes through the Catch below.
-            autenticateByte = objUserService.LoginAuthentication(strEmailID, strencrytedPassword)
-            Dim objAuthentication As AlriDorNew.Authentication
-            objAuthentication = marshalling.UnPackAuthentication_ByteArray(autenticateByte)
-            objUserService.Close()
-            Return objAuthentication
+            Try
+                autenticateByte = objUserService.LoginAuthentication(strEmailID, strencrytedPassword)
+                Dim objAuthentication As AlriDorNew.Authentication
+                objAuthentication = marshalling.UnPackAuthentication_ByteArray(autenticateByte)
+                objUserService.Close()
+                Return objAuthentication
+            Catch
+                objUserService.Abort()
+                Throw
+            End Try
         Catch ex As Web.Services.Protocols.SoapException
             ' Only SoapException is caught, and it is thrown on again. Every other exception
             ' propagates without being caught.
