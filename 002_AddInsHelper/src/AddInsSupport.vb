@@ -271,12 +271,12 @@ ByVal cAutoselected As Char, ByVal cisactive As Char, ByVal strUserName As Strin
         Try
             Dim intTemplateid As Integer = 0
             If Not proxyAddIns.IsTemplateExist(strTemplateName, intAccountID) Then
-                intTemplateid = proxyAddIns.SaveTemplate(strTemplateName, intVersion, intNoOfSheets, TemplateDesignerData.strEmailDomain, intAccountID, cSylanexTemplate, cAutoselected, cAutoselected, strUserName, UserID)
+                intTemplateid = proxyAddIns.SaveTemplate(strTemplateName, intVersion, intNoOfSheets, TemplateDesignerData.strEmailDomain, intAccountID, cSylanexTemplate, cAutoselected, cisactive, strUserName, UserID)
                 proxyAddIns.UploadTemplate(byteFileInformation, TemplateDesignerData.strEmailDomain, strTemplateName, True)
             Else
                 ' This blocks on a message box, so it must run on a thread that can show UI.
                 If MsgBox("Template already exists." & Chr(13) & " Do you want to replace it ? ", MsgBoxStyle.YesNo, "Loan Beam") = MsgBoxResult.Yes Then
-                    intTemplateid = proxyAddIns.SaveTemplate(strTemplateName, intVersion, intNoOfSheets, TemplateDesignerData.strEmailDomain, intAccountID, cSylanexTemplate, cAutoselected, cAutoselected, strUserName, UserID)
+                    intTemplateid = proxyAddIns.SaveTemplate(strTemplateName, intVersion, intNoOfSheets, TemplateDesignerData.strEmailDomain, intAccountID, cSylanexTemplate, cAutoselected, cisactive, strUserName, UserID)
                     proxyAddIns.UploadTemplate(byteFileInformation, TemplateDesignerData.strEmailDomain, strTemplateName, False)
                 End If
             End If
