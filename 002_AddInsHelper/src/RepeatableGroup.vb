@@ -260,7 +260,7 @@ Public Class RepeatableGroup
 
     Public Overrides Function ToString() As String
 
-        Return m_RepeatableName & DELIMITER & m_Comments & DELIMITER & m_Range.ToString & DELIMITER & m_Offset & DELIMITER & m_Orientation
+        Return m_RepeatableName & DELIMITER & m_Comments & DELIMITER & m_Range & DELIMITER & m_Offset & DELIMITER & m_Orientation
 
     End Function
 
