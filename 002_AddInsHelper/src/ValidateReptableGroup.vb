@@ -26,7 +26,8 @@ Public Class ValidateReptableGroup
 
     ''' <summary>
     ''' Treats two ranges as overlapping when either corner of the target lies inside the source, or
-    ''' either corner of the source lies inside the target. Only these four corner tests are made.
+    ''' either corner of the source lies inside the target, or when the two ranges cross so that
+    ''' both their columns and their rows share some span.
     ''' </summary>
     Public Function CheckOverlap() As Boolean
         Dim boolresult As Boolean = False
@@ -53,6 +54,9 @@ Public Class ValidateReptableGroup
                         '************************check the target upper range in the OverlapResult Function**************************'
                         result = OverlapResult(strTargettext, strTargetNumber, strSourcetextUpper, strSourceNumberUpper, strTargettextUpper, strTargetNumberUpper)
                         If result = -1 Then
+                            boolresult = True
+                        ElseIf StringComparsion(strSourcetext, strTargettextUpper) <= 0 AndAlso StringComparsion(strTargettext, strSourcetextUpper) <= 0 AndAlso Convert.ToDouble(strSourceNumber) <= Convert.ToDouble(strTargetNumberUpper) AndAlso Convert.ToDouble(strTargetNumber) <= Convert.ToDouble(strSourceNumberUpper) Then
+                            '************************the ranges cross with no corner inside the other**************************'
                             boolresult = True
                         Else
                             boolresult = False

@@ -31,11 +31,13 @@ Public Class ValidateReptableGroupTests
     End Sub
 
     <Fact>
-    Public Sub OverlapCountsEnclosingRangesAndSingleCellsOnTheSameSheetOnly()
+    Public Sub OverlapCountsEnclosingAndCrossingRangesAndSingleCellsOnTheSameSheetOnly()
         AddGroup("Wages", "B2:D10", "Sheet1")
 
         Assert.False(validator.ValidateRange("A1:Z99", "Sheet1"))
         Assert.False(validator.ValidateRange("D10", "Sheet1"))
+        ' A wide, short range crossing the group, with no corner of either inside the other.
+        Assert.False(validator.ValidateRange("A5:F6", "Sheet1"))
         Assert.True(validator.ValidateRange("A1:Z99", "Sheet2"))
     End Sub
 
