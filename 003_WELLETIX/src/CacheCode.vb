@@ -623,7 +623,7 @@ End Class
             Dim binFormatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
             binFormatter.Serialize(fileStream, Me)
         Finally
-            fileStream.Close()
+            If fileStream IsNot Nothing Then fileStream.Close()
         End Try
 
     End Sub
@@ -637,7 +637,7 @@ End Class
             Dim bf As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
             Return CType(bf.Deserialize(fs), ObjectSerialize)
         Finally
-            fs.Close()
+            If fs IsNot Nothing Then fs.Close()
         End Try
 
     End Function
