@@ -41,8 +41,9 @@ Public Class CheckedListBox_SP
             For intCnt As Integer = 0 To m_Table.DefaultView.Count - 1
                 Items.Add(m_Table.DefaultView(intCnt), False)
             Next
-            m_AllowChecks = bOrg
         Catch ex As Exception
+        Finally
+            m_AllowChecks = bOrg
         End Try
     End Sub
 
