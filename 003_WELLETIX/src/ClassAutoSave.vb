@@ -24,15 +24,15 @@ Module ClassAutoSave
         'get the temp file path to save the data file
         strFileSavePath = ClassAutoSave.GetTempFileSavePath(enmApplicationType)
         strFileName = ""
-        'get the file name
-        If enmApplicationType = ApplicationType.Engagement_Manager Then
-            strFileName = "~EMA~" & objEngagementToSave.ID & ".eng"
-        ElseIf enmApplicationType = ApplicationType.Verification_Wizard Then
-            strFileName = "~VW~" & objEngagementToSave.ID & ".eng"
-        End If
         Try
             SaveData = False
             If objEngagementToSave IsNot Nothing Then
+                'get the file name
+                If enmApplicationType = ApplicationType.Engagement_Manager Then
+                    strFileName = "~EMA~" & objEngagementToSave.ID & ".eng"
+                ElseIf enmApplicationType = ApplicationType.Verification_Wizard Then
+                    strFileName = "~VW~" & objEngagementToSave.ID & ".eng"
+                End If
                 'create the file stream
                 objFileStream = New System.IO.FileStream(IO.Path.Combine(strFileSavePath, strFileName), System.IO.FileMode.Create, System.IO.FileAccess.Write, System.IO.FileShare.None)
                 objBinaryFormatter = New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
