@@ -150,6 +150,7 @@ Public Class CommandLine
         ai = Split(param, "&")
         For s = 0 To ai.Length - 1
             m = Split(ai(s), "=")
+            If m.Length < 2 Then Continue For
             ' EngId, UserId and FromSC are stored without decoding "%20". CInt and CBool throw on
             ' text they cannot convert.
             If UCase(m(0)) = UCase("EngId") Then
