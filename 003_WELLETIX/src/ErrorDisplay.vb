@@ -57,7 +57,6 @@ Public Class ErrorDisplay
                 BtnCancel.Visible = True
             End If
             Label1.Text = strCallSupport
-            IsAdminLogin = True
             ' The 250 height reveals the details box 126 pixels down; 144 leaves it out of view.
             If IsAdminLogin = True Then
                 Me.Height = 250
@@ -83,7 +82,6 @@ Public Class ErrorDisplay
             BtnLogOff.Visible = LogOff
             btnRetry.Visible = Retry
             BtnCancel.Visible = Cancel
-            IsAdminLogin = True
             If IsAdminLogin = True Then
                 Me.Height = 250
                 errMsg.Enabled = True
