@@ -225,7 +225,7 @@ Module PageCaching
             CommonCode.WriteErrorInFile(ex, False, 0)
             bytBytearray = Nothing
             intTry = intTry + 1
-            CheckImagesInLocalFolder(pathToImage, intEngPageID, strFileType)
+            tmpimage = If(CheckImagesInLocalFolder(pathToImage, intEngPageID, strFileType), tmpimage)
             Return tmpimage
         Finally
             bytBytearray = Nothing
@@ -634,6 +634,7 @@ Module PageCaching
             cs = Nothing
             Return decryptedContent
         Catch ex As Exception
+            CommonCode.WriteErrorInFile(ex, False, 0)
             ms.Close()
             ms = Nothing
             alg = Nothing
