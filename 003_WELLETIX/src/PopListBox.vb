@@ -47,7 +47,6 @@ Public Class PopListBox
             Else
                 strSelectedValue = ListBox.SelectedValue
             End If
-            strSelectedValue = ListBox.SelectedValue
             Me.Close()
         Catch ex As Exception
             WriteErrorInFile(ex, True, 0)
@@ -120,8 +119,8 @@ Public Class PopListBox
         Dim arrDD() As String = Split(strDD, ",", , CompareMethod.Binary)
         For i = 0 To arrDD.Length - 1
             ' Each item loses its first and last character, so "'Yes','No'" lists Yes and No.
-            ' Items must be at least two characters.
-            ListBox.Items.Add(Mid(arrDD(i), 2, arrDD(i).Length - 2))
+            ' Items shorter than two characters are listed as empty text.
+            ListBox.Items.Add(Mid(arrDD(i), 2, Math.Max(arrDD(i).Length - 2, 0)))
         Next
         ' A-102 End
     End Sub
@@ -133,7 +132,7 @@ Public Class PopListBox
             ' Starts at 1, so element 0 is never matched.
             For j = 1 To UBound(objRENVIVAN.objEngagement.arrRENVIVANProformadData)
                 ' Every entry whose code matches adds its Value. An unmatched code adds nothing.
-                If objRENVIVAN.objEngagement.arrRENVIVANProformadData(j).FieldDWPCode = Mid(arrDD(i), 2, arrDD(i).Length - 2) Then
+                If objRENVIVAN.objEngagement.arrRENVIVANProformadData(j).FieldDWPCode = Mid(arrDD(i), 2, Math.Max(arrDD(i).Length - 2, 0)) Then
                     ListBox.Items.Add(objRENVIVAN.objEngagement.arrRENVIVANProformadData(j).Value)
                 End If
             Next

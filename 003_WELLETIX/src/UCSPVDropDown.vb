@@ -1163,7 +1163,7 @@ Public Class UCSPVDropDown
         For i = 0 To Arr.Length - 1
             ' The caller passes one quoted token, so dropping the first and last character removes
             ' the quotes.
-            ObjComboBox.Items.Add(Mid(Arr(i), 2, Arr(i).Length - 2))
+            ObjComboBox.Items.Add(Mid(Arr(i), 2, Math.Max(Arr(i).Length - 2, 0)))
         Next
     End Sub
     Public Sub ShowDropDownFromProforma(ByVal strDD As String)
@@ -1174,7 +1174,7 @@ Public Class UCSPVDropDown
             ' Index 0 of arrRENVIVANProformadData is not read. Every entry whose code matches adds its
             ' value, so repeated values appear more than once.
             For j = 1 To UBound(CommonCode.objRENVIVAN.objEngagement.arrRENVIVANProformadData)
-                If CommonCode.objRENVIVAN.objEngagement.arrRENVIVANProformadData(j).FieldDWPCode = Mid(Arr(i), 2, Arr(i).Length - 2) Then
+                If CommonCode.objRENVIVAN.objEngagement.arrRENVIVANProformadData(j).FieldDWPCode = Mid(Arr(i), 2, Math.Max(Arr(i).Length - 2, 0)) Then
                     ObjComboBox.Items.Add(CommonCode.objRENVIVAN.objEngagement.arrRENVIVANProformadData(j).Value)
                 End If
             Next
