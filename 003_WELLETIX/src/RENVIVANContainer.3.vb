@@ -245,6 +245,7 @@ Partial Public Class RENVIVANContainer
             objXMLDoc.XmlResolver = Nothing
             Dim strFile As String = IO.Path.Combine(strPath, "WELLETIX_ScreenSettings" & CommonCode.StrUser & ".xml")
             If File.Exists(strFile) Then
+                If New FileInfo(strFile).Length = 0 Then GoTo ShowGIFForm
                 objXMLDoc.Load(strFile)
             Else
                 Dim strFileWOUser As String = IO.Path.Combine(strPath, "WELLETIX_ScreenSettings" & System.Environment.MachineName & ".xml")
@@ -266,7 +267,7 @@ Partial Public Class RENVIVANContainer
             End If
 
             Dim objChilds As XmlNodeList = objXMLDoc.SelectNodes("ScreenSettings")
-            ' A per-user file that is empty or has a different root throws here. The outer Catch
+            ' A per-user file that has a different root throws here. The outer Catch
             ' then also skips showing the progress form.
             For Each objNode As XmlNode In objChilds.Item(0).ChildNodes
                 Select Case objNode.Name
@@ -341,6 +342,7 @@ ShowGIFForm:
             Catch ex As Exception
             End Try
         Catch ex As Exception
+            CommonCode.WriteErrorInFile(ex, False, 0)
         End Try
     End Sub
 #End Region
