@@ -216,13 +216,20 @@ Partial Public Class RENVIVANContainer
             If blnSaved = False And OperationType = OperationTypeEnum.SPVerification Then
                 Dim intResult As DialogResult = MessageBox.Show("Do you want to save the changes before closing?", "GalleVik", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
                 If intResult = DialogResult.Yes Then
-                    ' If this save throws, the empty Catch lets the window close, and the reset
-                    ' and layout save below are skipped.
-                    SaveData()
+                    ' If this save throws, the window stays open and the Finally block shows the error
+                    ' and keeps the autosave copy.
+                    Try
+                        SaveData()
+                    Catch exSave As Exception
+                        e.Cancel = True
+                        objEngagement.ErrorDescription = exSave.Message
+                        Exit Sub
+                    End Try
                 ElseIf intResult = DialogResult.Cancel Then
-                    ' Cancel only keeps the window open. The flag reset and layout save below
-                    ' still run.
+                    ' Cancel keeps the window open. The flag reset and layout save below are
+                    ' skipped.
                     e.Cancel = True
+                    Exit Sub
                 ElseIf intResult = DialogResult.No Then
                 End If
             ElseIf blnSaved = False And (OperationType = OperationTypeEnum.Referencing Or OperationType = OperationTypeEnum.DataEntry) Then
@@ -237,7 +244,7 @@ Partial Public Class RENVIVANContainer
             ElseIf objEngagement.ErrorDescription IsNot Nothing AndAlso objEngagement.ErrorDescription.Length > 0 Then
                 ClassAutoSave.SaveData(objEngagement, ClassAutoSave.ApplicationType.Verification_Wizard)
                 WriteErrorInFile(New Exception(objEngagement.ErrorDescription), True, 0)
-            Else
+            ElseIf Not e.Cancel Then
                 ClassAutoSave.DeleteAutoSaveFile(objEngagement.ID, ClassAutoSave.ApplicationType.Verification_Wizard)
             End If
         End Try

@@ -173,6 +173,12 @@ Public Class VerificationJobsTests
             Assert.StartsWith("GalleVik has recovered the following Application:", lstMessages.Single())
             Assert.Equal("12-3456789", frm.objEngagement.arrRENVIVANPage(1).arrRENVIVANReference(2).VerifiedValue)
             Assert.Equal("", Stored().arrRENVIVANPage(1).arrRENVIVANReference(2).VerifiedValue)
+            ' Cancel keeps the window open, and what was auto-saved stays.
+            strAnswer = "Cancel"
+            frm.Close()
+            Assert.False(frm.IsDisposed)
+            Assert.True(File.Exists(strFile))
+            strAnswer = "Yes"
             ' Closing asks to save; Yes saves, and the auto-save file goes.
             frm.Close()
             Assert.Equal("Do you want to save the changes before closing?", lstMessages.Last())
