@@ -162,12 +162,12 @@ Partial Public Class RENVIVANContainer
             End If
         Next
         If Not blnFound Then
-            ' When nothing earlier qualifies, this falls back to the element at UBound - 1,
-            ' checked only by IsThisValidReferenceToHighlight and not for completed, frozen or
-            ' informational status. With UBound 5 that is index 4.
-            If Me.IsThisValidReferenceToHighlight(arrRef(UBound(arrRef) - 1)) Then
-                HighlightReference(arrRef(UBound(arrRef) - 1).ID)
-                objRENVIVAN.SelectReferenceFromOutside(arrRef(UBound(arrRef) - 1))
+            ' When nothing earlier qualifies, this falls back to the last element at UBound,
+            ' provided it is not completed, frozen or informational and passes
+            ' IsThisValidReferenceToHighlight. With UBound 5 that is index 5.
+            If arrRef(j).Operation <> RENVIVANReference.OperationEnum.Completed AndAlso Not arrRef(j).FreezeData AndAlso arrRef(j).RefType <> RENVIVANReference.ReferenceTypeEnum.Informational AndAlso Me.IsThisValidReferenceToHighlight(arrRef(j)) Then
+                HighlightReference(arrRef(j).ID)
+                objRENVIVAN.SelectReferenceFromOutside(arrRef(j))
                 blnFound = True
             End If
         End If
