@@ -135,31 +135,38 @@ e0:
         Dim strDiagnostics As String = ""
         Dim blnReturn As Integer = 0
 
-        Select Case strOcrRuleType
-            Case PVPLibrary.RENVIVANReference.OCRRuleEnum.Comparison
+        ' A rule that cannot be evaluated fails, so its tip is shown and the other fields and
+        ' pages are still checked.
+        Try
+            Select Case strOcrRuleType
+                Case PVPLibrary.RENVIVANReference.OCRRuleEnum.Comparison
 
-                blnReturn = CheckComparison(strOcrRule, intPageID, intFaxRowNumber, intDataType)
+                    blnReturn = CheckComparison(strOcrRule, intPageID, intFaxRowNumber, intDataType)
 
-            Case PVPLibrary.RENVIVANReference.OCRRuleEnum.List
+                Case PVPLibrary.RENVIVANReference.OCRRuleEnum.List
 
-                blnReturn = CheckList(strOcrRule, strCurrentValue, intPageID, intFaxRowNumber)
+                    blnReturn = CheckList(strOcrRule, strCurrentValue, intPageID, intFaxRowNumber)
 
-            Case PVPLibrary.RENVIVANReference.OCRRuleEnum.Range
+                Case PVPLibrary.RENVIVANReference.OCRRuleEnum.Range
 
-                blnReturn = CheckRange(strOcrRule, strCurrentValue)
+                    blnReturn = CheckRange(strOcrRule, strCurrentValue)
 
-            Case PVPLibrary.RENVIVANReference.OCRRuleEnum.Required
+                Case PVPLibrary.RENVIVANReference.OCRRuleEnum.Required
 
-                blnReturn = CheckRequired(strOcrRule, strCurrentValue)
+                    blnReturn = CheckRequired(strOcrRule, strCurrentValue)
 
-            Case PVPLibrary.RENVIVANReference.OCRRuleEnum.RegEx
+                Case PVPLibrary.RENVIVANReference.OCRRuleEnum.RegEx
 
-                blnReturn = CheckRegEx(strOcrRule, strCurrentValue)
+                    blnReturn = CheckRegEx(strOcrRule, strCurrentValue)
 
-            ' An empty or unknown rule type passes, so unused rule slots never fail a field.
-            Case Else
-                blnReturn = 1
-        End Select
+                ' An empty or unknown rule type passes, so unused rule slots never fail a field.
+                Case Else
+                    blnReturn = 1
+            End Select
+        Catch ex As Exception
+            CommonCode.WriteErrorInFile(ex, False, 0)
+            blnReturn = 0
+        End Try
 
         Return blnReturn
 
@@ -434,6 +441,7 @@ SubmitData:
                     Throw ex
 
                 Finally
+                    CommonCode.blnInProcess = False
                     objSV = Nothing
                     objSVWizard = Nothing
                     ' Not once the window has closed: under Mono the status's DoEvents would take the quit message of the
