@@ -394,11 +394,11 @@ Partial Public Class RENVIVANContainer
                                 If objEngagement.arrRENVIVANPage(p).arrRENVIVANReference(k).FaxFormFieldID = intFaxFormFieldID And objEngagement.arrRENVIVANPage(p).arrRENVIVANReference(k).Operation <> PVPLibrary.RENVIVANReference.OperationEnum.Deleted Then
 
                                     ' Parsed with CDbl under the current culture. A blank or
-                                    ' non-numeric value throws, the catch swallows it and the
-                                    ' status label keeps its previous text. Example: two pages
+                                    ' non-numeric value is skipped and adds nothing to the
+                                    ' total. Example: two pages
                                     ' labelled "Smith" holding 100 and 250.5 in this field show "
                                     ' Total=350.5".
-                                    dblTotal = dblTotal + CDbl(objEngagement.arrRENVIVANPage(p).arrRENVIVANReference(k).VerifiedValue)
+                                    If IsNumeric(objEngagement.arrRENVIVANPage(p).arrRENVIVANReference(k).VerifiedValue) Then dblTotal = dblTotal + CDbl(objEngagement.arrRENVIVANPage(p).arrRENVIVANReference(k).VerifiedValue)
                                 End If
                             End If
 
@@ -499,7 +499,10 @@ Partial Public Class RENVIVANContainer
         Dim sImgName As String = "save.ico"
         ' Text and image are both cleared first so only the one chosen below shows.
         ToolStripStatusLabelSaving.Text = ""
+        Dim imgOldSaving As System.Drawing.Image = ToolStripStatusLabelSaving.Image
         ToolStripStatusLabelSaving.Image = Nothing
+        ' Not from the autosave thread, while the window may still be painting the old image.
+        If imgOldSaving IsNot Nothing AndAlso Not StatusStrip1.InvokeRequired Then imgOldSaving.Dispose()
         If ShowThisStringInsteadImage = "" Then
             ' The resource name is the root namespace plus the file name; the bitmap is loaded
             ' even when IsSaving is False.
@@ -516,7 +519,9 @@ Partial Public Class RENVIVANContainer
     Public Sub ShowLockedFormInStatus(ByVal IsLocked As Boolean)
         Dim sImgName As String = "clock.jpg"
         ToolStripStatusLabelLocked.Text = ""
+        Dim imgOldLocked As System.Drawing.Image = ToolStripStatusLabelLocked.Image
         ToolStripStatusLabelLocked.Image = Nothing
+        If imgOldLocked IsNot Nothing Then imgOldLocked.Dispose()
         ' Same resource naming; the image is loaded even when the label is hidden.
         ToolStripStatusLabelLocked.Image = New Bitmap(Me.GetType.Assembly.GetManifestResourceStream("WELLETIX." & sImgName))
         ToolStripStatusLabelLocked.Visible = IsLocked
