@@ -120,6 +120,7 @@ Partial Public Class RENVIVANContainer
                                 objRENVIVAN.NextPage()
                             End If
                         End If
+                        Return
                     End If
                 End Try
                 If blnFormLoad = False Then
@@ -254,6 +255,7 @@ Partial Public Class RENVIVANContainer
         ' and local 10:00:45 gives 45.
         Return (DateDiff(DateInterval.Second, Me.dtmServerTime, Me.dtmLocalTime))
     End Function
+    Private autoSaveWorker As Thread
     Private Sub Timer_AutoSave_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer_AutoSave.Tick
         ' The timer is stopped first so ticks cannot pile up while a save starts. It is restarted
         ' only while the engagement is not in RENVIVAN, so once IsEngagementInRENVIVAN returns True the
@@ -263,12 +265,15 @@ Partial Public Class RENVIVANContainer
         If IsEngagementInRENVIVAN() = False Then
             Try
 
-                autoSaveThread = New Thread(AddressOf AutoSaveData)
-                autoSaveThread.Start()
+                If autoSaveWorker Is Nothing OrElse Not autoSaveWorker.IsAlive Then
+                    autoSaveThread = New Thread(AddressOf AutoSaveData)
+                    autoSaveThread.Start()
+                    autoSaveWorker = autoSaveThread
+                End If
             Catch ex As Exception
             End Try
-            ' This restarts as soon as the thread is launched, not when the save finishes, so a
-            ' save that runs longer than the interval can overlap the next one.
+            ' This restarts as soon as the thread is launched, not when the save finishes; a tick
+            ' that finds the previous save still running does not start another.
             Timer_AutoSave.Start()
         End If
 
@@ -363,9 +368,9 @@ Partial Public Class RENVIVANContainer
         For i As Integer = 1 To objRENVIVAN.objEngagement.arrRENVIVANPage.Length - 1
             For ii As Integer = 1 To objRENVIVAN.objEngagement.arrRENVIVANPage(i).arrRENVIVANReference.Length - 1
 
-                ' Only non-deleted references with DataType 1 whose FaxDWPCode occurs in the
-                ' comma-joined StrForeignTax are added.
-                If objRENVIVAN.StrForeignTax.Contains(objRENVIVAN.objEngagement.arrRENVIVANPage(i).arrRENVIVANReference(ii).FaxDWPCode) = True And objRENVIVAN.objEngagement.arrRENVIVANPage(i).arrRENVIVANReference(ii).Operation <> RENVIVANReference.OperationEnum.Deleted And objRENVIVAN.objEngagement.arrRENVIVANPage(i).arrRENVIVANReference(ii).DataType = 1 And objRENVIVAN.StrForeignTax.Contains(objRENVIVAN.objEngagement.arrRENVIVANPage(i).arrRENVIVANReference(ii).FaxDWPCode) Then
+                ' Only non-deleted references with DataType 1 whose non-empty FaxDWPCode equals one
+                ' entry of the comma-joined StrForeignTax are added.
+                If Array.IndexOf(objRENVIVAN.StrForeignTax.Split(","c), objRENVIVAN.objEngagement.arrRENVIVANPage(i).arrRENVIVANReference(ii).FaxDWPCode) >= 0 And objRENVIVAN.objEngagement.arrRENVIVANPage(i).arrRENVIVANReference(ii).FaxDWPCode <> "" And objRENVIVAN.objEngagement.arrRENVIVANPage(i).arrRENVIVANReference(ii).Operation <> RENVIVANReference.OperationEnum.Deleted And objRENVIVAN.objEngagement.arrRENVIVANPage(i).arrRENVIVANReference(ii).DataType = 1 And objRENVIVAN.StrForeignTax.Contains(objRENVIVAN.objEngagement.arrRENVIVANPage(i).arrRENVIVANReference(ii).FaxDWPCode) Then
 
                     If IIf(IsDBNull(objRENVIVAN.objEngagement.arrRENVIVANPage(i).arrRENVIVANReference(ii).VerifiedValue), "", objRENVIVAN.objEngagement.arrRENVIVANPage(i).arrRENVIVANReference(ii).VerifiedValue) <> "" Then
                         objRENVIVAN.IntForeignTax = objRENVIVAN.IntForeignTax + objRENVIVAN.objEngagement.arrRENVIVANPage(i).arrRENVIVANReference(ii).VerifiedValue
