@@ -110,6 +110,7 @@ Public Class UCIDVerification
             label = g.MeasureString(CType(obj, DataRowView)("Display").ToString, cmbFormType.Font)
             maxWidth = Math.Max(CInt(label.width), maxWidth)
         Next
+        g.Dispose()
 
         If cmbFormType.Items.Count > CType(sender, ComboBox).MaxDropDownItems Then
             maxWidth += 30
@@ -790,6 +791,7 @@ Public Class UCIDVerification
                     drFormType = dtFormType.NewRow()
                     drFormType("Value") = CommonCode.objRENVIVAN.objEngagement.arrRENVIVANFormType(intCounter2).ID
                     drFormType("Display") = CommonCode.objRENVIVAN.objEngagement.arrRENVIVANFormType(intCounter2).Name
+                    drFormType("TypeVariationID") = 0
 
                     dtFormType.Rows.Add(drFormType)
                 Next intCounter2
@@ -1168,6 +1170,7 @@ Public Class UCIDVerification
         Try
             Dim objfrmReviewOptions As New frmReviewOptions
             objfrmReviewOptions.ShowDialog(Me)
+            objfrmReviewOptions.Dispose()
             objfrmReviewOptions = Nothing
         Catch ex As Exception
             CommonCode.WriteErrorInFile(ex, True, 0)
