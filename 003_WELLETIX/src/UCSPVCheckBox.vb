@@ -260,8 +260,8 @@ Public Class UCSPVCheckBox
         ElseIf objRENVIVAN.objEngagement.NeedsReference = PVPLibrary.Engagement.ReferenceSetting.NoFields Then
             Me.ObjCheckBox.Enabled = True
         End If
-        ' Each call attaches one more AddReference handler, and a handler attached twice runs
-        ' twice per click.
+        ' Any AddReference handler already attached is removed first, so the button keeps one.
+        RemoveHandler objRefButton.Click, AddressOf AddReference
         AddHandler objRefButton.Click, AddressOf AddReference
     End Sub
 
@@ -434,7 +434,7 @@ Public Class UCSPVCheckBox
     ''' handler stays attached here, so a change of state runs CheckUncheckValue.
     ''' </summary>
     Private Sub SetCheckBoxFromString(ByVal strDD As String, ByVal strValue As String)
-        Dim allValues As String() = Split(strDD, ",")
+        Dim allValues As String() = Split(Replace(strDD, """", ""), ",")
         For intCount As Integer = 0 To allValues.Length - 1
             If intCount = 0 Then
                 strUnCheckValue = allValues(intCount)
@@ -546,7 +546,7 @@ Public Class UCSPVCheckBox
                 ' number. Example: 25 rows gives 24 / 10 + 1 = 3.4, so page 3. 21 rows gives
                 ' exactly 3.
                 Dim PageNo As Double = ((objRENVIVAN.ObjSelCheckBox.PanelRow.ParentPanel.ObjFaxRowArr.Count - 1) / 10) + 1
-                Dim strPageNo As String = PageNo.ToString
+                Dim strPageNo As String = PageNo.ToString(System.Globalization.CultureInfo.InvariantCulture)
                 If strPageNo.Contains(".") Then
                     objRENVIVAN.ObjSelCheckBox.PanelRow.ParentPanel.IntSelectedPageNo = CInt(strPageNo.Remove(strPageNo.IndexOf("."), strPageNo.Length - strPageNo.IndexOf(".")))
                 Else
@@ -1207,7 +1207,7 @@ Public Class UCSPVCheckBox
                                 intRefCount = 0
                                 Dim getSrcRedRows = (From SrcField As PVPLibrary.RENVIVANReference In srcpage.arrRENVIVANReference _
                                                     Where Not SrcField Is Nothing _
-                                                    Where ((strPotentialPSIdentifires.IndexOfAny(SrcField.FaxDWPCode) > -1) And SrcField.DuplicatePageID = 0 And _
+                                                    Where ((SrcField.FaxDWPCode <> "" And strPotentialPSIdentifires.IndexOf(SrcField.FaxDWPCode) > -1) And SrcField.DuplicatePageID = 0 And _
                                                             (Not SrcField.Operation = PVPLibrary.RENVIVANReference.OperationEnum.Deleted)))
 
                                 intRefCount = getSrcRedRows.Count(Function(SrcRow) SrcRow.ID <> 0)

@@ -715,7 +715,6 @@ Public Class UCSPVDropDown
                 If LCase(sender.GetType.Name) <> LCase("UCSPVDropDown") Then
                     sender.Image = imgPlus
                     RemoveHandler CType(sender, Label).Click, AddressOf RemoveReference
-                    AddHandler CType(sender, Label).Click, AddressOf AddReference
                     ObjComboBox.SelectedIndex = -1
                     ObjComboBox.SelectedText = ""
                     If CommonCode.objRENVIVAN.objEngagement.NeedsReference = PVPLibrary.Engagement.ReferenceSetting.AllFields Then
@@ -1349,7 +1348,7 @@ Public Class UCSPVDropDown
                 ' form. 10 rows give 9/10 + 1 = 1.9, so page 1. 11 rows give 2.0, so page 2. 25
                 ' rows give 3.4, so page 3. The result is the page that holds the last row.
                 Dim dbNoOfPages As Double = ((CommonCode.objRENVIVAN.ObjSelDropDown.PanelRow.ParentPanel.ObjFaxRowArr.Count - 1) / 10) + 1
-                Dim strNoOfPages As String = dbNoOfPages.ToString
+                Dim strNoOfPages As String = dbNoOfPages.ToString(System.Globalization.CultureInfo.InvariantCulture)
                 If strNoOfPages.Contains(".") Then
                     CommonCode.objRENVIVAN.ObjSelDropDown.PanelRow.ParentPanel.IntSelectedPageNo = CInt(strNoOfPages.Remove(strNoOfPages.IndexOf("."), strNoOfPages.Length - strNoOfPages.IndexOf(".")))
                 Else

@@ -1225,7 +1225,7 @@ Hello:
                             ' gives page 2.
                             Dim i As Double = (objRENVIVAN.ObjSelDropDown.PanelRow.ParentPanel.ObjFaxRowArr.Count - 1) / 10 + 1
 
-                            Dim strPageNo As String = i.ToString
+                            Dim strPageNo As String = i.ToString(System.Globalization.CultureInfo.InvariantCulture)
 
                             If strPageNo.Contains(".") Then
                                 objRENVIVAN.ObjSelDropDown.PanelRow.ParentPanel.IntSelectedPageNo = strPageNo.Remove(strPageNo.IndexOf("."), strPageNo.Length - strPageNo.IndexOf("."))
@@ -1279,7 +1279,7 @@ Hello:
 
                             Dim i As Double = (objRENVIVAN.ObjSelDropDown.PanelRow.ParentPanel.ObjFaxRowArr.Count - 1) / 10 + 1
 
-                            Dim strPageNo As String = i.ToString
+                            Dim strPageNo As String = i.ToString(System.Globalization.CultureInfo.InvariantCulture)
 
                             If strPageNo.Contains(".") Then
                                 objRENVIVAN.ObjSelDropDown.PanelRow.ParentPanel.IntSelectedPageNo = strPageNo.Remove(strPageNo.IndexOf("."), strPageNo.Length - strPageNo.IndexOf("."))
@@ -1337,7 +1337,7 @@ Hello:
                             End While
                             Dim i As Double = (objRENVIVAN.objSelTextBox.PanelRow.ParentPanel.ObjFaxRowArr.Count - 1) / 10 + 1
 
-                            Dim strPageNo As String = i.ToString
+                            Dim strPageNo As String = i.ToString(System.Globalization.CultureInfo.InvariantCulture)
 
                             If strPageNo.Contains(".") Then
                                 objRENVIVAN.objSelTextBox.PanelRow.ParentPanel.IntSelectedPageNo = strPageNo.Remove(strPageNo.IndexOf("."), strPageNo.Length - strPageNo.IndexOf("."))
@@ -1415,7 +1415,7 @@ Hello:
 
                             Dim i As Double = (objRENVIVAN.ObjSelDropDown.PanelRow.ParentPanel.ObjFaxRowArr.Count - 1) / 10 + 1
 
-                            Dim strPageNo As String = i.ToString
+                            Dim strPageNo As String = i.ToString(System.Globalization.CultureInfo.InvariantCulture)
 
                             If strPageNo.Contains(".") Then
                                 objRENVIVAN.ObjSelDropDown.PanelRow.ParentPanel.IntSelectedPageNo = strPageNo.Remove(strPageNo.IndexOf("."), strPageNo.Length - strPageNo.IndexOf("."))
@@ -1473,7 +1473,7 @@ Hello:
 
                         Dim i As Double = (objRENVIVAN.ObjSelCheckBox.PanelRow.ParentPanel.ObjFaxRowArr.Count - 1) / 10 + 1
 
-                        Dim strPageNo As String = i.ToString
+                        Dim strPageNo As String = i.ToString(System.Globalization.CultureInfo.InvariantCulture)
 
                         If strPageNo.Contains(".") Then
                             objRENVIVAN.ObjSelCheckBox.PanelRow.ParentPanel.IntSelectedPageNo = strPageNo.Remove(strPageNo.IndexOf("."), strPageNo.Length - strPageNo.IndexOf("."))
