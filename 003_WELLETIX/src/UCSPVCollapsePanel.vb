@@ -229,6 +229,7 @@ Public Class UCSPVCollapsePanel
                 End If
 
                 ObjCpp.Controls.Remove(ObjP)
+                ObjCpp.BeginInvoke(New MethodInvoker(AddressOf ObjP.Dispose))
 
                 For IntC = 0 To ObjCpp.Controls.Count - 1
                     If IntC > 0 Then
