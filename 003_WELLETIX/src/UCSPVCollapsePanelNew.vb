@@ -213,7 +213,7 @@ Imports PVPLibrary
         Try
             If ObjHtFaxRow(IntFaxRowNumber) Is Nothing Then
 
-                If _MaxFaxRowNumber > IntFaxRowNumber Then
+                If _MaxFaxRowNumber < IntFaxRowNumber Then
                     _MaxFaxRowNumber = IntFaxRowNumber
                 ElseIf IntFaxRowNumber > _MaxFaxRowNumber Then
                     _MaxFaxRowNumber = IntFaxRowNumber
@@ -385,7 +385,7 @@ Imports PVPLibrary
         AddHandler chkAllTaxExempt.Click, AddressOf chkAllTaxExempt_CheckedChange
         Me.Controls(1).Controls(0).Controls.Add(chkAllTaxExempt)
 
-        If Not objRENVIVAN.dsTaxExemptCodes Is Nothing AndAlso objRENVIVAN.dsTaxExemptCodes.Tables.Count > 0 Then
+        If Not objRENVIVAN.dsTaxExemptCodes Is Nothing AndAlso objRENVIVAN.dsTaxExemptCodes.Tables.Count > 1 Then
             ' The Muni Bond button and help icon appear only when TaxexemptOption in the first row
             ' of Tables(1) is 4 or 5.
             If objRENVIVAN.dsTaxExemptCodes.Tables(1).Rows(0).Item("TaxexemptOption") = 4 Or objRENVIVAN.dsTaxExemptCodes.Tables(1).Rows(0).Item("TaxexemptOption") = 5 Then
@@ -458,6 +458,9 @@ Imports PVPLibrary
                         Exit For
                     Else
                         ObjPanel = CType(ObjHtFaxRow(ObjFaxRowArr(intCounterVar)), PanelFaxRow)
+                        ObjCtrlTxtMuniHoldings = Nothing
+                        ObjCtrlChkTaxExempt = Nothing
+                        objctrlTaxState = Nothing
                         If Not ObjPanel Is Nothing Then
                             For Each objCtrlTemp In ObjPanel.ObjArrCtrlPrp
                                 ' Fields are told apart by the control's Name, not its type. The
@@ -480,7 +483,7 @@ Imports PVPLibrary
                                 End If
                             Next
                         End If
-                        If ObjCtrlTxtMuniHoldings IsNot Nothing AndAlso ObjCtrlChkTaxExempt IsNot Nothing Then
+                        If ObjCtrlTxtMuniHoldings IsNot Nothing AndAlso ObjCtrlChkTaxExempt IsNot Nothing AndAlso objctrlTaxState IsNot Nothing Then
                             ' The calculation runs only for a state field whose inner text box has
                             ' the Window back colour and whose Tag carries a reference.
                             If CType(objctrlTaxState.objCtrl, UCSPVTextBox).ObjTextBox.BackColor = System.Drawing.SystemColors.Window AndAlso CType(objctrlTaxState.objCtrl, UCSPVTextBox).Tag IsNot Nothing Then
@@ -714,6 +717,7 @@ Imports PVPLibrary
             ObjTreeView.Top = 35
             ' ShowDialog blocks until OkButtonClick or CancelButtonClick closes the form.
             objFrm.ShowDialog()
+            objFrm.Dispose()
         Catch ex As Exception
             Throw ex
         End Try
@@ -1033,7 +1037,7 @@ Imports PVPLibrary
                 Next
 
                 ' A partial last block gets one more link, so 25 entries give links 1, 2 and 3.
-                If y > 0 Then
+                If y > 1 Or (y = 1 And Not ObjFaxRowArr.Contains(0)) Then
 
                     ObjPnlLbl = New LinkLabel
                     ObjPnlLbl.Text = x + 1
@@ -1821,10 +1825,14 @@ Imports PVPLibrary
             If BoolIsCollapse = True Then
                 Dim ObjTmpPnl As Panel
                 ' The collapsed height is 27. The shift for siblings is the template height less
-                ' that, so a template height of 200 moves the controls below up by 173. ObjTmplFld
-                ' must be set for this branch.
+                ' that, so a template height of 200 moves the controls below up by 173. Without
+                ' ObjTmplFld the current height is used.
+                If ObjTmplFld Is Nothing Then
+                    intCollPosToDisplace = Me.Height - 27
+                Else
+                    intCollPosToDisplace = ObjTmplFld.Height - 27
+                End If
                 Me.Height = 27
-                intCollPosToDisplace = ObjTmplFld.Height - Me.Height
                 Dim BlnButtonFound As Boolean = False
                 For intCounterTwo As Integer = 0 To Me.Controls(1).Controls.Count - 1
                     For intCounterThree As Integer = 0 To Me.Controls(1).Controls(intCounterTwo).Controls.Count - 1

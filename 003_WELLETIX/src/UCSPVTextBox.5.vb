@@ -41,7 +41,7 @@ Partial Public Class UCSPVTextBox
     ''' </summary>
     Public Sub DoMuniBondAmountValidtionforTextChange(ByVal sender As Object, ByVal e As System.EventArgs)
         If Me.Tag Is Nothing Then Exit Sub
-        If objRENVIVAN.dsTaxExemptCodes Is Nothing Then Exit Sub
+        If objRENVIVAN.dsTaxExemptCodes Is Nothing OrElse objRENVIVAN.dsTaxExemptCodes.Tables.Count < 2 Then Exit Sub
         Dim KTEXOption As Object
         KTEXOption = objRENVIVAN.dsTaxExemptCodes.Tables(1).Rows(0).Item("TaxexemptOption")
         If (KTEXOption <> 4 AndAlso KTEXOption <> 5) Then Exit Sub
