@@ -17,6 +17,7 @@ Public Class UCSPVHighlight
     Private objLabeltwo As Label
     Private t As New ToolTip
     Private blnIncreaseSize As Boolean = False
+    Private blnTickSizeAdded As Boolean = False
 
     Public Sub New()
 
@@ -52,6 +53,7 @@ Public Class UCSPVHighlight
             Me.BackColor = Color.Transparent
             Me.BringToFront()
             Me.SuspendLayout()
+            Me.ResumeLayout()
         Catch ex As Exception
             ' Errors are logged and not rethrown, so a failed load leaves the control partly
             ' built.
@@ -246,18 +248,21 @@ Public Class UCSPVHighlight
                      Me.Tag.Verified.ToUpper() = "Y" Then
 
                         If Me.Tag.AutoVerified.ToUpper() = "Y" Then
-                            objLabeltwo.Image = New Bitmap(Me.GetType.Assembly.GetManifestResourceStream("WELLETIX.AutoTick.gif"))
+                            If objLabeltwo.Image Is Nothing Then objLabeltwo.Image = New Bitmap(Me.GetType.Assembly.GetManifestResourceStream("WELLETIX.AutoTick.gif"))
                             objLabeltwo.Width = objLabeltwo.Image.Width
                             objLabeltwo.Height = objLabeltwo.Image.Height
                         ElseIf (Me.Tag.Verified.ToUpper() = "Y") Then
                         End If
-                        ' Sizes are added to the current size rather than set, so each select call
-                        ' on a verified reference enlarges objPicture again.
-                        objPicture.Width = objPicture.Width + objLabeltwo.Width - 1
-                        ' Height / 2 is floating-point division rounded back to an Integer with
-                        ' banker's rounding. With a height of 100 and a tick height of 13, 100 +
-                        ' 6.5 - 3 = 103.5, which becomes 104.
-                        objPicture.Height = objPicture.Height + objLabeltwo.Height / 2 - 3
+                        ' Sizes are added to the current size rather than set, so they are added
+                        ' only on the first select call on a verified reference.
+                        If Not blnTickSizeAdded Then
+                            objPicture.Width = objPicture.Width + objLabeltwo.Width - 1
+                            ' Height / 2 is floating-point division rounded back to an Integer with
+                            ' banker's rounding. With a height of 100 and a tick height of 13, 100 +
+                            ' 6.5 - 3 = 103.5, which becomes 104.
+                            objPicture.Height = objPicture.Height + objLabeltwo.Height / 2 - 3
+                            blnTickSizeAdded = True
+                        End If
                         objLabeltwo.BringToFront()
 
                         objLabelone.Top = objPicture.Height - (objPicture.Height - 2)
