@@ -76,6 +76,12 @@ Public Class UCSPVInputForm
         Try
             PictureBox1.Width = Me.Width - 10
             FreezePanel.Width = Me.Width - 10
+            For intDispose As Integer = PictureBox1.Controls.Count - 1 To 0 Step -1
+                PictureBox1.Controls(intDispose).Dispose()
+            Next
+            For intDispose As Integer = FreezePanel.Controls.Count - 1 To 0 Step -1
+                FreezePanel.Controls(intDispose).Dispose()
+            Next
             PictureBox1.Controls.Clear()
             FreezePanel.Controls.Clear()
 
@@ -148,7 +154,7 @@ Public Class UCSPVInputForm
                                 ' out. A later template entry with the same name builds a panel
                                 ' that is never added.
                                 If Not HtPanels.Contains(objPanel.Name) Then
-                                    HtPanels.Add(ObjRENVIVANTemplateArray(intLoop).PanelName, objPanel)
+                                    HtPanels.Add(objPanel.Name, objPanel)
                                     'Add control to page collection array
                                     ArrColStackPanel.Add(objPanel)
                                 End If
@@ -849,7 +855,7 @@ Public Class UCSPVInputForm
                                     EntCheckField.objTemplateField = ObjCheck.objTemplateField
                                     EntCheckField.FaxRowNumber = ObjCheck.FaxRowNumber + 1
                                     EntCheckField.ParentName = strPanName
-                                    HtMaxRowNumber(objColPanel.Name) = CInt(strCountRow) + 1
+                                    HtMaxRowNumber(objColPanel.Name) = CInt(strCountRow)
                                     objColPanel.AddPanelRowRecord(EntCheckField, EntCheckField.Left, VarRow1)
 
                                 End If
@@ -1263,9 +1269,9 @@ Public Class UCSPVInputForm
             Next
         End If
 
-        If objRef Is Nothing Then
-            ' The frozen area is searched only when objRef is still Nothing after the first
-            ' search.
+        If objRef Is Nothing OrElse objRef.ID <> intRefID Then
+            ' The frozen area is searched only when the first search did not end on the
+            ' requested reference.
             For i As Integer = 0 To FreezePanel.Controls.Count - 1
                 objRef = FreezePanel.Controls(i).Tag
 
@@ -1433,6 +1439,7 @@ Public Class UCSPVInputForm
                 ' In screen coordinates, GDI+ rotates clockwise for positive angles.
                 e.Graphics.RotateTransform(intRotationAngle)
                 e.Graphics.DrawString(Me.Text, Me.Font, labelBrush, 0, 0)
+                labelBrush.Dispose()
                 e.Graphics.ResetTransform()
             Else : MyBase.OnPaint(e)
             End If
