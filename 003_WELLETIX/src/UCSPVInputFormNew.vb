@@ -285,6 +285,9 @@ AddAsDropDown:
                                         blnBkMarkOnly = False
                                     End If
                                 End If
+                                If Not ObjRef Is Nothing AndAlso (ObjRef.DataType = 7 Or ObjRef.DataType = 14 Or ObjRef.DataType = 8) Then
+                                    arrTempTaxVault.Add(ObjDropDown)
+                                End If
                                 ' The reference is cleared after reading the flag, so the
                                 ' drop-down goes into the panel's row 0 without one. Values are
                                 ' attached later, per page, when references are spread into panel
@@ -590,6 +593,7 @@ SkipThisField:
         Static ObjClpPnl As UCSPVCollapsePanelNew
         Dim intCntr As Integer = 1
         Dim c As Control
+        Dim blnFound As Boolean = False
         Try
             For iCounter As Integer = 0 To ObjPicBx.Controls.Count - 1
                 ObjRef = ObjPicBx.Controls(iCounter).Tag
@@ -608,6 +612,7 @@ SkipThisField:
                             Case "UCSPVDropDown"
                                 DirectCast(c, UCSPVDropDown).HighlightReference(blnRemoveUncertain)
                         End Select
+                        blnFound = True
                         Exit For
                     End If
                 Else
@@ -621,14 +626,14 @@ SkipThisField:
                                 Case "UCSPVDropDown"
                                     DirectCast(ObjPicBx.Controls(iCounter), UCSPVDropDown).HighlightReference(blnRemoveUncertain)
                             End Select
+                            blnFound = True
                             Exit For
                         End If
                     End If
                 End If
             Next
-            ' The frozen area is searched only when ObjRef is Nothing here, and ObjRef holds the
-            ' Tag of the last control examined above.
-            If ObjRef Is Nothing Then
+            ' The frozen area is searched only when no control above matched the ID.
+            If Not blnFound Then
                 For iCounter As Integer = 0 To Me.FreezePanel.Controls.Count - 1
                     ObjRef = Me.FreezePanel.Controls(iCounter).Tag
                     If Not ObjRef Is Nothing Then
@@ -772,6 +777,7 @@ SkipThisField:
                                               CInt((Me.ClientRectangle.Height - (labelHeight * (Math.Cos(realAngle))) - (labelWidth * (Math.Sin(realAngle)))) / 2))
                 e.Graphics.RotateTransform(Me.intRotationAngle)
                 e.Graphics.DrawString(Me.Text, Me.Font, br, 0, 0)
+                br.Dispose()
                 e.Graphics.ResetTransform()
             Else
                 MyBase.OnPaint(e)
