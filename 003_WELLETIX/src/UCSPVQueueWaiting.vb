@@ -18,6 +18,10 @@ Public Class UCSPVQueueWaiting
                 objRENVIVAN.LoadControls(True)
             End If
         Catch ex As Exception
+            WriteErrorInFile(ex, True, 0)
+            blnLoadingControls = False
+            Timer_Scroll.Start()
+            Timer_Refresh.Start()
         End Try
 
 
@@ -60,6 +64,9 @@ Public Class UCSPVQueueWaiting
             End If
         Catch ex As Exception
             WriteErrorInFile(ex, True, 0)
+            blnLoadingControls = False
+            Timer_Scroll.Start()
+            Timer_Refresh.Start()
         End Try
 
 
