@@ -174,7 +174,7 @@ Public Class UCIDVerification
                     CommonCode.objRENVIVAN.objSD.AddSupercededStamp()
                 End If
 
-                CommonCode.objRENVIVAN.objSD.AddMessageWindowToSourceDoc()
+                If Not CommonCode.objRENVIVAN.objSD.blnIsMessageWindowClosedByUser Then CommonCode.objRENVIVAN.objSD.AddMessageWindowToSourceDoc()
             Catch ex As Exception
             End Try
 

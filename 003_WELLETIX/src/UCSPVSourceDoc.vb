@@ -583,7 +583,7 @@ Public Class UCSPVSourceDoc
         If objPage.IsSuperseded AndAlso Not objRENVIVAN.objEngagement.InSPVerification = "Y" And Not objRENVIVAN.objEngagement.FromServiceCenter = "1" Then
             AddSupercededStamp()
         End If
-        AddMessageWindowToSourceDoc()
+        If Not blnIsMessageWindowClosedByUser Then AddMessageWindowToSourceDoc()
         SetSize()
         Me.ResumeLayout()
     End Sub
@@ -797,7 +797,9 @@ Public Class UCSPVSourceDoc
 
 
         For intCounter As Integer = 1 To UBound(arrReference)
-            DrawReference(arrReference(intCounter))
+            If arrReference(intCounter).DuplicatePageID = 0 OrElse arrReference(intCounter).PSIdentifier <> String.Empty Or arrReference(intCounter).IsDuplicate = "N" Then
+                DrawReference(arrReference(intCounter))
+            End If
         Next
     End Sub
 
@@ -2039,6 +2041,7 @@ Hello:
                 DrawReference(objTempRef, True)
             End If
         Catch ex As Exception
+            WriteErrorInFile(ex, True, 0)
         End Try
     End Function
 
