@@ -629,7 +629,7 @@ Public Class UCSPVStickyNote
             If e.Button = Windows.Forms.MouseButtons.Left Then
                 ' Drags this whole control, not only the label.
                 Me.DoDragDrop(Me, DragDropEffects.Move)
-            ElseIf e.Button = System.Windows.Forms.MouseButtons.Right Then
+            ElseIf e.Button = System.Windows.Forms.MouseButtons.Right AndAlso mnu IsNot Nothing Then
                 mnu.Show(DirectCast(sender, Label).PointToScreen(e.Location))
             End If
 
@@ -646,8 +646,8 @@ Public Class UCSPVStickyNote
         Try
             If e.Button = Windows.Forms.MouseButtons.Left Then
                 Me.DoDragDrop(Me, DragDropEffects.Move)
-            Else
-                ' Any button other than the left one opens the font menu.
+            ElseIf mnu IsNot Nothing Then
+                ' Any button other than the left one opens the font menu, when it has been built.
                 mnu.Show(DirectCast(sender, PictureBox).PointToScreen(e.Location))
             End If
 
