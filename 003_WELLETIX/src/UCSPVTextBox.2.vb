@@ -148,7 +148,7 @@ Partial Public Class UCSPVTextBox
                 AddHandler ObjTextBox.Validating, AddressOf DoAmtPrcntValidation
                 ' The tax-exempt checks are wired only for templates without references. They run
                 ' after DoAmtPrcntValidation and before PopulateValue.
-                If objTemplateRef.HasReference = "N" Then
+                If Not objTemplateRef Is Nothing AndAlso objTemplateRef.HasReference = "N" Then
                     AddHandler ObjTextBox.Validating, AddressOf DoTaxExemptAmountValidation
                     AddHandler ObjTextBox.TextChanged, AddressOf DoMuniBondAmountValidtionforTextChange
                 End If
@@ -403,6 +403,9 @@ Partial Public Class UCSPVTextBox
             If CommonCode.objRENVIVAN.IsSupercededPage Then
                 ObjTextBox.Enabled = False 'Readonly
                 objRefButton.Enabled = False
+                If Not objDropButton Is Nothing Then
+                    objDropButton.Enabled = False
+                End If
                 If Not objDateButton Is Nothing Then
                     objDateButton.Enabled = False
                 End If
