@@ -13,6 +13,8 @@ Partial Public Class UCSPVTextBox
         ' Any earlier icon is removed first, so repeated calls never stack labels.
         If Not objMuniBondInfo Is Nothing Then
             Me.Controls.Remove(objMuniBondInfo)
+            If Not objMuniBondInfo.Image Is Nothing Then objMuniBondInfo.Image.Dispose()
+            objMuniBondInfo.Dispose()
             objMuniBondInfo = Nothing
         End If
         objMuniBondInfo = New Label
