@@ -96,6 +96,7 @@ Partial Public Class UCSPVTextBox
 
             objPopList.SelectedValue = ObjTextBox.Text
             objPopList.ShowDialog()
+            objPopList.Dispose()
 
         Catch ex As Exception
             FuncWebServiceErrorCheck(ex)
