@@ -61,6 +61,7 @@ Partial Public Class UCSPVTextBox
                     Exit For
                 End If
             Next
+            If objctrl Is Nothing Then Exit Sub
 
             objmuni = objctrl.ObjCtrl
             ' If the matched control has no reference of its own, it shares this field's Tag
@@ -406,6 +407,11 @@ Partial Public Class UCSPVTextBox
                 calScr = Nothing
             End If
             Exit Sub
+        Finally
+            If Not calScr Is Nothing Then
+                RemoveHandler calScr.Closing, AddressOf SetDateValue
+                calScr.Dispose()
+            End If
         End Try
 
     End Sub
