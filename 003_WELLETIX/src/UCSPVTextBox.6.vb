@@ -48,7 +48,7 @@ Partial Public Class UCSPVTextBox
     Public Function IsValidSSN(ByVal argVal As String) As Boolean
         ' Accepts a dashed nine-digit number, or the text "On File" or "OnFile" in place of a
         ' number.
-        Dim Regex_Date As String = "\d{3}\-\d{2}\-\d{4}$|On File|OnFile"
+        Dim Regex_Date As String = "^\d{3}\-\d{2}\-\d{4}$|On File|OnFile"
         If System.Text.RegularExpressions.Regex.IsMatch(argVal, Regex_Date) Then
             Return True
         Else
@@ -200,7 +200,7 @@ Partial Public Class UCSPVTextBox
             ' validates the date string (for any type of date, with the separator: "-", and with the left padded "-")
             If Len(str) Then
                 ''start Use VAR or Various
-                If (((str = "99999999") Or (str = "99/99/99")) And (blnAcceptVAR)) Then
+                If (((str = "999999") Or (str = "99/9999")) And (blnAcceptVAR)) Then
                     ' Exit Sub writes the converted value straight to the field. It skips the
                     ' padding and the CheckVarDateMMYYYY and CheckMMYYYYDate checks.
                     str = AutoConVarDateMMYYYY(str, intTaxsoftwareID, intTaxYear)
