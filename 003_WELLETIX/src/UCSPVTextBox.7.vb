@@ -12,8 +12,8 @@ Partial Public Class UCSPVTextBox
                 Dim strTempNum As String = sender.Text
                 ' Inner spaces are dropped, so "1 234" is checked and stored as "1234".
                 strTempNum = strTempNum.Replace(" ", "")
-                ' Minus signs, decimal points and commas are rejected before the IsNumeric test
-                ' because IsNumeric accepts them, which would let "-5" or "1,000" pass as whole
+                ' Minus signs, decimal points and commas are rejected before the digit test, so
+                ' "-5" or "1,000" cannot pass as whole
                 ' numbers.
                 If strTempNum.Contains("-") Or strTempNum.Contains(".") Or strTempNum.Contains(",") Then
                     sender.Text = ""
@@ -23,7 +23,7 @@ Partial Public Class UCSPVTextBox
                     Exit Sub
                 End If
                 If Len(strTempNum) <> 0 Then
-                    If Not IsNumeric(strTempNum) Then
+                    If Not Regex.IsMatch(strTempNum, "^[0-9]+$") Then
                         sender.Text = ""
                         If objRENVIVAN IsNot Nothing Then objRENVIVAN.blnIsAnyValidationFailed = True
                         MessageBox.Show("Invalid Integer Field", "GalleVik")
@@ -39,7 +39,7 @@ Partial Public Class UCSPVTextBox
                 ' The 65535 ceiling applies only to OntacDWP engagements and the listed codes. It
                 ' is checked before the length rule, so those fields get this message even when
                 ' the length would also fail.
-                If (objRENVIVAN.objEngagement.TaxSoftware = Engagement.TaxSoftwareEnum.OntacDWP And CDbl(strTempNum) > 65535) And (Me.Tag.FaxDWPCode = "FAX.UCC.005" Or Me.Tag.FaxDWPCode = "FAX.UCC.033" Or Me.Tag.FaxDWPCode = "FAX.UCC.035" Or Me.Tag.FaxDWPCode = "FAX.UMD.014" Or Me.Tag.FaxDWPCode = "FAX.UMD.036" Or Me.Tag.FaxDWPCode = "FAX.UOH.005" Or Me.Tag.FaxDWPCode = "FAX.UOH.006" Or Me.Tag.FaxDWPCode = "FAX.UOH.035" Or Me.Tag.FaxDWPCode = "FAX.UOH.036" Or Me.Tag.FaxDWPCode = "FAX.UO4.010" Or Me.Tag.FaxDWPCode = "FAX.UO4.063") Then
+                If (objRENVIVAN.objEngagement.TaxSoftware = Engagement.TaxSoftwareEnum.OntacDWP And (Len(strTempNum) <> 0 AndAlso CDbl(strTempNum) > 65535)) And (Me.Tag.FaxDWPCode = "FAX.UCC.005" Or Me.Tag.FaxDWPCode = "FAX.UCC.033" Or Me.Tag.FaxDWPCode = "FAX.UCC.035" Or Me.Tag.FaxDWPCode = "FAX.UMD.014" Or Me.Tag.FaxDWPCode = "FAX.UMD.036" Or Me.Tag.FaxDWPCode = "FAX.UOH.005" Or Me.Tag.FaxDWPCode = "FAX.UOH.006" Or Me.Tag.FaxDWPCode = "FAX.UOH.035" Or Me.Tag.FaxDWPCode = "FAX.UOH.036" Or Me.Tag.FaxDWPCode = "FAX.UO4.010" Or Me.Tag.FaxDWPCode = "FAX.UO4.063") Then
                     sender.text = ""
                     If objRENVIVAN IsNot Nothing Then objRENVIVAN.blnIsAnyValidationFailed = True
                     MessageBox.Show("Value must be between 0 and 65535.", "GalleVik", MessageBoxButtons.OK)
@@ -158,10 +158,12 @@ Partial Public Class UCSPVTextBox
                         For intRfCnt = 1 To UBound(objRENVIVAN.objEngagement.arrRENVIVANPage(intPgCnt).arrRENVIVANReference)
                             If strIdentifier = objRENVIVAN.objEngagement.arrRENVIVANPage(intPgCnt).arrRENVIVANReference(intRfCnt).Identifier Then
                                 If objRENVIVAN.objEngagement.arrRENVIVANPage(intPgCnt).arrRENVIVANReference(intRfCnt).FaxFormFieldID = intFaxFormFieldID And objRENVIVAN.objEngagement.arrRENVIVANPage(intPgCnt).arrRENVIVANReference(intRfCnt).Operation <> RENVIVANReference.OperationEnum.Deleted Then
-                                    ' VerifiedValue is converted to Double here. A non-numeric
-                                    ' value throws, and the catch below leaves the status label as
-                                    ' it was.
-                                    decTotalTax = decTotalTax + objRENVIVAN.objEngagement.arrRENVIVANPage(intPgCnt).arrRENVIVANReference(intRfCnt).VerifiedValue
+                                    ' VerifiedValue is converted to Double here. A blank or
+                                    ' non-numeric value is skipped and does not add to the
+                                    ' total.
+                                    If IsNumeric(objRENVIVAN.objEngagement.arrRENVIVANPage(intPgCnt).arrRENVIVANReference(intRfCnt).VerifiedValue) Then
+                                        decTotalTax = decTotalTax + CDbl(objRENVIVAN.objEngagement.arrRENVIVANPage(intPgCnt).arrRENVIVANReference(intRfCnt).VerifiedValue)
+                                    End If
                                 End If
                             End If
                         Next
