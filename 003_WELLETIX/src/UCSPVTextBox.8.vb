@@ -66,7 +66,7 @@ Partial Public Class UCSPVTextBox
                             If Tag.DataType = 5 Then
                                 objDropButton.Enabled = True
                             ElseIf Tag.DataType = 6 Then
-                                objDateButton.Enabled = False
+                                objDateButton.Enabled = True
                             ElseIf Tag.DataType = 11 Or Tag.DataType = 9 Or Tag.DataType = 12 Then
                                 objDateButton.Enabled = False
                             End If
@@ -77,10 +77,11 @@ Partial Public Class UCSPVTextBox
                         If Tag.DataType = 5 Then
                             objDropButton.Enabled = True
                         ElseIf Tag.DataType = 6 Then
-                            objDateButton.Enabled = False
+                            objDateButton.Enabled = True
                         ElseIf Tag.DataType = 11 Or Tag.DataType = 9 Or Tag.DataType = 12 Then
                             objDateButton.Enabled = False
                         End If
+                        RemoveHandler objRefButton.Click, AddressOf AddReference
                         AddHandler objRefButton.Click, AddressOf AddReference
                     End If
 
@@ -169,6 +170,9 @@ Partial Public Class UCSPVTextBox
                 objTextBox.SelectAll()
                 objRENVIVAN.objIF.Focus()
             Else
+                blnPopulate = False
+                AddHandler ObjTextBox.GotFocus, AddressOf ObjTextBox_GotFocus
+                AddHandler ObjTextBox.Validating, AddressOf PopulateValue
                 Exit Sub
             End If
             If Not objRENVIVAN.blnIsAnyValidationFailed Then
