@@ -111,6 +111,10 @@ Partial Public Class UCSPVTextBox
                     End If
                 End If
             Catch ex As Exception
+                If Not CommonCode.objRENVIVAN Is Nothing Then
+                    CommonCode.objRENVIVAN.blnIsAnyValidationFailed = True
+                End If
+                MessageBox.Show(ex.Message, CommonCode.StrEMsgTitle)
             End Try
         End If
     End Sub
@@ -187,7 +191,7 @@ Partial Public Class UCSPVTextBox
                 ' Rows are paged ten to a page and the integer part is kept by cutting at the dot.
                 ' For example, 25 rows gives 24 / 10 + 1 = 3.4, so page 3; 21 rows gives "3"; 0
                 ' rows gives 0.9, so page 0.
-                Dim MaxPage As String = ((CommonCode.objRENVIVAN.objSelTextBox.PanelRow.ParentPanel.ObjFaxRowArr.Count - 1) / 10 + 1).ToString
+                Dim MaxPage As String = ((CommonCode.objRENVIVAN.objSelTextBox.PanelRow.ParentPanel.ObjFaxRowArr.Count - 1) / 10 + 1).ToString(System.Globalization.CultureInfo.InvariantCulture)
                 If MaxPage.Contains(".") Then
                     CommonCode.objRENVIVAN.objSelTextBox.PanelRow.ParentPanel.IntSelectedPageNo = CType(MaxPage.Remove(MaxPage.IndexOf("."), MaxPage.Length - MaxPage.IndexOf(".")), Integer)
                 Else
