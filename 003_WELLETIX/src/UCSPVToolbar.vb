@@ -556,7 +556,7 @@ Public Class UCSPVToolbar
         If intZoom > 19 Then
             Dim objTextBox As TextBox = GetObject("Zoom")
             intZoom = intZoom - 10
-            objTextBox.Text = intZoom.ToString & "%"
+            If Not objTextBox Is Nothing Then objTextBox.Text = intZoom.ToString & "%"
             CommonCode.objRENVIVAN.ResetZoom(intZoom)
         End If
     End Sub
@@ -566,7 +566,7 @@ Public Class UCSPVToolbar
         If intZoom < 391 Then
             Dim objTextBox As TextBox = GetObject("Zoom")
             intZoom = intZoom + 10
-            objTextBox.Text = intZoom.ToString & "%"
+            If Not objTextBox Is Nothing Then objTextBox.Text = intZoom.ToString & "%"
             CommonCode.objRENVIVAN.ResetZoom(intZoom)
         End If
     End Sub
@@ -742,6 +742,7 @@ Public Class UCSPVToolbar
         Dim objfrmRefGrid As New frmRefGrid
         ' The grid is modal, so the toolbar waits until it is closed.
         objfrmRefGrid.ShowDialog()
+        objfrmRefGrid.Dispose()
         objfrmRefGrid = Nothing
     End Sub
 #End Region
