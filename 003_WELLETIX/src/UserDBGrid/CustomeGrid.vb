@@ -36,6 +36,8 @@ Public Class CustomeGrid
     Private FormatColrBackColor As New ArrayList
     Private SelBrush As New SolidBrush(Color.OrangeRed)
     Private SelForeBrush As New SolidBrush(Color.Black)
+    Private FormatBrushes As New Hashtable
+    Private RowFont As Font
     Private ColMenu As New ContextMenu
     Public strtask As String
     Public totcnt As Integer
@@ -245,14 +247,9 @@ GoNext:
                 sqlcmd.Parameters.Add(sqlpara(i))
             Next
             sqlcmd.CommandText = Stname
-            ' The procedure runs here and runs again when Fill executes the same command below.
+            ' The procedure runs once, when Fill executes the command below.
             ' The result table is named after the procedure.
-            sqlcmd.ExecuteNonQuery()
             ds.Clear()
-            If Not IsNothing(GridDataSet) Then
-                GridDataSet.Clear()
-                GridDataSet.Dispose()
-            End If
             da = New SqlDataAdapter(sqlcmd)
             da.Fill(ds, Stname)
             GridDataSet = ds
@@ -404,6 +401,9 @@ GoNext:
         Try
             Dim txt As TextBox, i As Integer
             CurrentRowIndex = 0
+            Do While SearchPanel.Controls.Count > 0
+                SearchPanel.Controls(0).Dispose()
+            Loop
             SearchPanel.Controls.Clear()
 
             For i = 0 To GridTableView.Table.Columns.Count - 1
@@ -528,12 +528,14 @@ GoNext:
                                             ' Numeric and Boolean columns use an "in" list, so a
                                             ' comma-separated entry matches any of its values. For
                                             ' example "5, 7" in column Amt gives "[Amt] in (5,
-                                            ' 7)". Other types get a prefix match: "Sm" in column
-                                            ' Name gives "[Name] like 'Sm%'". Single quotes are
+                                            ' 7)". Other types get a prefix match on their text:
+                                            ' "Sm" in column Name gives
+                                            ' "Convert([Name], 'System.String') like 'Sm%'".
+                                            ' Single quotes are
                                             ' doubled so that typed quotes stay inside the
                                             ' literal.
                                             Select Case .Columns(intKolumn).DataType.ToString
-                                                Case "System.Int16", "System.Int32", "System.Double", "System.Single", "System.Boolean"
+                                                Case "System.Int16", "System.Int32", "System.Int64", "System.Decimal", "System.Double", "System.Single", "System.Boolean"
                                                     If SearchStr = "null" Then
                                                         tmp = "([" & .Columns(intKolumn).ColumnName & "] is null or [" & .Columns(intKolumn).ColumnName & "]='')"
                                                     Else
@@ -545,12 +547,12 @@ GoNext:
                                                     If SearchStr = "null" Then
                                                         tmp = "([" & .Columns(intKolumn).ColumnName & "] is null or [" & .Columns(intKolumn).ColumnName & "]='')"
                                                     Else
-                                                        tmp = "[" & .Columns(intKolumn).ColumnName & "] like '" & Replace(SearchStr, "'", "''") & "%'"
+                                                        tmp = "Convert([" & .Columns(intKolumn).ColumnName & "], 'System.String') like '" & Replace(SearchStr, "'", "''") & "%'"
                                                     End If
                                             End Select
                                         Else
                                             Select Case .Columns(intKolumn).DataType.ToString
-                                                Case "System.Int16", "System.Int32", "System.Double", "System.Single", "System.Boolean"
+                                                Case "System.Int16", "System.Int32", "System.Int64", "System.Decimal", "System.Double", "System.Single", "System.Boolean"
                                                     If SearchStr = "null" Then
                                                         tmp = tmp & " and ([" & .Columns(intKolumn).ColumnName & "] is null or [" & .Columns(intKolumn).ColumnName & "]='')"
                                                     Else
@@ -560,7 +562,7 @@ GoNext:
                                                     If SearchStr = "null" Then
                                                         tmp = tmp & " and ([" & .Columns(intKolumn).ColumnName & "] is null or [" & .Columns(intKolumn).ColumnName & "]='')"
                                                     Else
-                                                        tmp = tmp & " and [" & .Columns(intKolumn).ColumnName & "] like '" & Replace(SearchStr, "'", "''") & "%'"
+                                                        tmp = tmp & " and Convert([" & .Columns(intKolumn).ColumnName & "], 'System.String') like '" & Replace(SearchStr, "'", "''") & "%'"
                                                     End If
                                             End Select
                                         End If
@@ -883,6 +885,10 @@ GoNext:
                     sf = g.MeasureString( _
                         dgData.TableStyles(strMappingName).GridColumnStyles(Col.Ordinal).HeaderText, _
                         dgData.Font)
+                    If dgData.TableStyles(strMappingName).GridColumnStyles(Col.Ordinal).Width <> 0 Then
+                        dgData.TableStyles(strMappingName).GridColumnStyles(Col.Ordinal).Width = CInt(Math.Max(sf.Width + padPixels, _
+                            CSng(dgData.TableStyles(strMappingName).GridColumnStyles(Col.Ordinal).Width)))
+                    End If
                 Next
 
 
@@ -895,7 +901,7 @@ GoNext:
                         dr = dt.Rows(x)
                         Dim ColumnIndxWidth As Integer
                         ColumnIndxWidth = Col.Ordinal
-                        ' The last column is never measured, so its width is left as it is.
+                        ' The last column's values are never measured, so only its header sets its width.
                         If ColumnIndxWidth = dt.Columns.Count - 1 Then
                             Exit For
                         End If
@@ -1039,7 +1045,7 @@ GoNext:
 #End Region
     Public Function GetSelectedRows() As String()
         ' Strips the outer commas and splits on the inner ones, so ",3,7," gives {"3","7"}.
-        Dim TmpVarSelectedRow As String = Mid(TmpSelectedRows, 2, TmpSelectedRows.Length - 2)
+        Dim TmpVarSelectedRow As String = Mid(TmpSelectedRows, 2, Math.Max(TmpSelectedRows.Length - 2, 0))
         Dim SelR() As String = Split(TmpVarSelectedRow, ",")
         Try
             GetSelectedRows = SelR
@@ -1059,6 +1065,21 @@ GoNext:
         End Set
 
     End Property
+    Private Function GetFormatBrush(ByVal BrushColor As Color) As SolidBrush
+        If Not FormatBrushes.ContainsKey(BrushColor) Then
+            FormatBrushes.Add(BrushColor, New SolidBrush(BrushColor))
+        End If
+        Return CType(FormatBrushes(BrushColor), SolidBrush)
+    End Function
+
+    Private Function GetRowFont() As Font
+        If RowFont Is Nothing OrElse RowFont.Name <> Me.Font.Name OrElse RowFont.Size <> Me.Font.Size Then
+            If Not RowFont Is Nothing Then RowFont.Dispose()
+            RowFont = New Font(Me.Font.Name, Me.Font.Size)
+        End If
+        Return RowFont
+    End Function
+
     ''' <summary>
     ''' Runs for each cell as it is painted. It keeps TmpSelectedRows in step with the grid's
     ''' selection and picks the brushes for the cell.
@@ -1110,8 +1131,8 @@ GoNext:
         ' Column colour rules apply only to rows that are neither current nor selected, so the
         ' selection highlight always wins over them.
         If sender.FormatColumn AndAlso Not e.Row = CurrentRowIndex AndAlso Not IsSelected(e.Row) Then
-            selectbrush = New SolidBrush(sender.formatbackcolor)
-            foreselBrush = New SolidBrush(sender.formatforecolor)
+            selectbrush = GetFormatBrush(sender.formatbackcolor)
+            foreselBrush = GetFormatBrush(sender.formatforecolor)
             e.BackBrush = selectbrush
             e.ForeBrush = foreselBrush
         Else
@@ -1120,7 +1141,7 @@ GoNext:
                 Try
                     sender.sethide()
 
-                    ChangeFont = New Font(Me.Font.Name, Me.Font.Size)
+                    ChangeFont = GetRowFont()
                     selectbrush = SelBrush
 
                     e.ForeBrush = SelForeBrush
@@ -1138,7 +1159,7 @@ GoNext:
         ' Messages in column 13 are compared case-insensitively and drawn in red.
         If e.Column = 13 Then
             If LCase(e.CurrentCellValue.ToString) = LCase("Locator is in use") Or LCase(e.CurrentCellValue.ToString) = LCase("invalid Locator") Or LCase(e.CurrentCellValue.ToString) = LCase("Invalid Password") Then
-                Dim colordef As SolidBrush = New SolidBrush(Color.Red)
+                Dim colordef As SolidBrush = GetFormatBrush(Color.Red)
                 e.ForeBrush = colordef
             End If
         End If
@@ -1215,7 +1236,7 @@ GoNext:
     ''' <summary>
     ''' Menu item positions equal column ordinals, because the menu is built in column order.
     ''' Unchecking hides a column by setting its width to 0. Checking sets it to 10 and lets
-    ''' AutoSize grow it, so a re-shown last column stays 10 wide.
+    ''' AutoSize grow it, so a re-shown last column is widened only to fit its header.
     ''' </summary>
     Private Sub MnuColItem_Click(ByVal sender As Object, ByVal e As EventArgs)
         ' Get parent MenuItem and invert Checked property
