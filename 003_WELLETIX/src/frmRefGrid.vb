@@ -10,6 +10,10 @@ Public Class frmRefGrid
 
         ' The "Data" table must exist before the filter combos are built from it.
         Call AddRefToGrid()
+        If Ds Is Nothing OrElse Not Ds.Tables.Contains("Data") Then
+            btnResetFilter.Enabled = False
+            Exit Sub
+        End If
         Call PoplateFilterCombobox()
 
         btnResetFilter_Click(sender, e)
