@@ -331,7 +331,7 @@ Public Class DORLEVIKMainSupport
         Dim ds As New DataSet()
         ' The same ownership rule applies: varianceTable must not already belong to another
         ' DataSet.
-        ds.Tables.Add(varianceTable)
+        If Not (varianceTable Is Nothing) Then ds.Tables.Add(varianceTable)
         objWsRet.DatasetObject = ds
 
         If Not (varianceTable Is Nothing) Then
@@ -344,6 +344,7 @@ Public Class DORLEVIKMainSupport
             ' be added to another DataSet afterwards.
             ds.Dispose()
             ds = Nothing
+            Return strData
         End If
     End Function
 
@@ -877,7 +878,7 @@ ByVal strEngFormMandatoryFormFieldID As String, ByVal intTaxFormID As Integer)
                     End If
                 Catch ex As Exception
                     ' Exceptions from the call or from decompression count toward the same limit
-                    ' of three. On this path only Cancel ends the loop. Retry shows the loading
+                    ' of three. On this path LogOff or Cancel ends the loop. Retry shows the loading
                     ' form again and sets the counter back to 2.
                     ErrorOccured = True
                     intCounter += 1
@@ -885,7 +886,9 @@ ByVal strEngFormMandatoryFormFieldID As String, ByVal intTaxFormID As Integer)
                         objLoading.hide()
                         PopulateWsReturnErrorObject(objSPErrorObject, Err.Number, ex)
                         ShowErrorLogForm(False, True, True, objSPErrorObject.IsAdminLogin, objSPErrorObject.ErrorType, objSPErrorObject.ErrorDescription, , objSPErrorObject.ErrorObject)
-                        If Cancel Then
+                        If LogOff Then
+                            Exit While
+                        ElseIf Cancel Then
                             Cancel = True
                             Exit While
                         ElseIf Retry Then
@@ -955,7 +958,9 @@ ByVal strEngFormMandatoryFormFieldID As String, ByVal intTaxFormID As Integer)
                     If intCounter = 3 Then
                         PopulateWsReturnErrorObject(objWsRet, Err.Number, ex)
                         ShowErrorLogForm(False, True, True, objWsRet.IsAdminLogin, objWsRet.ErrorType, objWsRet.ErrorDescription, , objWsRet.ErrorObject)
-                        If Cancel Then
+                        If LogOff Then
+                            Exit While
+                        ElseIf Cancel Then
                             Cancel = True
                             Exit While
                         ElseIf Retry Then
