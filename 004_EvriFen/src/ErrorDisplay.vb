@@ -65,20 +65,19 @@ Public Class ErrorDisplay
             Me.btnRetry.Visible = Retry
             Me.BtnCancel.Visible = Cancel
 
-            IsAdminLogin = True
-
             If IsAdminLogin = True Then
                 ' A height of 250 reveals the errMsg box, which starts at y 126. A height of 144
                 ' leaves only the heading, detail and buttons in view.
                 Me.Height = 250
                 errMsg.Enabled = True
-                If TypeOf (ex) Is PVPLibrary.SPErrorObject Then
-                    errMsg.Text = CType(ex, PVPLibrary.SPErrorObject).ErrorDescription
-                Else
-                    errMsg.Text = ThrowWebServiceException(ex)
-                End If
             Else
                 Me.Height = 144
+            End If
+            ' The text is logged for every user; only an admin's dialog is tall enough to show it.
+            If TypeOf (ex) Is PVPLibrary.SPErrorObject Then
+                errMsg.Text = CType(ex, PVPLibrary.SPErrorObject).ErrorDescription
+            Else
+                errMsg.Text = ThrowWebServiceException(ex)
             End If
 
             WriteErrorInFile(errMsg.Text)
@@ -94,15 +93,13 @@ Public Class ErrorDisplay
             Me.btnRetry.Visible = Retry
             Me.BtnCancel.Visible = Cancel
 
-            IsAdminLogin = True
-
             If IsAdminLogin = True Then
                 Me.Height = 250
                 errMsg.Enabled = True
-                errMsg.Text = strMessage
             Else
                 Me.Height = 144
             End If
+            errMsg.Text = strMessage
 
             WriteErrorInFile(errMsg.Text)
         Catch ex As Exception
@@ -159,7 +156,7 @@ Public Class ErrorDisplay
     ''' </summary>
     Private Sub WriteErrorInFile(ByVal strErrorMessage As String)
         Dim path As String
-        Dim w As IO.StreamWriter
+        Dim w As IO.StreamWriter = Nothing
         Try
             path = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ServerError.txt")
             Try
@@ -181,6 +178,10 @@ Public Class ErrorDisplay
             w.Close()
         Catch exp As Exception
 
+        Finally
+            If w IsNot Nothing Then
+                w.Close()
+            End If
         End Try
     End Sub
 End Class
