@@ -189,6 +189,7 @@ Public Module CommonCode
             End If
             frmError.ShowButtons(False, False, False, False, ex, 0, strHeading, ex.Message)
             frmError.ShowDialog()
+            frmError.Dispose()
         Catch exShow As Exception
             MessageBox.Show(ex.Message, StrEMsgTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try

@@ -130,6 +130,7 @@ Public Class SPCommonClass
         ED.ResetDescription(strErrorDetail)
         ED.ResetImage(intImage)
         ED.ShowDialog()
+        ED.Dispose()
         ED = Nothing
     End Sub
     Public Sub ShowErrorLogForm(ByVal ShowLogOff As Boolean, ByVal ShowRetry As Boolean, ByVal ShowCancel As Boolean, ByVal IsAdminLogin As Boolean, ByVal strErrorHeading As String, ByVal strErrorDetail As String, ByVal intImage As Integer)
@@ -139,6 +140,7 @@ Public Class SPCommonClass
         ED.ResetDescription(strErrorDetail)
         ED.ResetImage(intImage)
         ED.ShowDialog()
+        ED.Dispose()
         ED = Nothing
     End Sub
     Public Sub ShowSaveErrorLogForm(ByVal ShowLogOff As Boolean, ByVal ShowRetry As Boolean, ByVal ShowCancel As Boolean, ByVal IsAdminLogin As Boolean, ByVal strErrorHeading As String, ByVal strErrorDetail As String, ByVal intImage As Integer, ByVal strMessage As String)
@@ -151,6 +153,7 @@ Public Class SPCommonClass
         ' Cleared after all the Reset calls, just before the dialog opens.
         ED.Label1.Text = ""
         ED.ShowDialog()
+        ED.Dispose()
         ED = Nothing
     End Sub
     ''' <summary>
