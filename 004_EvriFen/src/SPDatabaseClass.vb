@@ -168,6 +168,7 @@ Public Class SPDatabaseClass
             sqlParam.Direction = ParameterDirection.Output
             cmd.Parameters.Add(sqlParam)
             cmd.ExecuteNonQuery()
+            ChangeStatusOfEngagement = True
         Catch ex As Exception
             SPError = ex
         Finally
@@ -312,6 +313,7 @@ Public Class SPDatabaseClass
         Dim dsadmin As DataSet = GetDataset(strSQL, "SecConnection", 0)
         Dim datacolumn As DataTable = dsadmin.Tables("SecConnection")
         Dim strDBSERVER, strDBNAME, strDBLOGIN, strDBPASSWORD As Object
+        intEngConID = 0
         If datacolumn.Rows.Count > 0 Then
             intEngConID = datacolumn.Rows(0)("DBConnectionID")
             strDBSERVER = datacolumn.Rows(0)("DBServer")
