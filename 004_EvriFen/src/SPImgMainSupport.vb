@@ -29,7 +29,8 @@ Public Class SPImgMainSupport
 
     Public Function SetCookie(ByVal value As CookieContainer) As CookieContainer
         If spwscookie Is Nothing Then
-            spwscookie = New CookieContainer()
+            spwscookie = value
+            If spwscookie Is Nothing Then spwscookie = New CookieContainer()
             Return spwscookie
         Else
             spwscookie = value

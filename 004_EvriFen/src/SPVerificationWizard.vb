@@ -404,13 +404,13 @@ Public Class SPVerificationWizard
         End Set
     End Property
     ''' <summary>
-    ''' On the first call the argument is ignored and a new empty container is stored and
-    ''' returned; only once spwscookie exists does the argument replace it. For example, passing
-    ''' container A twice stores a fresh container the first time and A the second.
+    ''' The argument is stored and returned; on the first call a new empty container stands in
+    ''' for Nothing.
     ''' </summary>
     Function SetCookie(ByVal value As CookieContainer) As CookieContainer
         If (spwscookie Is Nothing) Then
-            spwscookie = New CookieContainer
+            spwscookie = value
+            If spwscookie Is Nothing Then spwscookie = New CookieContainer
             Return spwscookie
         Else
             spwscookie = value
