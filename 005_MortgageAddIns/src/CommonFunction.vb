@@ -32,6 +32,7 @@ Public Class CommonFunction
                     Dim area As Long
                     area = .Shape.Width * .Shape.Height
                     .Shape.Width = 200
+                    .Shape.Height = area / 200
                 End If
             End With
         End If
@@ -53,6 +54,7 @@ Public Class CommonFunction
                     Dim area As Long
                     area = .Shape.Width * .Shape.Height
                     .Shape.Width = 200
+                    .Shape.Height = area / 200
                 End If
             End With
         End If
@@ -83,6 +85,7 @@ Public Class CommonFunction
                     Dim area As Long
                     area = .Shape.Width * .Shape.Height
                     .Shape.Width = 200
+                    .Shape.Height = area / 200
                 End If
             End With
         End If

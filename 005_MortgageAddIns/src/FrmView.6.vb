@@ -203,6 +203,7 @@ Partial Public Class FrmView
                                             If (.Shape.Width > 300) Then
                                                 Dim area As Long = CLng(.Shape.Width * .Shape.Height)
                                                 .Shape.Width = 200
+                                                .Shape.Height = area / 200
                                             End If
                                         End With
                                     End If
@@ -434,6 +435,7 @@ Partial Public Class FrmView
                                             If (.Shape.Width > 300) Then
                                                 Dim area As Long = CLng(.Shape.Width * .Shape.Height)
                                                 .Shape.Width = 200
+                                                .Shape.Height = area / 200
 
                                             End If
                                         End With
