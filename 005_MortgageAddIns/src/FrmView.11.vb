@@ -8,9 +8,8 @@ Partial Public Class FrmView
         For Each dctItem As KeyValuePair(Of String, String) In dctDataFormula1
             Try
                 For Each resultName As Microsoft.Office.Interop.Excel.Name In Globals.ThisAddIn.Application.Names
-                    ' This is a substring match, so every defined name that contains the text is
-                    ' written, not only an exact match.
-                    If resultName.Name.Contains("LBF_" & dctItem.Key) Then
+                    ' Only the name "LBF_" & key, workbook-level or sheet-scoped, is written.
+                    If resultName.Name = "LBF_" & dctItem.Key OrElse resultName.Name.EndsWith("!LBF_" & dctItem.Key) Then
                         ' RefersToLocal looks like "='Tax Data'!$B$4". Splitting on "!" and
                         ' removing "=" and quotes leaves "Tax Data", which is used as the
                         ' worksheet key.
@@ -30,7 +29,7 @@ Partial Public Class FrmView
         For Each dctItem As KeyValuePair(Of String, String) In dctDataFormula1
             Try
                 For Each resultName As Microsoft.Office.Interop.Excel.Name In Globals.ThisAddIn.Application.Names
-                    If resultName.Name.Contains("LBF_" & dctItem.Key) Then
+                    If resultName.Name = "LBF_" & dctItem.Key OrElse resultName.Name.EndsWith("!LBF_" & dctItem.Key) Then
                         Dim currentNameSplited As String() = resultName.RefersToLocal.ToString().Split("!"c)
                         currentNameSplited(0) = currentNameSplited(0).Replace("=", "")
                         currentNameSplited(0) = currentNameSplited(0).Replace("'", "")
@@ -39,7 +38,7 @@ Partial Public Class FrmView
                         ' For example, an existing "=A1" and an item "=B2" give "=A1+B2", because
                         ' every "=" in the item becomes "+".
                         Globals.ThisAddIn.Application.Worksheets(currentNameSplited(0)).Range("LBF_" & dctItem.Key).value = formula & dctItem.Value.Replace("=", "+")
-                        Globals.ThisAddIn.Application.Worksheets(currentNameSplited(0)).Range("LBF_" & dctItem.Key).Formula = "= " & Globals.ThisAddIn.Application.Worksheets(currentNameSplited(0)).Range("LBF_" & dctItem.Key).value
+                        Globals.ThisAddIn.Application.Worksheets(currentNameSplited(0)).Range("LBF_" & dctItem.Key).Formula = "= " & (formula & dctItem.Value.Replace("=", "+")).TrimStart("="c)
                     End If
                 Next
             Catch ex As Exception
