@@ -7,6 +7,7 @@ Imports System.Net.Mail
 Imports System.Data.SqlClient
 Imports System.Reflection
 Imports System.Xml.Serialization
+Imports System.Text.RegularExpressions
 
 
 Partial Public Class FrmView
@@ -84,6 +85,7 @@ Partial Public Class FrmView
                                 If row.Item("FormulaID") <> PreviousFormulaId Then
                                     AdressFormulaParsing(row.Item("Formula"))
                                     If dtDesignerData.Rows.Count <> 0 Then
+                                        Dim refMoves As New Dictionary(Of String, String)
                                         For Each delformuladate As DataRow In dtDesignerData.Rows
                                             Dim des As String()
                                             des = (delformuladate.Item("Data").ToString).Split("!")
@@ -126,13 +128,24 @@ Partial Public Class FrmView
                                                     Dim cellAddref As String
                                                     ' Address gives "$B$9", which becomes "B9". For
                                                     ' example, Data "Sheet1!B5" becomes "Sheet1!B9", and
-                                                    ' every occurrence of that text in the formula is
-                                                    ' replaced.
-                                                    cellAddref = CType(delformuladate.Item("Data").ToString, [String]).Replace(designedFormula, cellRefApli.[Address].Replace("$", ""))
-                                                    newCellAdd = newCellAdd.Replace(CType(delformuladate.Item("Data").ToString, [String]), cellAddref)
+                                                    ' every whole reference to that text in the formula is
+                                                    ' replaced in one pass after all references are read.
+                                                    If des.Length > 1 Then
+                                                        cellAddref = orientationSheet & "!" & cellRefApli.[Address].Replace("$", "")
+                                                    Else
+                                                        cellAddref = cellRefApli.[Address].Replace("$", "")
+                                                    End If
+                                                    refMoves(CType(delformuladate.Item("Data").ToString, [String])) = cellAddref
                                                 End If
                                             End If
                                         Next
+                                        If refMoves.Count <> 0 Then
+                                            Dim refParts As New List(Of String)
+                                            For Each refKey As String In refMoves.Keys
+                                                refParts.Add(Regex.Escape(refKey))
+                                            Next
+                                            newCellAdd = Regex.Replace(newCellAdd, "(?<![A-Za-z0-9_.!$'])(" & String.Join("|", refParts.ToArray()) & ")(?![A-Za-z0-9_('!])", Function(m As Match) refMoves(m.Value))
+                                        End If
                                     End If
                                 End If
                                 PreviousFormulaId = row.Item("FormulaID")
