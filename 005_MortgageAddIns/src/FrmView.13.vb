@@ -9,6 +9,7 @@ Imports System.Media
 Imports ExcelFormulaParser
 Imports Telerik.WinControls.UI
 Imports System.Runtime.InteropServices
+Imports System.Text.RegularExpressions
 
 Partial Public Class FrmView
     Inherits System.Windows.Forms.Form
@@ -85,12 +86,12 @@ Partial Public Class FrmView
                                     If Not dctAppendedFormula.ContainsKey(dr("FormulaSheet").ToString() & "!" & dr("FormulaID").ToString()) Then
                                         ' The "$" signs are removed so the new address matches the
                                         ' relative form stored in the formula. For example,
-                                        ' "$C$12" becomes "C12". String.Replace changes every
-                                        ' occurrence of the old reference text.
-                                        Formula = Formula.Replace(drManualCells("Data").ToString(), AppendedCellRange.Address().Replace("$", ""))
+                                        ' "$C$12" becomes "C12". Only whole references equal to the
+                                        ' old reference text are changed.
+                                        Formula = ReplaceCellReference(Formula, drManualCells("Data").ToString(), AppendedCellRange.Address().Replace("$", ""))
                                     Else
                                         Formula = dctAppendedFormula(dr("FormulaSheet").ToString() & "!" & dr("FormulaID").ToString())
-                                        Formula = Formula.Replace(drManualCells("Data").ToString(), AppendedCellRange.Address().Replace("$", ""))
+                                        Formula = ReplaceCellReference(Formula, drManualCells("Data").ToString(), AppendedCellRange.Address().Replace("$", ""))
                                     End If
                                     If dctAppendedFormula.ContainsKey(dr("FormulaSheet").ToString() & "!" & dr("FormulaID").ToString()) Then
                                         dctAppendedFormula.Remove(dr("FormulaSheet").ToString() & "!" & dr("FormulaID").ToString())
@@ -99,12 +100,12 @@ Partial Public Class FrmView
                                 End If
                             Else
                                 If Not dctAppendedFormula.ContainsKey(dr("FormulaSheet").ToString() & "!" & dr("FormulaID").ToString()) Then
-                                    ' In Sheet orientation, every occurrence of the old sheet name
-                                    ' in the formula text is replaced, not only sheet qualifiers.
-                                    Formula = Formula.Replace(dr("SheetName").ToString(), NewSheetName)
+                                    ' In Sheet orientation, only sheet qualifiers naming the old sheet
+                                    ' are replaced in the formula text.
+                                    Formula = ReplaceSheetName(Formula, dr("SheetName").ToString(), NewSheetName)
                                 Else
                                     Formula = dctAppendedFormula(dr("FormulaSheet").ToString() & "!" & dr("FormulaID").ToString())
-                                    Formula = Formula.Replace(dr("SheetName").ToString(), NewSheetName)
+                                    Formula = ReplaceSheetName(Formula, dr("SheetName").ToString(), NewSheetName)
                                 End If
                                 If dctAppendedFormula.ContainsKey(dr("FormulaSheet").ToString() & "!" & dr("FormulaID").ToString()) Then
                                     dctAppendedFormula.Remove(dr("FormulaSheet").ToString() & "!" & dr("FormulaID").ToString())
@@ -152,13 +153,22 @@ Partial Public Class FrmView
             ' All collected rewrites are applied together. The dictionary is then cleared so the
             ' next call starts empty.
             EditAppendedFormula(dctAppendedFormula, ReplaceCounter)
-            dctAppendedFormula.Clear()
         Catch ex As Exception
             ' Errors here are logged and shown but not rethrown, so the caller continues.
             CommonFnct.WriteToErrorLog(ex.Message, ex.StackTrace, "GalleVik AddinsError")
             MsgBox(ex.Message.ToString())
+        Finally
+            dctAppendedFormula.Clear()
         End Try
     End Sub
+
+    Private Shared Function ReplaceCellReference(ByVal Formula As String, ByVal OldAddress As String, ByVal NewAddress As String) As String
+        Return Regex.Replace(Formula, "(?<![A-Za-z0-9_$.])" & Regex.Escape(OldAddress) & "(?![A-Za-z0-9_(])", NewAddress.Replace("$", "$$"))
+    End Function
+
+    Private Shared Function ReplaceSheetName(ByVal Formula As String, ByVal OldName As String, ByVal NewName As String) As String
+        Return Regex.Replace(Formula, "(?<=')" & Regex.Escape(OldName) & "(?='!)|(?<![\w.'])" & Regex.Escape(OldName) & "(?=!)", NewName.Replace("$", "$$"))
+    End Function
 #End Region
 
 
