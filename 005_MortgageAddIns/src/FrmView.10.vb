@@ -106,7 +106,7 @@ Partial Public Class FrmView
                                 End If
                                 ' This gives the line index where the block for this field starts,
                                 ' which is where the four lines are cut out.
-                                Dim intStartIndex As Integer = ReplaceCommentStartIndex(objCmt.Text(), strnewform)
+                                Dim intStartIndex As Integer = ReplaceCommentStartIndex(strCommentText, strnewform)
                                 Dim commentPart1 As String = Nothing
                                 Dim commentPart2 As String = Nothing
                                 ' RemoveEmptyEntries keeps CR+LF pairs from producing blank
@@ -184,7 +184,7 @@ Partial Public Class FrmView
                                 Else
                                     strCommentText = objCmt.Text()
                                 End If
-                                Dim intStartIndex As Integer = ReplaceCommentStartIndex(objCmt.Text(), strnewform)
+                                Dim intStartIndex As Integer = ReplaceCommentStartIndex(strCommentText, strnewform)
                                 Dim commentPart1 As String = Nothing
                                 Dim commentPart2 As String = Nothing
                                 Dim arrCommentLines As String() = strCommentText.Split(lineSeparator, StringSplitOptions.RemoveEmptyEntries)

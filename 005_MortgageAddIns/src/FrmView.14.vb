@@ -123,10 +123,10 @@ Partial Public Class FrmView
 
                                 Dim existingUserdefine As String
                                 Dim indexreplace As Integer
-                                ' The index is found in the full comment text, but the lines it is
-                                ' applied to come from strCellComment. Any change to either source
+                                ' The index is found in strCellComment, the same text whose lines
+                                ' it is applied to. Any change to that source
                                 ' must keep both at the same line positions.
-                                indexreplace = ReplaceCommentStartIndex(commentOld.Text, strAppliedData)
+                                indexreplace = ReplaceCommentStartIndex(strCellComment, strAppliedData)
 
                                 existingUserdefine = Nothing
                                 newComment = Nothing
@@ -242,7 +242,7 @@ Partial Public Class FrmView
 
                                 Dim existingUserdefine As String
                                 Dim indexreplace As Integer
-                                indexreplace = ReplaceCommentStartIndex(commentOld.Text, strAppliedData)
+                                indexreplace = ReplaceCommentStartIndex(strCellComment, strAppliedData)
 
                                 existingUserdefine = Nothing
                                 newComment = Nothing

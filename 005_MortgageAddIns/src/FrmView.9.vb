@@ -104,7 +104,7 @@ Partial Public Class FrmView
                             End If
                             Dim zcindex As Integer
                             ' zcindex is the line at which this form's note starts.
-                            zcindex = ReplaceCommentStartIndex(ReplaceComment.Text(), Comment)
+                            zcindex = ReplaceCommentStartIndex(cl1, Comment)
                             Dim cl3 As String = Nothing
                             Dim cl4 As String = Nothing
                             Dim w() As String = cl1.Split(separators, StringSplitOptions.RemoveEmptyEntries)
@@ -190,7 +190,7 @@ Partial Public Class FrmView
                                 cl1 = ReplaceComment.Text()
                             End If
                             Dim zcindex As Integer
-                            zcindex = ReplaceCommentStartIndex(ReplaceComment.Text(), Comment)
+                            zcindex = ReplaceCommentStartIndex(cl1, Comment)
                             Dim cl3 As String = Nothing
                             Dim cl4 As String = Nothing
                             Dim w() As String = cl1.Split(separators, StringSplitOptions.RemoveEmptyEntries)
