@@ -96,11 +96,12 @@ Partial Public Class FrmView
                             End If
                         Else
                             ' Range(...) throws when the linked block name does not exist, and
-                            ' control passes to the Catch path. Any other exception in this block
-                            ' also goes there, even after the cells have already been shifted or a
-                            ' name has been added.
+                            ' control passes to the Catch path. Exceptions raised after that lookup
+                            ' are not handled by the Catch path.
+                            Dim linkedRangeFound As Boolean = False
                             Try
                                 Dim rg As Range = CType(Globals.ThisAddIn.Application.Range("LB_RG_" & drLinkGroupData(0)(0) & "_" & objapplicationfaxform.LinkFaxFormid), Range)
+                                linkedRangeFound = True
                                 ' Column 4 holds the layout type, column 3 the gap, and column 5
                                 ' the sheet. Cells are shifted first so the block appended below
                                 ' lands on free cells.
@@ -123,9 +124,13 @@ Partial Public Class FrmView
                                 Dim totalcolumn As Integer = rg.Columns.Count
                                 ' The new block starts after the existing block plus the gap. For
                                 ' example, top 10, 5 rows and gap 2 give start row 17 and end row
-                                ' 21. Only the row advances, for every layout type, while the left
-                                ' column stays the same.
-                                startColumn = startColumn + totalrows + drLinkGroupData(0)(3)
+                                ' 21. For vertical layouts only the row advances; for horizontal
+                                ' layouts only the left column advances, by the width plus the gap.
+                                If drLinkGroupData(0)(4).ToString = "Horizontal Array" OrElse drLinkGroupData(0)(4).ToString = "Horizontal Column" Then
+                                    endColumn = endColumn + totalcolumn + drLinkGroupData(0)(3)
+                                Else
+                                    startColumn = startColumn + totalrows + drLinkGroupData(0)(3)
+                                End If
                                 Dim EndRow As Integer = startColumn + totalrows - 1
                                 Dim lastColumn As Integer = endColumn + totalcolumn - 1
 
@@ -164,7 +169,7 @@ Partial Public Class FrmView
                                     Globals.ThisAddIn.Application.Range(PrimarynamerangeName).Value = ""
                                 End If
 
-                            Catch ex As Exception
+                            Catch ex As Exception When Not linkedRangeFound
 
                                 ' The counter supplies the suffix for this new name, so it differs
                                 ' from names already added for this form.
@@ -197,7 +202,11 @@ Partial Public Class FrmView
                                 Dim endColumn As Integer = rg.Column
                                 Dim totalrows As Integer = rg.Rows.Count
                                 Dim totalcolumn As Integer = rg.Columns.Count
-                                startColumn = startColumn + totalrows + dr(0)(3)
+                                If dr(0)(4).ToString = "Horizontal Array" OrElse dr(0)(4).ToString = "Horizontal Column" Then
+                                    endColumn = endColumn + totalcolumn + dr(0)(3)
+                                Else
+                                    startColumn = startColumn + totalrows + dr(0)(3)
+                                End If
                                 Dim EndRow As Integer = startColumn + totalrows - 1
                                 Dim lastColumn As Integer = endColumn + totalcolumn - 1
 
