@@ -100,8 +100,14 @@ Partial Public Class FrmView
             Dim Columnnames As Microsoft.Office.Interop.Excel.Names = Globals.ThisAddIn.Application.Names
             For Each itemname As Microsoft.Office.Interop.Excel.Name In Columnnames
                 If Not itemname.Name = strRepetableGroupRange Then
-                    intStartColumn = Globals.ThisAddIn.Application.Range(itemname.Name).Column
-                    intEndColumn = intStartColumn + Globals.ThisAddIn.Application.Range(itemname.Name).Columns.Count - 1
+                    Dim rngName As Microsoft.Office.Interop.Excel.Range = Nothing
+                    Try
+                        rngName = Globals.ThisAddIn.Application.Range(itemname.Name)
+                    Catch
+                    End Try
+                    If rngName Is Nothing Then Continue For
+                    intStartColumn = rngName.Column
+                    intEndColumn = intStartColumn + rngName.Columns.Count - 1
 
                     ' These four tests together catch any intersection of the two inclusive column
                     ' spans. Example: new span 7-11 and an existing name at 10-12 meet at the
@@ -153,9 +159,9 @@ Partial Public Class FrmView
             interEndRow = intStartRow + intRowCounter - 1
             intEndColumn = intStartColumn + intColumnCounter - 1
 
-            rngStartCell = Globals.ThisAddIn.Application.Cells(intStartRow, intStartColumn)
-            rngEndCell = Globals.ThisAddIn.Application.Cells(interEndRow, intEndColumn)
-            rngRange = Globals.ThisAddIn.Application.Range(rngStartCell, rngEndCell)
+            rngStartCell = Globals.ThisAddIn.Application.Worksheets(strSheetName).Cells(intStartRow, intStartColumn)
+            rngEndCell = Globals.ThisAddIn.Application.Worksheets(strSheetName).Cells(interEndRow, intEndColumn)
+            rngRange = Globals.ThisAddIn.Application.Worksheets(strSheetName).Range(rngStartCell, rngEndCell)
             NativeWorksheet = Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(strSheetName)
             worksheet = Globals.Factory.GetVstoObject(NativeWorksheet)
             ' The name is added as a VSTO host control on strSheetName, then the last group's
@@ -190,14 +196,13 @@ Partial Public Class FrmView
                 ' Contains matches substrings, so a name that merely includes strNameRange is
                 ' counted too.
                 If itemname.Name.Contains(strNameRange) Then
-                    ' Holds the last match in Names enumeration order, which need not be the one
-                    ' with the highest counter.
-                    lastAppendedRepetableGroupRange = itemname.Name
+                    ' Holds the match with the highest counter.
                     strNameParts = itemname.Name.Split("_"c)
                     ' The sixth "_"-separated part must be numeric. A matching name with fewer
                     ' parts or a non-numeric part raises, and the function then returns 0.
                     If Convert.ToInt64(strNameParts(5)) >= intCounter Then
                         intCounter = Convert.ToInt64(strNameParts(5))
+                        lastAppendedRepetableGroupRange = itemname.Name
                     End If
                 End If
             Next
