@@ -222,9 +222,9 @@ Partial Public Class FrmView
             'get aditional data
             Dim dsAdditionalExcel As DataSet = GetFaxFormData1()
 
-            ' Appended rows start after the size of the first read; for example 5 rows there put
-            ' the first appended row at row 6.
-            Dim startRow As Integer = dsExcel.Tables(0).Rows.Count + 1
+            ' Appended rows continue from the row after the last key written above; for example
+            ' 5 keys written put the first appended row at row 6.
+            Dim startRow As Integer = i
             For Each drow As DataRow In dsAdditionalExcel.Tables(0).Rows
                 ' A row matches on ApplicationFaxFormId, ApplicationSetID and OriginalYr only; a
                 ' row that differs only in the checked column counts as present and is not
