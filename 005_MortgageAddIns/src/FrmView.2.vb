@@ -24,6 +24,8 @@ Partial Public Class FrmView
             If ds.Tables(0).Rows(0).Item("ispurged") = True Then
                 MsgBox(" As part of our purging policy, LoanBeam does not retain documents beyond a certain period. " & Chr(13) & Chr(10) & " Files related to this application are no longer available with our system. " & Chr(13) & Chr(10) & " Please contact LoanBeam support for any assistance..")
                 Me.Close()
+                Globals.ThisAddIn.Application.Cursor = Microsoft.Office.Interop.Excel.XlMousePointer.xlDefault
+                Exit Sub
             End If
             dstemplateinfo = objViewBusiness.GetTemplateInformation(ds.Tables(0).Rows(0).Item("ApplicationID"), CustomLBProperty("SPLBFileID"))
             CreateDesignerDataTable()
@@ -72,6 +74,7 @@ Partial Public Class FrmView
 
         Catch ex As Exception
 
+            Globals.ThisAddIn.Application.Cursor = Microsoft.Office.Interop.Excel.XlMousePointer.xlDefault
             CommonFnct.WriteToErrorLog(ex.Message, ex.StackTrace, "LoanBeam AddinsError")
             MsgBox(ex.Message.ToString())
         End Try
@@ -145,7 +148,7 @@ Partial Public Class FrmView
                 Dim colFaxFormId As New DataColumn("ApplicationFaxFormId")
                 colFaxFormId.DataType = Type.GetType("System.Double")
                 Dim colApplicationSetId As New DataColumn("ApplicationSetID")
-                colFaxFormId.DataType = Type.GetType("System.Double")
+                colApplicationSetId.DataType = Type.GetType("System.Double")
                 Dim colOriginalyear As New DataColumn("OriginalYr")
                 colOriginalyear.DataType = Type.GetType("System.Int32")
                 Dim colChecked As New DataColumn("checked")
@@ -161,7 +164,7 @@ Partial Public Class FrmView
                 ' UsedRange indices are relative to the range, so row 1 is the first used row, not
                 ' necessarily sheet row 1.
                 For i As Integer = 1 To UsedRange.Rows.Count
-                    If UsedRange.Cells(i, 1).value.ToString IsNot Nothing Then
+                    If UsedRange.Cells(i, 1).value IsNot Nothing Then
                         ExistingFaxFormData.Tables(0).Rows.Add(UsedRange.Cells(i, 1).value, UsedRange.Cells(i, 2).value, UsedRange.Cells(i, 3).value, UsedRange.Cells(i, 4).value)
                     End If
                 Next
@@ -267,7 +270,7 @@ Partial Public Class FrmView
                         If drFaxFormRowData.Item("MissingDocPage2") = 1 Then
                             objFaxForm.checked = False
                         Else
-                            objFaxForm.checked = True
+                            objFaxForm.checked = False
                         End If
                     End If
                     objFaxForm.strGroupType = drFaxFormRowData.Item("GroupName")
@@ -305,7 +308,7 @@ Partial Public Class FrmView
                         If drFaxFormRowData.Item("MissingDocPage2") = 1 Then
                             objFaxField.checked = False
                         Else
-                            objFaxField.checked = True
+                            objFaxField.checked = False
                         End If
                     End If
                     ' A saved row overrides the checked state built from the service row, for both
