@@ -16,7 +16,7 @@ Partial Public Class FrmView
                 For Each objfaxfield As FaxFormField In faxform.arrobjfields
                     xlWorkSheet.Cells(idx, 1) = objFaxForm.FormId
                     xlWorkSheet.Cells(idx, 2) = objFaxForm.FormName
-                    xlWorkSheet.Cells(idx, 3) = objFaxForm.checked
+                    xlWorkSheet.Cells(idx, 3) = objFaxForm.FaxCode
                     xlWorkSheet.Cells(idx, 4) = objFaxForm.checked
                     xlWorkSheet.Cells(idx, 5) = objFaxForm.strGroupType
                     xlWorkSheet.Cells(idx, 6) = objFaxForm.OriginalYr
@@ -82,7 +82,7 @@ Partial Public Class FrmView
             If SheetExists(strSheetName) Then
                 ' Cells are indexed from the used range's top-left corner, so the data is expected
                 ' to start at A1 with a header in row 1.
-                UsedRange = Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(strViewFormDataSheet).UsedRange
+                UsedRange = Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(strSheetName).UsedRange
                 Dim i As Integer
                 Dim intFaxform As Integer
                 Dim intFaxformId As Integer
@@ -146,7 +146,7 @@ Partial Public Class FrmView
         Try
             ' Reassigns the shared UsedRange. The caller's loop bound was already taken and the
             ' sheet is not changed, so the caller's reads are unaffected.
-            UsedRange = Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(strViewFormDataSheet).UsedRange
+            UsedRange = UsedRange.Worksheet.UsedRange
             Dim i As Integer
             For i = 2 To UsedRange.Rows.Count
                 If intFaxFormid = UsedRange.Cells(i, 1).value AndAlso intApplicationFaxformid = UsedRange.Cells(i, 25).value Then
