@@ -35,7 +35,7 @@ Partial Public Class FrmView
     Dim CrrootNodeIRS As New RadTreeNode("IRS Forms")
     Dim CrChildnodeTax As New RadTreeNode("Form 1040:U.S.Individual Income Tax Return")
     Dim CrChildnodeTax1 As New RadTreeNode("Form 1065 (Return of Partnership Income) & Schedule K-1")
-    Dim CrChildnodeTax2 As New RadTreeNode("Form 1120S (U.S Income Tax Return for an S Corporation) & Schedule K-1 ")
+    Dim CrChildnodeTax2 As New RadTreeNode("Form 1120S (U.S Income Tax Return for an S Corporation) & Schedule K-1")
     Dim CrChildnodeTax3 As New RadTreeNode("Form 1120: U.S. Corporation Income Tax Return")
     Dim CrModChildnodeTax As New RadTreeNode("Form 1040:U.S.Individual Income Tax Return")
     Dim CrModChildnodeTax1 As New RadTreeNode("Form 1065:Return of Partnership Income")
