@@ -364,7 +364,7 @@ Partial Public Class FrmView
                     Dim drRepeatableGrName As DataRow()
                     drRepeatableGrName = GetRepetableGroupName(objFaxForm.FormId)
 
-                    If drRepeatableGrName.Length <> 0 Then
+                    If Not drRepeatableGrName Is Nothing AndAlso drRepeatableGrName.Length <> 0 Then
                         Dim strNameRange As String = IsNameRangeExists("LB_RG_" & drRepeatableGrName(0)(0) & "_" & objFaxForm.FormId & "_" & objFaxForm.ApplicationFaxFormId)
                         If Not strNameRange Is Nothing Then
                             AddDeleteRepetablegrList(objFaxForm, objFaxForm.checked)
@@ -378,7 +378,7 @@ Partial Public Class FrmView
                     'Add and Append Repeatable group associted Tax Form
                     Dim drRepeatableGrName As DataRow()
                     drRepeatableGrName = GetRepetableGroupName(objFaxForm.FormId)
-                    If drRepeatableGrName.Length <> 0 Then
+                    If Not drRepeatableGrName Is Nothing AndAlso drRepeatableGrName.Length <> 0 Then
                         Dim strNameRange As String = IsNameRangeExists("LB_RG_" & _
                                             drRepeatableGrName(0)(0) & "_" & objFaxForm.FormId & "_" & _
                                             objFaxForm.ApplicationFaxFormId)
