@@ -124,6 +124,7 @@ Partial Public Class FrmView
         Try
             For Each currentItem As Microsoft.Office.Interop.Excel.Name In Globals.ThisAddIn.Application.Names
                 ' Contains is a substring match, so "AB" also touches "AB_2" and "XAB".
+                Try
                 If currentItem.Name.Contains(strNameRange) Then
                     If (blappend) Then
                         ' "INT" uses +, which adds when both values are numeric; every other type
@@ -138,8 +139,12 @@ Partial Public Class FrmView
                         Globals.ThisAddIn.Application.Range(currentItem).Clear()
                     End If
                 End If
+                Catch ex As Exception
+                    CommonFnct.WriteToErrorLog(ex.Message, ex.StackTrace, "GalleVik AddinsError")
+                End Try
             Next
         Catch ex As Exception
+            CommonFnct.WriteToErrorLog(ex.Message, ex.StackTrace, "GalleVik AddinsError")
         End Try
     End Sub
 
@@ -166,14 +171,14 @@ Partial Public Class FrmView
     Private Sub UpddateDataField1()
         Try
             ' Runs in this order, so a later step can overwrite a cell written by an earlier one.
-            ' Errors are logged and shown here, so the caller continues with its remaining steps.
+            ' Errors are logged here and passed on, so the caller stops before its remaining steps.
             AddDeleteData()
             ClearData()
             ClearappendData()
             AddappendData()
         Catch ex As Exception
             CommonFnct.WriteToErrorLog(ex.Message, ex.StackTrace, "GalleVik AddinsError")
-            MsgBox(ex.Message.ToString())
+            Throw
         End Try
     End Sub
 End Class
