@@ -80,9 +80,9 @@ Partial Public Class FrmView
         Try
             Dim CommentRowCount As Integer
             Dim CommentArray() As String = Comment.Split(New Char() {CType(vbLf, Char), CType(vbCr, Char)}, StringSplitOptions.RemoveEmptyEntries)
-            ' "/" gives a Double that is rounded when stored as Integer, so 8 lines give 2 entries
-            ' and 10 lines give 2 (2.5 rounds to even).
-            CommentRowCount = CommentArray.Length / 4
+            ' "\" drops any partial block of four lines, so 8 lines give 2 entries
+            ' and 10 lines give 2.
+            CommentRowCount = CommentArray.Length \ 4
             Dim total As Double = 0
             Dim formula As String
             Dim numericvalue As String
@@ -116,7 +116,7 @@ Partial Public Class FrmView
         Try
             Dim CommentRowCount As Integer
             Dim CommentArray() As String = Comment.Split(New Char() {CType(vbLf, Char), CType(vbCr, Char)}, StringSplitOptions.RemoveEmptyEntries)
-            CommentRowCount = CommentArray.Length / 4
+            CommentRowCount = CommentArray.Length \ 4
             Dim total As Double = 0
             Dim formula As String
             Dim numericvalue As String
@@ -145,7 +145,7 @@ Partial Public Class FrmView
         Dim userDefined As String
         Dim CommentArray() As String = Comment.Split(New Char() {CType(vbLf, Char), CType(vbCr, Char)}, StringSplitOptions.RemoveEmptyEntries)
 
-        Dim userCommentStartIndex As Integer
+        Dim userCommentStartIndex As Integer = -1
 
         For i = 0 To CommentArray.Length - 1
             If CommentArray(i).StartsWith("Value") Then
@@ -155,9 +155,9 @@ Partial Public Class FrmView
             End If
         Next
 
-        ' The index stays 0 both when no line starts with "Value" and when the first line does;
-        ' either way nothing is returned.
-        If userCommentStartIndex <> 0 Then
+        ' The index stays -1 when no line starts with "Value";
+        ' then nothing is returned.
+        If userCommentStartIndex <> -1 Then
             Dim strUserDefinedComment(CommentArray.Length - (userCommentStartIndex + 1)) As String
             Array.Copy(CommentArray, userCommentStartIndex, strUserDefinedComment, 0, strUserDefinedComment.Length)
             userDefined = String.Join(System.Environment.NewLine, strUserDefinedComment)
@@ -244,7 +244,7 @@ Partial Public Class FrmView
 
         Dim CommentArray() As String = OriginalComment.Split(New Char() {CType(vbLf, Char), CType(vbCr, Char)}, StringSplitOptions.RemoveEmptyEntries)
         Dim ReplaceCommentArray() As String = ReplaceComment.Split(New Char() {CType(vbLf, Char), CType(vbCr, Char)}, StringSplitOptions.RemoveEmptyEntries)
-        Dim CommentRowCount As Integer = CommentArray.Length / 4
+        Dim CommentRowCount As Integer = CommentArray.Length \ 4
 
         ' Comments are read as blocks of four non-empty lines; the line index of the first block
         ' equal to ReplaceComment is returned, e.g. block 2 gives 8. No match also returns 0.

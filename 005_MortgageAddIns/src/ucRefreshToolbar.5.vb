@@ -166,7 +166,7 @@ Partial Public Class ucRefreshToolbar
             Dim LineBreakArr() As String = Comment.Split(Breaktesting, StringSplitOptions.RemoveEmptyEntries)
             ' Each source entry takes four comment lines, and only the first of each holds
             ' "Value : x".
-            Dim ValuesArrLen As Integer = (LineBreakArr.Length / 4)
+            Dim ValuesArrLen As Integer = (LineBreakArr.Length \ 4)
 
             Dim AccumilatedValue As Double = 0.0
 
