@@ -264,9 +264,6 @@ Partial Public Class GalleVik
                 End If
             Next sh
 
-            ' Columns are removed so the next call to CreateDesignerDataTable can add "Data" and
-            ' "DataType" again without a duplicate-name error.
-            dtDesignerData.Columns.Clear()
         Catch ex As Exception
             CommonFnct.WriteToErrorLog(ex.Message, ex.StackTrace, "GalleVik AddinsError")
             ' Errors are logged and passed on to the caller rather than shown, so a failure on one
@@ -282,6 +279,9 @@ Partial Public Class GalleVik
             strCell = Nothing
             strComment = Nothing
             RepeatableGroup = Nothing
+            ' Columns are removed so the next call to CreateDesignerDataTable can add "Data" and
+            ' "DataType" again without a duplicate-name error.
+            dtDesignerData.Columns.Clear()
         End Try
 
     End Sub
