@@ -78,6 +78,7 @@ Partial Public Class GalleVik
                         Dim frm As New frmMessage("Data is not valid. Please Correct.", item.Name, "Show Error Details", "Cancel")
                         frm.ShowDialog()
                         Dim result = frm.Result()
+                        frm.Dispose()
                         frm = Nothing
                         valid = False
                         Exit For
@@ -89,6 +90,7 @@ Partial Public Class GalleVik
                         Dim frm As New frmMessage("Data is not valid. Please Correct.", CType(err, Global.Microsoft.Office.Interop.Excel.Range), "Show Error Details", "Cancel")
                         frm.ShowDialog()
                         Dim result = frm.Result()
+                        frm.Dispose()
                         frm = Nothing
                         valid = False
                     End If
@@ -97,6 +99,7 @@ Partial Public Class GalleVik
                     Dim frm As New frmMessage("Data is Valid. To generate a sample output, please click on ‘Generate Sample’", "Generate Sample", "Close")
                     frm.ShowDialog()
                     Dim result = frm.Result()
+                    frm.Dispose()
                     frm = Nothing
                 End If
             End If
@@ -295,6 +298,7 @@ Partial Public Class GalleVik
             ' ByteConversion must run before UploadExcelFile, because the upload sends the bytes
             ' it fills.
             ByteConversion()
+            If bytearray Is Nothing Then Exit Sub
             UploadExcelFile()
 
             ' A non-zero template id from the server marks a successful upload. Only then are the
@@ -425,6 +429,7 @@ Partial Public Class GalleVik
     Private Sub ByteConversion()
         Globals.ThisAddIn.Application.ActiveWorkbook.Save()
         Dim excelFilePath As String = Globals.ThisAddIn.Application.ActiveWorkbook.FullName
+        bytearray = Nothing
         Try
             Globals.ThisAddIn.Application.ActiveWorkbook.Close()
             bytearray = ConvertFileInBytes(excelFilePath)
@@ -432,6 +437,9 @@ Partial Public Class GalleVik
         Catch ex As Exception
             CommonFnct.WriteToErrorLog(ex.Message, ex.StackTrace, "GalleVik AddinsError")
             MsgBox(ex.Message.ToString)
+            If Not Globals.ThisAddIn.Application.Workbooks.Cast(Of Excel.Workbook)().Any(Function(w) w.FullName = excelFilePath) Then
+                Globals.ThisAddIn.Application.Workbooks.Open(excelFilePath)
+            End If
         Finally
             excelFilePath = Nothing
         End Try
@@ -467,6 +475,7 @@ Partial Public Class GalleVik
             ' reopened by ByteConversion.
             intTemplateid = objSaveTemplateData.UploadBytes(TemplateDesignerData.intAccountid, bytearray, Globals.ThisAddIn.Application.ActiveWorkbook.Name, 1, Globals.ThisAddIn.Application.Sheets.Count, "S"c, "Y"c, "Y"c, "jdoe", TemplateDesignerData.intUserID)
         Catch ex As Exception
+            intTemplateid = 0
             CommonFnct.WriteToErrorLog(ex.Message, ex.StackTrace, "GalleVik AddinsError")
             MsgBox(ex.Message.ToString)
         End Try
