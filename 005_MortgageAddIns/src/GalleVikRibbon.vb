@@ -124,10 +124,10 @@ Partial Public Class GalleVik
 
     Private Sub tbAddDocument_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs)
         Dim objDSInfo As DataSet
-        objDSInfo = AddInsSupport.GetInstance(ApplicationSettings.LoadWSUrl()).GetLoanApplicationInfo(CustomLBProperty("SPLBFileID"))
         If (CommonFnct.IsValidUrl() = False) Then
             CommonFnct.NetworkFailedWindow()
         Else
+            objDSInfo = AddInsSupport.GetInstance(ApplicationSettings.LoadWSUrl()).GetLoanApplicationInfo(CustomLBProperty("SPLBFileID"))
             ' The purged flag is read from the first row of the first table. If set, a message is
             ' shown instead of the form.
             If (objDSInfo.Tables(0).Rows(0)("ispurged") = True) Then
@@ -154,10 +154,10 @@ Partial Public Class GalleVik
         End Try
     End Function
     Private Sub tbViewForms_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs)
-        Dim objDSInfo As DataSet = AddInsSupport.GetInstance(ApplicationSettings.LoadWSUrl()).GetLoanApplicationInfo(CustomLBProperty("SPLBFileID"))
         If (CommonFnct.IsValidUrl() = False) Then
             CommonFnct.NetworkFailedWindow()
         Else
+            Dim objDSInfo As DataSet = AddInsSupport.GetInstance(ApplicationSettings.LoadWSUrl()).GetLoanApplicationInfo(CustomLBProperty("SPLBFileID"))
             If (objDSInfo.Tables(0).Rows(0)("ispurged") = True) Then
                 MessageBox.Show(" As part of our purging policy, GalleVik does not retain documents beyond a certain period." + vbCrLf + " Files related to this application are no longer available with our system.Please contact " + vbCrLf + " GalleVik support for any assistance.", "GalleVik")
             Else
