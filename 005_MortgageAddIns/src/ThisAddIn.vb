@@ -210,6 +210,7 @@ Public NotInheritable Class ThisAddIn
 
                     timerDisplay.Interval = 100
                     timerDisplay.Start()
+                    RemoveHandler timerDisplay.Tick, AddressOf timerDisplay_Tick
                     AddHandler timerDisplay.Tick, AddressOf timerDisplay_Tick
 
                 End If
@@ -798,6 +799,7 @@ Public NotInheritable Class ThisAddIn
                     repeat.Comments = rngRead.value
                     rngRead = rng.Cells(l, 3)
                     repeat.Range = rngRead.value
+                    If rngRead.value Is Nothing Then Continue For
                     Dim strRange() As String = rngRead.value.ToString().Split(":")
                     rngRead = rng.Cells(l, 4)
                     repeat.Offset = rngRead.value
@@ -901,6 +903,7 @@ Public NotInheritable Class ThisAddIn
     End Sub
     Private RefreshWorker As System.ComponentModel.BackgroundWorker
     Private Sub RefreshWorkerStart()
+        If Not RefreshWorker Is Nothing AndAlso RefreshWorker.IsBusy Then Return
         RefreshWorker = New System.ComponentModel.BackgroundWorker()
         RefreshWorker.WorkerReportsProgress = True
         AddHandler RefreshWorker.DoWork, AddressOf RefreshWorker_DoWork
