@@ -54,8 +54,8 @@ Public Class frmAddNewDocs
             dtFileInfo = dsApplication.Tables(1)
             _LoanApplication = New LoanApplication
 
-            ' If a field is missing here, the fields after it stay unset, but the folder menu
-            ' below is still built.
+            ' If a field is missing here, the error is passed to the outer handler and the folder
+            ' menu below is not built.
             Try
                 _LoanApplication.ApplicationID = dsApplication.Tables(0).Rows(0)("ApplicationID")
                 _LoanApplication.ApplicationNo = dsApplication.Tables(0).Rows(0)("applicationno")
@@ -72,7 +72,7 @@ Public Class frmAddNewDocs
                 ListViewEx1.Location = New Point(sbtnPaths.Location.X, sbtnPaths.Location.Y + 45)
 
             Catch ex As Exception
-
+                Throw
             End Try
 
             sbtnPaths.RootElement.AutoSizeMode = Telerik.WinControls.RadAutoSizeMode.WrapAroundChildren
@@ -277,7 +277,7 @@ Public Class frmAddNewDocs
         Dim Filelength As Long = Nothing
         ' The file is opened only to read its length. If it cannot be opened, this throws before
         ' anything is added to the list or to ocFiles, so the two stay in step.
-        Using fs As New FileStream(strFileName, FileMode.Open)
+        Using fs As New FileStream(strFileName, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
             Filelength = fs.Length
         End Using
 
@@ -399,7 +399,8 @@ Public Class frmAddNewDocs
             Dim result1 As DialogResult = obj.ShowDialog()
         Else
 
-            ' The form is hidden before uploading. Nothing below makes it visible again.
+            ' The form is hidden before uploading and shown again if nothing is submitted or the
+            ' upload fails.
             Me.Visible = False
             Dim LatetestFiles As frmImageConUpload
             Try
@@ -407,6 +408,7 @@ Public Class frmAddNewDocs
                 If ocFiles.Count <> 0 Then
 
                 Else
+                    Me.Visible = True
                     MsgBox("Please select document to submit application.", MsgBoxStyle.Information, "GalleVik")
 
                     Exit Sub
@@ -420,7 +422,7 @@ Public Class frmAddNewDocs
                 For Each saveFile As FileDetails In ocFiles    'Send file data to store till n-1 chunks, and last chunk with file info
                     fileLocalPath = saveFile.FileLocalPath
                     Dim objInfo As New System.IO.FileInfo(fileLocalPath)
-                    Using objStream As New System.IO.FileStream(fileLocalPath, System.IO.FileMode.Open)
+                    Using objStream As New System.IO.FileStream(fileLocalPath, System.IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.ReadWrite)
                         Dim lngFileLength As Long = objStream.Length
                         ' Files are sent in 1 MiB chunks. Example: 2,621,440 bytes gives 3 chunks,
                         ' and the last one carries 2,621,440 Mod 1,048,576 = 524,288 bytes. A
@@ -428,7 +430,7 @@ Public Class frmAddNewDocs
                         ' still recorded.
                         Dim lngChunkSize As Long = 1 * 1024 * 1024
                         Dim intChunksCount As Integer = CInt(Math.Ceiling(lngFileLength / lngChunkSize))
-                        Dim intLastChunk As Integer = CInt(lngFileLength Mod lngChunkSize)
+                        Dim intLastChunk As Integer = CInt(lngFileLength - (intChunksCount - 1) * lngChunkSize)
                         Dim startPointer As Long, bytes() As Byte
 
                         For i As Integer = 1 To intChunksCount
@@ -472,6 +474,7 @@ Public Class frmAddNewDocs
                 Dim prompt As New AddDocMessage("      File(s) added successfully.", 2)
                 Dim result1 As DialogResult = prompt.ShowDialog()
             Catch ex As Exception
+                Me.Visible = True
                 ' Online Error Log
                 CommonFnct.WriteToErrorLog(ex.Message, ex.StackTrace, "GalleVik AddinsError")
                 MsgBox(ex.Message)

@@ -23,7 +23,8 @@ Public Class AddDocumentTests
                 Assert.Empty(f.Login("user@demo.example", "User#2015"))
                 Dim first = IO.Path.Combine(f.Folder, "paystub.pdf"), second = IO.Path.Combine(f.Folder, "w2-2014.pdf")
                 IO.File.WriteAllBytes(first, Enumerable.Range(0, 3000).Select(Function(i) CByte(i Mod 251)).ToArray())
-                IO.File.WriteAllBytes(second, Enumerable.Range(0, 1500).Select(Function(i) CByte(i Mod 7)).ToArray())
+                ' The second is exactly one 1 MiB chunk long.
+                IO.File.WriteAllBytes(second, Enumerable.Range(0, 1024 * 1024).Select(Function(i) CByte(i Mod 7)).ToArray())
                 Dim told As New List(Of String)
                 Dim addDocument = Function(files As String()) f.PlayUser(
                     Sub() f.Host.Click(f.Host.RibbonControl("Add Document")),
