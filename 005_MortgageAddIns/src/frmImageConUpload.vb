@@ -150,6 +150,7 @@ Public Class frmImageConUpload
 
                             intTotalPages = intTotalPages + objPDFConv.PageCount
                             objFileDetail.NoOfPages = objPDFConv.PageCount
+                            objPDFConv.Close()
 
                         End If
                 End Select
@@ -175,7 +176,7 @@ Public Class frmImageConUpload
             Next
 
         Catch ex As Exception
-
+            Throw
         Finally
             objPDFConv = Nothing
             objTiffImage = Nothing
@@ -281,7 +282,7 @@ Public Class frmImageConUpload
                     objPDFConverter.Close()
 
                     strErrorDesc = "Could not create Image File " & strFilePath
-                    Return strErrorDesc
+                    Return -1
                 End If
 
                 Try
@@ -296,7 +297,7 @@ Public Class frmImageConUpload
                     objPDFConverter.Close()
 
                     strErrorDesc = "Could not create Image File " & strFilePath
-                    Return strErrorDesc
+                    Return -1
 
                 End Try
 
@@ -345,7 +346,7 @@ Public Class frmImageConUpload
                     objPDFConverter.CloseImage()
                     objPDFConverter.Close()
                     strErrorDesc = "Could not create Image File " & str108FilePath
-                    Return strErrorDesc
+                    Return -1
                 End If
 
                 Try
@@ -358,7 +359,7 @@ Public Class frmImageConUpload
                     objPDFConverter.Close()
 
                     strErrorDesc = "Could not create Image File " & str108FilePath
-                    Return strErrorDesc
+                    Return -1
 
                 End Try
 
@@ -389,7 +390,9 @@ Public Class frmImageConUpload
                 ' because UploadPage looks it up by that name. Page names come from intCurrPageNo,
                 ' which only grows, so Dictionary.Add never sees a duplicate key within one form.
                 Dim objPage108 As New AlriDorNew.Page(objFileDetail.ApplicationID, strPageName, True, objFileDetail.FileName, str108FilePath, blnPageDeleted)
-                PagesToUpload108DPI.Add(strPageName, objPage108)
+                SyncLock PagesToUpload108DPI
+                    PagesToUpload108DPI.Add(strPageName, objPage108)
+                End SyncLock
 
                 Dim paramArr(2) As Object
                 paramArr(0) = objPage
@@ -413,30 +416,41 @@ Public Class frmImageConUpload
         Catch ex As Exception
 
             If objPDFConverter.ErrorCode = Pdftools.Pdf2Img.Error.FileLoadCorrupted Then
-                Return strErrorDesc = "The file is corrupt and cannot be repaired."
+                strErrorDesc = "The file is corrupt and cannot be repaired."
+                Return -1
             ElseIf (objPDFConverter.ErrorCode = Pdftools.Pdf2Img.Error.FileLoadPassword) Then
-                Return strErrorDesc = "Password Protected Pdf File"
+                strErrorDesc = "Password Protected Pdf File"
+                Return -1
             ElseIf (objPDFConverter.ErrorCode = Pdftools.Pdf2Img.Error.FileLoadUnknown) Then
-                Return strErrorDesc = "Unknown fatal error"
+                strErrorDesc = "Unknown fatal error"
+                Return -1
 
             ElseIf (objPDFConverter.ErrorCode = Pdftools.Pdf2Img.Error.FileOpen) Then
-                Return strErrorDesc = "The file couldn't be opened"
+                strErrorDesc = "The file couldn't be opened"
+                Return -1
             ElseIf (objPDFConverter.ErrorCode = Pdftools.Pdf2Img.Error.FileCreate) Then
-                Return strErrorDesc = "The file couldn't be created."
+                strErrorDesc = "The file couldn't be created."
+                Return -1
             ElseIf (objPDFConverter.ErrorCode = Pdftools.Pdf2Img.Error.FileSeek) Then
-                Return strErrorDesc = "The read / write position pointer couldn't be set."
+                strErrorDesc = "The read / write position pointer couldn't be set."
+                Return -1
             ElseIf (objPDFConverter.ErrorCode = Pdftools.Pdf2Img.Error.FileLoadHeader) Then
-                Return strErrorDesc = "The PDF header was not found."
+                strErrorDesc = "The PDF header was not found."
+                Return -1
             ElseIf (objPDFConverter.ErrorCode = Pdftools.Pdf2Img.Error.FileLoadEOF) Then
-                Return strErrorDesc = "The PDF end of file mark was not found."
+                strErrorDesc = "The PDF end of file mark was not found."
+                Return -1
             ElseIf (objPDFConverter.ErrorCode = Pdftools.Pdf2Img.Error.FileLoadXRef) Then
-                Return strErrorDesc = "The xref table contains an error."
+                strErrorDesc = "The xref table contains an error."
+                Return -1
 
             ElseIf (objPDFConverter.ErrorCode = Pdftools.Pdf2Img.Error.FileLoadTrailer) Then
-                Return strErrorDesc = "The trailer dictionary is missing or invalid."
+                strErrorDesc = "The trailer dictionary is missing or invalid."
+                Return -1
 
             ElseIf (objPDFConverter.ErrorCode = Pdftools.Pdf2Img.Error.FileLoadRoot) Then
-                Return strErrorDesc = "The root object was not found."
+                strErrorDesc = "The root object was not found."
+                Return -1
 
             End If
 
@@ -531,7 +545,7 @@ Public Class frmImageConUpload
 
                 '**********For 300 DPI*******************
 
-                floatNo = objImageLocalThumb.Height / objImageLocalThumb.HorizontalResolution * 300
+                floatNo = objImageLocalThumb.Height / objImageLocalThumb.VerticalResolution * 300
 
                 intLocalThumbHeight300 = CSng(floatNo.ToString)
 
@@ -541,25 +555,28 @@ Public Class frmImageConUpload
 
                 '**********For 108 DPI*******************
 
-                floatNo = objImageLocalThumb.Height / objImageLocalThumb.HorizontalResolution * 108
+                floatNo = objImageLocalThumb.Height / objImageLocalThumb.VerticalResolution * 108
 
                 intLocalThumbHeight108 = CSng(floatNo.ToString)
 
                 floatNo = objImageLocalThumb.Width / objImageLocalThumb.HorizontalResolution * 108
 
                 intLocalThumbWidth108 = CSng(floatNo.ToString)
+                objImageLocalThumb.Dispose()
 
                 fullResolutionImage = CType(Bitmap.FromFile(strFilePath), System.Drawing.Bitmap)
                 ' The 108 DPI copy is a resized bitmap stamped with 108 DPI and saved into the
                 ' 108Images subfolder under the same page name.
                 lowResolutionImage = ProducedTiffBitmap(fullResolutionImage, intLocalThumbWidth108, intLocalThumbHeight108, 108)
 
+                fullResolutionImage.Dispose()
                 fullResolutionImage = Nothing
 
                 str108DirectoryPath = str108DirectoryPath & "\" & strPageName
 
                 lowResolutionImage.Save(str108DirectoryPath, System.Drawing.Imaging.ImageFormat.Tiff)
 
+                lowResolutionImage.Dispose()
                 lowResolutionImage = Nothing
 
                 objPage.PageWidth300dpi = intLocalThumbWidth300
@@ -576,7 +593,9 @@ Public Class frmImageConUpload
                 objFileDetail.Pages.Add(objPage)
 
                 Dim objPage108 As New AlriDorNew.Page(objFileDetail.ApplicationID, strPageName, True, objFileDetail.FileName, str108DirectoryPath, blnPageDeleted)
-                PagesToUpload108DPI.Add(strPageName, objPage108)
+                SyncLock PagesToUpload108DPI
+                    PagesToUpload108DPI.Add(strPageName, objPage108)
+                End SyncLock
 
                 Dim paramArr(2) As Object
                 paramArr(0) = objPage
@@ -599,7 +618,7 @@ Public Class frmImageConUpload
                         End While
 
                     Else
-                        Return ""
+                        Return -1
                     End If
                 End If
 
@@ -716,7 +735,11 @@ Public Class frmImageConUpload
                 objFileDetail = objObject(1)
 
                 objAddInSupport.UploadPageOnServer(_EmailDomain, objPage)
-                objAddInSupport.Upload108DpiPage(_EmailDomain, PagesToUpload108DPI.Item(objPage.PageName))
+                Dim objPage108 As AlriDorNew.Page
+                SyncLock PagesToUpload108DPI
+                    objPage108 = PagesToUpload108DPI.Item(objPage.PageName)
+                End SyncLock
+                objAddInSupport.Upload108DpiPage(_EmailDomain, objPage108)
 
 
                 objPage.IsUploaded = True
@@ -727,7 +750,8 @@ Public Class frmImageConUpload
             End If
 
         Catch ex As Exception
-
+            CommonFnct.WriteToErrorLog(ex.Message, ex.StackTrace, "GalleVik AddinsError")
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -744,12 +768,12 @@ Public Class frmImageConUpload
     Private Sub UpdatePagestoDB(ByVal objLoanApplication As LoanApplication, ByVal blnIsResubmitted As Boolean)
 
         Try
-            ' Any failure here is ignored, and the caller goes on to delete the local images and
-            ' close.
+            ' Any failure here is passed on to the caller, so the local images are kept and the
+            ' form stays open.
             objAddInSupport.UpdatePagesToDB(objLoanApplication, blnIsResubmitted)
 
         Catch ex As Exception
-
+            Throw
         End Try
 
 
