@@ -41,6 +41,8 @@ Public Class frmLogin
                         End With
                         Load()
                         Me.Close()
+                    Else
+                        MsgBox("Login failed. The account is locked, has exceeded the login attempt limit, or requires a password reset.")
                     End If
                 End With
             Else
