@@ -96,9 +96,9 @@ Public Class frmNameManager
         Dim objPdfSignature As New TemplateDesignerData
         Dim oDocument As Microsoft.Office.Core.DocumentProperties
         oDocument = Globals.ThisAddIn.Application.ActiveWorkbook.CustomDocumentProperties
-        ' An empty string equals Nothing in Visual Basic, so a property with an empty value counts
-        ' as absent here.
-        If ReadDocumentProperty("RepeatableGroup") <> Nothing Then
+        ' A reference check is used, so a property with an empty value still counts as present
+        ' here.
+        If ReadDocumentProperty("RepeatableGroup") IsNot Nothing Then
             oDocument("RepeatableGroup").Delete()
         End If
 
