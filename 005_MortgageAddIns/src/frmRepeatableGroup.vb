@@ -236,7 +236,6 @@ Public Class frmRepeatableGroup
                     Dim strReptableGroupname As String = Nothing
                     strReptableGroupname = objvalidaterepeatablegroup.ValidateRangeName(Replace(Trim(Me.txtrange.Text), "$", ""), Globals.ThisAddIn.Application.ActiveSheet.Name)
                     If objvalidaterepeatablegroup.ValidateName(Trim(Me.txtName.Text)) AndAlso strReptableGroupname Is Nothing Then
-                        formResult = Me.txtName.Text
                         Dim targetRange As Excel.Range = Me.worksheet.Range(Me.txtrange.Text)
                         Try
                             If Me.txtName.Text.Contains("_") Then
@@ -281,6 +280,7 @@ Public Class frmRepeatableGroup
                             Exit Sub
                         End Try
 
+                        formResult = Me.txtName.Text
                         Me.Hide()
                     Else
                         If Not strReptableGroupname Is Nothing Then
@@ -288,6 +288,8 @@ Public Class frmRepeatableGroup
                         Else
                             MsgBox("Name " & Trim(Me.txtName.Text) & " is already exist")
                         End If
+                        Add_Ins_Helper.TemplateDesignerData.arrrepeatablegroup.Add(objrptable)
+                        Exit Sub
 
                     End If
                     Me.blAddEditflag = False
@@ -317,7 +319,7 @@ Public Class frmRepeatableGroup
     End Function
     ''' <summary>
     ''' Nothing if the dialog was cancelled or no save succeeded. Add mode sets it only after
-    ''' saving; edit mode sets it to the new name once the name and overlap checks pass.
+    ''' saving; edit mode sets it to the new name, also only after saving.
     ''' </summary>
     Public Function Result() As String
         Return formResult

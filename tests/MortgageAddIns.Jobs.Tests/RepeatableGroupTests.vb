@@ -118,7 +118,7 @@ Public Class RepeatableGroupTests
     End Sub
 
     <Fact>
-    Public Sub AnOverlappingRangeATakenNameAndFieldsOfTwoFormsAreRefused()
+    Public Sub AnOverlappingRangeATakenNameAndFieldsOfTwoFormsAreRefusedAlsoOnEdit()
         f.Run(
             Sub()
                 Dim book As XL.Workbook = Nothing
@@ -138,6 +138,16 @@ Public Class RepeatableGroupTests
                 Assert.Equal({"Repeatable groups may not contain fields from more than one tax form"}, Group(designer, "btnAdd", "Mixed", 0))
                 Assert.Equal({"Wages=Sheet1!$B$2:$C$4"}, Names(book))
                 Assert.Equal({Header, "Wages|per Wages|$B$2:$C$4|2|Vertical Array|Sheet1|10", "||||||"}, Rows(book))
+
+                ' Editing a group to a name already taken is refused too, and Cancel keeps both groups.
+                sheet.Range("E2:E4").Select()
+                Assert.Empty(Group(designer, "btnAdd", "Interest", 0))
+                Dim list = DirectCast(JobsFixture.Field(designer, "lstRepeatableGroup"), ListBox)
+                list.SelectedItem = "Wages"
+                Assert.Equal({"Name Interest is already exist"}, Group(designer, "btnEdit", "Interest", 0))
+                Assert.Equal({"Interest", "Wages"}, list.Items.Cast(Of String)())
+                Assert.Equal({"Interest=Sheet1!$E$2:$E$4", "Wages=Sheet1!$B$2:$C$4"}, Names(book))
+                Assert.Equal("Wages|per Wages|B2:C4|2|Vertical Array|Sheet1|10", Rows(book)(2))
                 book.Close(False)
             End Sub)
     End Sub
