@@ -102,6 +102,9 @@ Partial Class ucAddFIelds
         '
         Me.RadTabStrip1.AutoScrollMargin = New System.Drawing.Size(0, 0)
         Me.RadTabStrip1.AutoScrollMinSize = New System.Drawing.Size(0, 0)
+        Me.RadTabStrip1.Controls.Add(Me.TabItem1.ContentPanel)
+        Me.RadTabStrip1.Controls.Add(Me.TabItem2.ContentPanel)
+        Me.RadTabStrip1.Items.AddRange(New Telerik.WinControls.RadItem() {Me.TabItem1, Me.TabItem2})
         Me.RadTabStrip1.Location = New System.Drawing.Point(6, 46)
         Me.RadTabStrip1.Name = "RadTabStrip1"
         Me.RadTabStrip1.ScrollOffsetStep = 5
