@@ -14,7 +14,11 @@ Public Class ucAddFIelds
     Dim contextMenu1 As New Telerik.WinControls.UI.RadDropDownMenu
 
     Private Sub btnSearchField_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSearchField.Click
-        FindNodeByText(Me.txtSearch.Text)
+        Dim foundNode As Telerik.WinControls.UI.RadTreeNode = FindNodeByText(Me.txtSearch.Text)
+        If foundNode IsNot Nothing Then
+            rtvFormFields.SelectedNode = foundNode
+            foundNode.EnsureVisible()
+        End If
     End Sub
     Private Sub rtvFormFields_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rtvFormFields.DoubleClick
         ' The Tag on the root and year nodes is "", so double-clicking them writes empty text. If
@@ -44,9 +48,10 @@ Public Class ucAddFIelds
     End Sub
     ''' <summary>
     ''' This writes into whatever cell myRange last held, which is set by a tree double-click, a
-    ''' tree drop or the given-range button.
+    ''' tree drop or the given-range button. If none of these has run yet, the active cell is used.
     ''' </summary>
     Private Sub AddFields_DragDrop(sender As Object, e As DragEventArgs) Handles Me.DragDrop
+        If myRange Is Nothing Then myRange = Globals.ThisAddIn.Application.ActiveCell
         myRange.Value = e.Data.GetData(DataFormats.Text).ToString
 
     End Sub
@@ -142,12 +147,14 @@ Public Class ucAddFIelds
         End If
     End Sub
     ''' <summary>
-    ''' This runs before SelectedNodeChanging. The flag is only cleared there, so it stays set until
-    ''' the next selection change.
+    ''' This runs before SelectedNodeChanging. Any other button clears the flag, so a right-click
+    ''' that changes no selection does not affect the next click.
     ''' </summary>
     Private Sub rtvFormFields_MouseDown(sender As Object, e As MouseEventArgs) Handles rtvFormFields.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Right Then
             isRightClick = True
+        Else
+            isRightClick = False
         End If
     End Sub
     Private Function FindNodeByText(text As String, Optional nodes As Telerik.WinControls.UI.RadTreeNodeCollection = Nothing) As Telerik.WinControls.UI.RadTreeNode
