@@ -358,9 +358,8 @@ Public Class ucFormFieldData
         OptTaxyear.DataSource = objws.GetTaxYear(TemplateDesignerData.intAccountid).Tables(0)
         OptTaxyear.DisplayMember = "TaxYear"
         OptTaxyear.ValueMember = "TaxYear"
-        ' Selects the second row the service returns. Setting the index throws when fewer than two
-        ' tax years come back.
-        OptTaxyear.SelectedIndex = 1
+        ' Selects the second row the service returns, or the only row when just one comes back.
+        OptTaxyear.SelectedIndex = Math.Min(1, OptTaxyear.Items.Count - 1)
         ' Changes to populate the loan Data --- ADDINS 25
         GenerateFaxFormTreeView(OptTaxyear.SelectedValue, TemplateDesignerData.intAccountid)
         blFill = True
@@ -628,6 +627,7 @@ Public Class ucFormFieldData
 
             ' Cleared first so a tax-year change replaces the forms rather than adding to them.
             rtvFormFields.Nodes.Clear()
+            faxCodeList.Clear()
             rtvFormFields.ShowItemToolTips = True
             ' An empty Tag marks a node that is not a field. Insert and copy act only on nodes
             ' with a non-empty Tag.
@@ -789,9 +789,10 @@ Public Class ucFormFieldData
 
                 rcmInsertField.Items.AddRange(New RadItem() {rmiInsertField})
                 rcmInsertField.Items.AddRange(New RadItem() {rmiCopyField})
-                ' The handlers are attached again for every field row on the one shared menu, so a
-                ' single click can raise them many times. blDisplay and blCopy let only the first
-                ' call act.
+                ' Any earlier attachment is removed first, so each handler is attached once on the
+                ' one shared menu. blDisplay and blCopy let only the first call act.
+                RemoveHandler rmiInsertField.MouseDown, AddressOf rmiInsertField_MouseDown
+                RemoveHandler rmiCopyField.MouseDown, AddressOf rmiCopyField_MouseDown
                 AddHandler rmiInsertField.MouseDown, AddressOf rmiInsertField_MouseDown
                 AddHandler rmiCopyField.MouseDown, AddressOf rmiCopyField_MouseDown
                 rmiInsertField.Text = "Insert Field"
