@@ -4,6 +4,7 @@ Imports Microsoft.Office.Interop.Excel
 Imports System.Drawing
 Imports System.Windows.Forms
 Imports Add_Ins_Helper
+Imports System.Text.RegularExpressions
 
 Imports ExcelFormulaParser
 
@@ -47,8 +48,11 @@ Partial Public Class ucRefreshToolbar
             intVal2 = Globals.ThisAddIn.Application.Worksheets(strSheetName).Range(strNewRange).Column
             Dim row As DataRow
             ' blVal ends true only when no field matches the row's CellAddress. With an empty
-            ' objFieldArray it stays false, so nothing is cleared.
+            ' objFieldArray it stays true, so every cell of the group is cleared.
             For Each row In dRows
+                blVal = True
+                intNameRow = Convert.ToInt64(row("CellRow"))
+                intNameColumn = Convert.ToInt64(row("CellColumn"))
                 For Each Field As LBField In objFieldArray
                     If row("CellAddress").ToString = Field.CellAddress Then
                         blVal = False
@@ -242,9 +246,9 @@ Partial Public Class ucRefreshToolbar
                             OldFormula = dctAppendedFormula(row("SheetName") & "!" & rgAppend.Address(, , XlReferenceStyle.xlA1, , ).Replace("$", ""))
                         End If
 
-                        ' String.Replace substitutes every occurrence of the CellAddress text in
-                        ' the formula.
-                        strNewFormula = OldFormula.Replace(row("CellAddress").ToString, OldAddress3)
+                        ' Every whole reference to the CellAddress in the formula is substituted;
+                        ' longer references that merely start or end with its text are kept.
+                        strNewFormula = Regex.Replace(OldFormula, "(?<![A-Za-z0-9])" & Regex.Escape(row("CellAddress").ToString) & "(?![0-9])", OldAddress3)
                         If dctAppendedFormula.ContainsKey(row("SheetName") & "!" & rgAppend.Address(, , XlReferenceStyle.xlA1, , ).Replace("$", "")) Then
                             dctAppendedFormula.Remove(row("SheetName") & "!" & rgAppend.Address(, , XlReferenceStyle.xlA1, , ).Replace("$", ""))
 

@@ -78,9 +78,9 @@ Partial Public Class ucRefreshToolbar
                             Else 'the same cell is modified twice in the iteration then choose the last modified formula
                                 NewFormula = dctAppendedFormula.Item(drDataEntryFormula("SheetName") & "!" & OldFormulaCellAddress.Address().Replace("$", ""))
                             End If
-                            ' String.Replace swaps every occurrence of the source address text for
-                            ' the new cell address.
-                            TargetFormula = NewFormula.Replace(drDataEntryFormula("CellAddress").ToString, TargetCellAddressX)
+                            ' Every whole reference to the source address is swapped for the new cell
+                            ' address; longer references that merely start or end with its text are kept.
+                            TargetFormula = System.Text.RegularExpressions.Regex.Replace(NewFormula, "(?<![A-Za-z0-9])" & System.Text.RegularExpressions.Regex.Escape(drDataEntryFormula("CellAddress").ToString) & "(?![0-9])", TargetCellAddressX)
                             If dctAppendedFormula.ContainsKey(drDataEntryFormula("SheetName") & "!" & OldFormulaCellAddress.Address().Replace("$", "")) = True Then
                                 dctAppendedFormula.Remove(drDataEntryFormula("SheetName") & "!" & OldFormulaCellAddress.Address().Replace("$", ""))
                             End If
