@@ -107,13 +107,13 @@ Partial Public Class FrmView
                                             Deletedrange = Globals.ThisAddIn.Application.Worksheets(orientationSheet).Range(designedFormula)
                                             ' Interop requires all thirty optional arguments. Only
                                             ' references that fall inside the group's DataRange
-                                            ' are moved, and a reference with no overlap returns
-                                            ' Nothing and is left alone.
-                                            Dim resultinterself As Microsoft.Office.Interop.Excel.Range = Globals.ThisAddIn.Application.Intersect(formularange, Deletedrange, _
+                                            ' are moved, and a reference with no overlap, or on another
+                                            ' sheet, gives Nothing and is left alone.
+                                            Dim resultinterself As Microsoft.Office.Interop.Excel.Range = If(formularange.Worksheet.Name <> Deletedrange.Worksheet.Name, Nothing, Globals.ThisAddIn.Application.Intersect(formularange, Deletedrange, _
                                                 System.Type.Missing, System.Type.Missing, System.Type.Missing, System.Type.Missing, System.Type.Missing, System.Type.Missing, System.Type.Missing, _
                                                 System.Type.Missing, System.Type.Missing, System.Type.Missing, System.Type.Missing, System.Type.Missing, System.Type.Missing, System.Type.Missing, _
                                                 System.Type.Missing, System.Type.Missing, System.Type.Missing, System.Type.Missing, System.Type.Missing, System.Type.Missing, System.Type.Missing, _
-                                                System.Type.Missing, System.Type.Missing, System.Type.Missing, System.Type.Missing, System.Type.Missing, System.Type.Missing, System.Type.Missing)
+                                                System.Type.Missing, System.Type.Missing, System.Type.Missing, System.Type.Missing, System.Type.Missing, System.Type.Missing, System.Type.Missing))
                                             If resultinterself IsNot Nothing Then
                                                 Dim startrow As Integer
                                                 Dim startcoulmn As Integer

@@ -9,6 +9,8 @@ Imports System.Windows.Forms
 Imports System.IO.Path
 Imports System.IO.File
 Imports System.Drawing.Drawing2D
+Imports System.Collections.Generic
+Imports System.Text.RegularExpressions
 Partial Public Class ucRefreshToolbar
     Inherits System.Windows.Forms.UserControl
     ''' <summary>
@@ -72,6 +74,7 @@ Partial Public Class ucRefreshToolbar
                             AdressFormulaParsing(dr("Formula"))
 
                             If dtDesignerData.Rows.Count <> 0 Then
+                                Dim dctNewReferences As New Dictionary(Of String, String)
                                 For Each drsheetData As DataRow In dtDesignerData.Rows
                                     ' A reference without a sheet prefix is taken to be on
                                     ' strSheetName.
@@ -85,11 +88,13 @@ Partial Public Class ucRefreshToolbar
                                         strOldFormulasheet = strSheetName
                                         strOldFormulaRange = strOldSheetRange(0)
                                     End If
-                                    Dim oldFormulaIntersect As Excel.Range
+                                    Dim oldFormulaIntersect As Excel.Range = Nothing
                                     ' Only references that overlap the group's stored DataRange
                                     ' are moved. Intersect gives Nothing when they do not overlap,
                                     ' and the reference is kept as written.
-                                    oldFormulaIntersect = Globals.ThisAddIn.Application.Intersect(Globals.ThisAddIn.Application.Worksheets(strSheetName).Range(dtRepeatablestartRow(0).Item("DataRange")), Globals.ThisAddIn.Application.Worksheets(strOldFormulasheet).Range(strOldFormulaRange))
+                                    If Globals.ThisAddIn.Application.Worksheets(strOldFormulasheet).Name = Globals.ThisAddIn.Application.Worksheets(strSheetName).Name Then
+                                        oldFormulaIntersect = Globals.ThisAddIn.Application.Intersect(Globals.ThisAddIn.Application.Worksheets(strSheetName).Range(dtRepeatablestartRow(0).Item("DataRange")), Globals.ThisAddIn.Application.Worksheets(strOldFormulasheet).Range(strOldFormulaRange))
+                                    End If
                                     If Not oldFormulaIntersect Is Nothing Then
                                         Dim OldFormulaRow As Integer = Globals.ThisAddIn.Application.Worksheets(strOldFormulasheet).Range(strOldFormulaRange).Row
                                         Dim OldFormulaColumn As Integer = Globals.ThisAddIn.Application.Worksheets(strOldFormulasheet).Range(strOldFormulaRange).Column
@@ -105,10 +110,11 @@ Partial Public Class ucRefreshToolbar
                                             ' Example: reference "Sheet1!B5" whose cell moves to
                                             ' row 8, column 2 becomes "Sheet1!B8".
                                             Dim strNewOldCellAddress As String = drsheetData("Data").ToString.Replace(strOldFormulaRange, strNewFormulaRange.Address(Reflection.Missing.Value, Reflection.Missing.Value, XlReferenceStyle.xlA1, Reflection.Missing.Value, Reflection.Missing.Value).Replace("$", ""))
-                                            strNonRepFormulaData = strNonRepFormulaData.Replace(drsheetData("Data").ToString, strNewOldCellAddress)
+                                            dctNewReferences(drsheetData("Data").ToString) = strNewOldCellAddress
                                         End If
                                     End If
                                 Next
+                                strNonRepFormulaData = ReplaceFormulaReferences(strNonRepFormulaData, dctNewReferences)
                             End If
                         End If
                         strOldRange = dr("FormulaID")
@@ -171,6 +177,7 @@ Partial Public Class ucRefreshToolbar
                             AdressFormulaParsing(dr("Formula"))
 
                             If dtDesignerData.Rows.Count <> 0 Then
+                                Dim dctNewReferences As New Dictionary(Of String, String)
 
                                 For Each drsheetData As DataRow In dtDesignerData.Rows
                                     Dim strOldSheetRange As String() = drsheetData("Data").ToString.Split("!")
@@ -183,8 +190,10 @@ Partial Public Class ucRefreshToolbar
                                         strOldFormulasheet = strSheetName
                                         strOldFormulaRange = strOldSheetRange(0)
                                     End If
-                                    Dim oldFormulaIntersect As Excel.Range
-                                    oldFormulaIntersect = Globals.ThisAddIn.Application.Intersect(Globals.ThisAddIn.Application.Worksheets(strSheetName).Range(dtRepeatablestartRow(0).Item("DataRange")), Globals.ThisAddIn.Application.Worksheets(strOldFormulasheet).Range(strOldFormulaRange))
+                                    Dim oldFormulaIntersect As Excel.Range = Nothing
+                                    If Globals.ThisAddIn.Application.Worksheets(strOldFormulasheet).Name = Globals.ThisAddIn.Application.Worksheets(strSheetName).Name Then
+                                        oldFormulaIntersect = Globals.ThisAddIn.Application.Intersect(Globals.ThisAddIn.Application.Worksheets(strSheetName).Range(dtRepeatablestartRow(0).Item("DataRange")), Globals.ThisAddIn.Application.Worksheets(strOldFormulasheet).Range(strOldFormulaRange))
+                                    End If
                                     If Not oldFormulaIntersect Is Nothing Then
                                         Dim OldFormulaRow As Integer = Globals.ThisAddIn.Application.Worksheets(strOldFormulasheet).Range(strOldFormulaRange).Row
                                         Dim OldFormulaColumn As Integer = Globals.ThisAddIn.Application.Worksheets(strOldFormulasheet).Range(strOldFormulaRange).Column
@@ -194,11 +203,12 @@ Partial Public Class ucRefreshToolbar
                                             Dim strNewFormulaRange As Range
                                             strNewFormulaRange = Globals.ThisAddIn.Application.Worksheets(strOldFormulasheet).cells(AppendCellRow, AppendCellColumn)
                                             Dim strNewOldCellAddress As String = drsheetData("Data").ToString.Replace(strOldFormulaRange, strNewFormulaRange.Address(Reflection.Missing.Value, Reflection.Missing.Value, XlReferenceStyle.xlA1, Reflection.Missing.Value, Reflection.Missing.Value).Replace("$", ""))
-                                            strRepFormulaData = strRepFormulaData.Replace(drsheetData("Data").ToString, strNewOldCellAddress)
+                                            dctNewReferences(drsheetData("Data").ToString) = strNewOldCellAddress
                                         End If
 
                                     End If
                                 Next
+                                strRepFormulaData = ReplaceFormulaReferences(strRepFormulaData, dctNewReferences)
                             End If
 
                         End If
@@ -248,5 +258,20 @@ Partial Public Class ucRefreshToolbar
             Throw ex
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Replaces every whole reference of the formula in one pass, using the given old-to-new map.
+    ''' </summary>
+    Private Function ReplaceFormulaReferences(ByVal strFormula As String, ByVal dctReplace As Dictionary(Of String, String)) As String
+        If dctReplace.Count = 0 Then Return strFormula
+        Dim lstKeys As New List(Of String)(dctReplace.Keys)
+        lstKeys.Sort(Function(a, b) b.Length.CompareTo(a.Length))
+        Dim lstPatterns As New List(Of String)
+        For Each strKey As String In lstKeys
+            lstPatterns.Add(Regex.Escape(strKey))
+        Next
+        Dim strPattern As String = "(?<![A-Za-z0-9_$!])(" & String.Join("|", lstPatterns.ToArray()) & ")(?![A-Za-z0-9_(!])"
+        Return Regex.Replace(strFormula, strPattern, Function(m As Match) dctReplace(m.Value))
+    End Function
 
 End Class
