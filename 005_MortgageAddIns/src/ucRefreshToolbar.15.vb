@@ -275,10 +275,9 @@ Partial Public Class ucRefreshToolbar
 
 
                     For Each dr2 In dtDesignerData.Rows
-                        strCurrentSheetName = formArray(0)
-                        ' strTotal remembers the last address, so user-defined comments are
-                        ' fetched once per formula address rather than once per designer row.
-                        If strCurrentSheetName = formArray(0) AndAlso strTotal <> formArray(1) Then
+                        ' strCurrentSheetName and strTotal remember the last sheet and address, so
+                        ' user-defined comments are fetched once per formula cell rather than once per designer row.
+                        If strCurrentSheetName <> formArray(0) OrElse strTotal <> formArray(1) Then
 
                             GetUserDefinedCommentsonly(formArray(0), formArray(1))
                             strCurrentSheetName = formArray(0)
@@ -291,7 +290,7 @@ Partial Public Class ucRefreshToolbar
                         If strCellValue = "" Then
                             strCellValue = CInt(0)
                         End If
-                        str = KVP.Value.Replace(dr2("Data").ToString(), strCellValue)
+                        str = str.Replace(dr2("Data").ToString(), strCellValue)
                     Next
                     If colCellValue.ContainsKey(formArray(0) & "!" & formArray(1)) Then
                         colCellValue.Remove(formArray(0) & "!" & formArray(1))
