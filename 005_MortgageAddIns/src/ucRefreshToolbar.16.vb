@@ -145,6 +145,7 @@ Partial Public Class ucRefreshToolbar
                 ' search for.
                 res = refersTo(0).Split("_")
                 GRCalc = GetRepeatableGroupRanges(res(0) & "_" & res(1) & "_" & res(2))
+                If GRCalc Is Nothing Then Continue For
                 result = GRCalc.Split("!")
 
                 ' The key must convert to Integer, or CInt throws.
