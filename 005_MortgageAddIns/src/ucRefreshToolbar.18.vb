@@ -71,6 +71,7 @@ Partial Public Class ucRefreshToolbar
             ' switched back on at the end.
             Globals.ThisAddIn.Application.DisplayAlerts = False
             Globals.ThisAddIn.Application.Worksheets(FORM_DATA_SHEET_NAME).Delete()
+            Err.Clear()
         Else
             ' Err is cleared so the second sheet's check does not see this error.
             Err.Clear()
