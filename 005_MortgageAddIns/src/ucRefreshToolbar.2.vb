@@ -85,7 +85,7 @@ Partial Public Class ucRefreshToolbar
                                 ' Example: lengths 10 and 9 with distance 2 give (10 - 2) / 10 *
                                 ' 100 = 80, a match, while distance 3 gives 70, no match. CType
                                 ' rounds to a whole number, so 39 / 49 = 79.6 counts as 80.
-                                Dim DisPercentage As Integer = CType(Convert.ToDouble(((tempValue - distance)) / (tempValue)) * 100, Integer)
+                                Dim DisPercentage As Integer = If(tempValue = 0, 100, CType(Convert.ToDouble(((tempValue - distance)) / (tempValue)) * 100, Integer))
                                 If (DisPercentage >= 80) Then
 
                                     Dim select1 As String
@@ -206,7 +206,7 @@ Partial Public Class ucRefreshToolbar
 
                                 Dim tempValue As Integer = CType(RowK2("FFValue").ToString().Length, Integer)
 
-                                Dim DisPercentage As Integer = CType(Convert.ToDouble(((tempValue - distance)) / (tempValue)) * 100, Integer)
+                                Dim DisPercentage As Integer = If(tempValue = 0, 100, CType(Convert.ToDouble(((tempValue - distance)) / (tempValue)) * 100, Integer))
                                 If (DisPercentage >= 80) Then
 
                                     Dim select1 As String
