@@ -19,9 +19,9 @@ Partial Public Class ucRefreshToolbar
             Dim strVal As String = ""
             Try
                 For Each nm As Microsoft.Office.Interop.Excel.Name In Globals.ThisAddIn.Application.Names
-                    ' Names are matched by substring, so every workbook name containing "LBF_"
-                    ' plus the key triggers an update of the range with exactly that name.
-                    If nm.Name.Contains("LBF_" + d.Key) Then
+                    ' Names are matched exactly, with or without a sheet prefix, so every workbook
+                    ' name equal to "LBF_" plus the key triggers an update of the range with that name.
+                    If nm.Name = "LBF_" + d.Key OrElse nm.Name.EndsWith("!LBF_" + d.Key) Then
                         Dim strtest_N As String = nm.RefersToLocal.ToString
                         ' RefersToLocal has the form "='Loan Data'!$B$4", so the text before "!"
                         ' with "=" and quotes removed gives the sheet name "Loan Data".
