@@ -168,11 +168,11 @@ Partial Public Class ucRefreshToolbar
                     If objField.RepeatableGroupID > 0 Then
                         Dim objRepeatable As Add_Ins_Helper.LBRepeatable
                         ' A group object is created once per group ID, and later fields of the
-                        ' same group reuse it. A group ID with no design row is stored with
-                        ' Nothing as its value.
+                        ' same group reuse it. A group ID with no design row is not stored, so its
+                        ' fields are skipped.
                         If objExcelPopulationData.RepeatbleList.ContainsKey(objField.RepeatableGroupID) = False Then
                             objRepeatable = GetRepeatableObject(objField.RepeatableGroupID)
-                            objExcelPopulationData.RepeatbleList.Add(objField.RepeatableGroupID, objRepeatable)
+                            If objRepeatable IsNot Nothing Then objExcelPopulationData.RepeatbleList.Add(objField.RepeatableGroupID, objRepeatable)
                         End If
                     End If
 
@@ -228,7 +228,7 @@ Partial Public Class ucRefreshToolbar
                             Dim objRepeatable As Add_Ins_Helper.LBRepeatable
                             If objExcelPopulationData.RepeatbleList.ContainsKey(objField.RepeatableGroupID) = False Then
                                 objRepeatable = GetRepeatableObject(objField.RepeatableGroupID)
-                                objExcelPopulationData.RepeatbleList.Add(objField.RepeatableGroupID, objRepeatable)
+                                If objRepeatable IsNot Nothing Then objExcelPopulationData.RepeatbleList.Add(objField.RepeatableGroupID, objRepeatable)
                             End If
 
                         End If
