@@ -207,9 +207,9 @@ Partial Public Class ucRefreshToolbar
             Next
 
             AttachingNewFormula()
-            ' The Catch skips this Clear. After an error, the entries stay for the next call.
             dctAppendedFormula.Clear()
         Catch ex As Exception
+            dctAppendedFormula.Clear()
             CommonFnct.WriteToErrorLog(ex.Message, ex.StackTrace, "GalleVik AddinsError")
             MsgBox(ex.Message.ToString)
         End Try

@@ -277,6 +277,7 @@ Partial Public Class ucRefreshToolbar
             dctDataFormula1.Clear()
 
         Catch ex As Exception
+            dctDataFormula1.Clear()
             CommonFnct.WriteToErrorLog(ex.Message, ex.StackTrace, "GalleVik AddinsError")
             MsgBox(ex.Message.ToString)
 
