@@ -97,7 +97,7 @@ Partial Public Class ucRefreshToolbar
                         End If
 
                     Catch ex As Exception
-
+                        CommonFnct.WriteToErrorLog(ex.Message, ex.StackTrace, "GalleVik AddinsError")
                     End Try
 
 
@@ -117,9 +117,9 @@ Partial Public Class ucRefreshToolbar
         For Each kvp In dctDataFormula1
             Try
                 For Each name As MSEXCEL.Name In Globals.ThisAddIn.Application.Names
-                    ' The match is by substring, so any name that contains "LBF_" plus this key is
-                    ' overwritten with the same formula.
-                    If name.Name.Contains("LBF_" & kvp.Key) Then
+                    ' The name must be exactly "LBF_" plus this key, either workbook-level or
+                    ' sheet-scoped, and is overwritten with the formula.
+                    If name.Name = "LBF_" & kvp.Key OrElse name.Name.EndsWith("!LBF_" & kvp.Key) Then
                         Dim LocationSplit() As String
                         Dim currentAddress As String = name.RefersToLocal.ToString()
                         LocationSplit = currentAddress.Split("!")
@@ -163,7 +163,7 @@ Partial Public Class ucRefreshToolbar
 
 
             For Each sht As MSEXCEL.Worksheet In Globals.ThisAddIn.Application.Worksheets
-                If sht.Name.StartsWith(RepeatableGroupName) Then
+                If sht.Name.StartsWith(RepeatableGroupName & "_") Then
 
                     ' Only names that split into exactly two parts count, so a group name that
                     ' itself contains an underscore never matches and the next sheet is always
@@ -317,8 +317,8 @@ Partial Public Class ucRefreshToolbar
 
 
             For Each RepetableName As MSEXCEL.Name In Globals.ThisAddIn.Application.Names
-                ' The first name containing the given text wins, matched by substring.
-                If RepetableName.Name.Contains(strReptableNameRange) Then
+                ' The first name containing the given text followed by "_" wins, matched by substring.
+                If RepetableName.Name.Contains(strReptableNameRange & "_") Then
                     GroupName = RepetableName.Name.Split("!")
                     ' A sheet-scoped name has the form "Sheet!Name", so the part after "!" is kept
                     ' as the group.
