@@ -59,7 +59,7 @@ Partial Public Class ucRefreshToolbar
     End Sub
 
     ''' <summary>
-    ''' Returns the next counter for names containing strNameRange (a substring match). It also
+    ''' Returns the next counter for names containing strNameRange followed by "_". It also
     ''' leaves the last matching name in strLastNameRange and its range in cell. If nothing matches,
     ''' or an error is caught, it returns 0.
     ''' </summary>
@@ -68,7 +68,7 @@ Partial Public Class ucRefreshToolbar
         Dim LastDateCount As Integer = 0
         Try
             For Each nmName As Microsoft.Office.Interop.Excel.Name In Globals.ThisAddIn.Application.Names
-                If nmName.Name.Contains(strNameRange) Then
+                If (nmName.Name & "_").Contains(strNameRange & "_") Then
                     varToday = nmName.Name.Split("_")
                     ' A four-part name is the unnumbered base, so the counter starts at 1.
                     If varToday.Length = 4 Then
@@ -108,7 +108,7 @@ Partial Public Class ucRefreshToolbar
         Dim LastDateCount As Integer = 0
         Try
             For Each nmName As Microsoft.Office.Interop.Excel.Name In Globals.ThisAddIn.Application.Names
-                If nmName.Name.Contains(strNameRange) Then
+                If (nmName.Name & "_").Contains(strNameRange & "_") Then
                     varToday = nmName.Name.Split("_")
                     If varToday.Length = 4 Then
                         RepArr = nmName.RefersToLocal.ToString.Split("!")
@@ -151,7 +151,7 @@ Partial Public Class ucRefreshToolbar
         Dim LastDateCount As Integer = 0
         Try
             For Each nmName As Microsoft.Office.Interop.Excel.Name In Globals.ThisAddIn.Application.Names
-                If nmName.Name.Contains(strNameRange) Then
+                If (nmName.Name & "_").Contains(strNameRange & "_") Then
                     varToday = nmName.Name.Split("_")
                     ' Only this base case sets NativeWorksheet and worksheet.
                     If varToday.Length = 5 Then
@@ -296,10 +296,10 @@ Partial Public Class ucRefreshToolbar
             End If
 
         Catch ex As Exception
-            ' Like every method here, this one logs the error and shows it instead of rethrowing,
-            ' so callers carry on after a failure.
+            ' This one logs the error and rethrows, so callers stop before using rows that were
+            ' never inserted; the caller shows it.
             CommonFnct.WriteToErrorLog(ex.Message, ex.StackTrace, "GalleVik AddinsError")
-            MsgBox(ex.Message.ToString)
+            Throw
         End Try
 
 
