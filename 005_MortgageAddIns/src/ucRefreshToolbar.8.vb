@@ -173,7 +173,7 @@ Partial Public Class ucRefreshToolbar
             End If
         Catch ex As Exception
             CommonFnct.WriteToErrorLog(ex.Message, ex.StackTrace, "GalleVik AddinsError")
-            MsgBox(ex.Message.ToString)
+            Throw
         End Try
     End Sub
     'Check if the inserted range with columns column has any overlapping range
@@ -235,6 +235,7 @@ Partial Public Class ucRefreshToolbar
         Catch ex As Exception
             CommonFnct.WriteToErrorLog(ex.Message, ex.StackTrace, "GalleVik AddinsError")
             MsgBox(ex.Message.ToString)
+            Return True
         End Try
     End Function
 #End Region
