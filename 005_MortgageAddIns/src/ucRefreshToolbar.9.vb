@@ -198,7 +198,7 @@ Partial Public Class ucRefreshToolbar
         Try
             For Each name In Globals.ThisAddIn.Application.Names
 
-                If name.Name.Contains(strNameRange) Then
+                If (name.Name & "_").Contains(strNameRange & "_") Then
                     Dim arrNameRange As String() = name.Name.Split("_")
                     ' A four-part name is the base name itself and is returned at once, ahead
                     ' of any suffixed copy.
