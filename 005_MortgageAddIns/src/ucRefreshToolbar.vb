@@ -125,8 +125,10 @@ Partial Public Class ucRefreshToolbar
                 MsgBox("This is not valid GalleVik Output File", , "GalleVik")
             End If
         Catch ex As Exception
-            ' Errors here are only logged, with no message shown.
+            ' Errors here are logged, shown to the user, and the button is enabled again.
             CommonFnct.WriteToErrorLog(ex.Message, ex.StackTrace, "GalleVik AddinsError")
+            MsgBox(ex.Message.ToString)
+            btnRefreshData.Enabled = True
 
         End Try
     End Sub
