@@ -59,7 +59,7 @@ Public Class User
         Return ocBindings
     End Function
 
-    Public Event PropertyChanged(ByVal sender As Object, ByVal e As System.ComponentModel.PropertyChangedEventArgs) Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+    <NonSerialized()> Public Event PropertyChanged(ByVal sender As Object, ByVal e As System.ComponentModel.PropertyChangedEventArgs) Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
     Protected Sub OnPropertyChanged(ByVal strPropertyName As String)
         ' The name passed must match the property name exactly, or bound listeners will not
         ' refresh that value.
