@@ -100,6 +100,7 @@ Public Class ApplicationSettings
             Next prop
             t = Nothing
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
