@@ -98,6 +98,8 @@ Partial Public Class RadGridViewSetting
 
                 If Me.FilterSettings.Count > 0 Then
 
+                    Me.AssociatedGrid.FilterDescriptors.Clear()
+
                     For Each Setting In Me.FilterSettings
 
                         Dim FilterColumn As Telerik.Windows.Controls.GridViewDataColumn = Me.AssociatedGrid.Columns.
