@@ -4,18 +4,18 @@ Namespace SettingSupportClasses
 
     <Serializable(), DataContract(Namespace:="")>
     Public Class ColumnSetting
-        Public Property PropertyName As String
-        Public Property UniqueName As String
-        Public Property Header As Object
+        <DataMember()> Public Property PropertyName As String
+        <DataMember()> Public Property UniqueName As String
+        <DataMember()> Public Property Header As Object
 
         ''' <summary>
         ''' Null means no value was recorded, and LoadState then leaves the column's width or
         ''' position unchanged.
         ''' </summary>
-        Public Property Width As Double?
-        Public Property DisplayIndex As Integer?
+        <DataMember()> Public Property Width As Double?
+        <DataMember()> Public Property DisplayIndex As Integer?
 
-        Public Property IsVisible As Boolean
+        <DataMember()> Public Property IsVisible As Boolean
 
 
         ''' <summary>
@@ -37,15 +37,15 @@ Namespace SettingSupportClasses
     <Serializable(), DataContract(Namespace:="")>
     Public Class FilterSetting
 
-        Public Property PropertyName As String
+        <DataMember()> Public Property PropertyName As String
 
         ''' <summary>
         ''' Each is Nothing when that condition was unset at save time.
         ''' </summary>
-        Public Property Filter1 As FilterDescriptorSetting
-        Public Property Filter2 As FilterDescriptorSetting
+        <DataMember()> Public Property Filter1 As FilterDescriptorSetting
+        <DataMember()> Public Property Filter2 As FilterDescriptorSetting
 
-        Public Property SelectedDistinctValues As New System.Collections.Generic.List(Of FilterDescriptorSetting)
+        <DataMember()> Public Property SelectedDistinctValues As New System.Collections.Generic.List(Of FilterDescriptorSetting)
 
     End Class
 
@@ -54,26 +54,26 @@ Namespace SettingSupportClasses
         ''' <summary>
         ''' Bracketed because Operator is a reserved word in Visual Basic.
         ''' </summary>
-        Public Property [Operator] As Telerik.Windows.Data.FilterOperator
-        Public Property Member As String
-        Public Property Value As Object
+        <DataMember()> Public Property [Operator] As Telerik.Windows.Data.FilterOperator
+        <DataMember()> Public Property Member As String
+        <DataMember()> Public Property Value As Object
 
     End Class
 
     <Serializable(), DataContract(Namespace:="")>
     Public Class SortSetting
 
-        Public Property PropertyName As String
-        Public Property SortDirection As System.ComponentModel.ListSortDirection
+        <DataMember()> Public Property PropertyName As String
+        <DataMember()> Public Property SortDirection As System.ComponentModel.ListSortDirection
 
     End Class
 
     <Serializable(), DataContract(Namespace:="")>
     Public Class GroupSetting
 
-        Public Property PropertyName As String
-        Public Property SortDirection As System.ComponentModel.ListSortDirection
-        Public Property DisplayAggregationFunction As Integer?
+        <DataMember()> Public Property PropertyName As String
+        <DataMember()> Public Property SortDirection As System.ComponentModel.ListSortDirection
+        <DataMember()> Public Property DisplayAggregationFunction As Integer?
 
     End Class
 
