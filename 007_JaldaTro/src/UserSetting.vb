@@ -12,7 +12,6 @@ Public Class UserSetting
     ''' </summary>
     <DataMember(name:="_RadGridViewSettings")> _
     Private _RadGridViewSettings As List(Of RadGridViewSetting)
-    <DataMember()> _
     Public ReadOnly Property RadGridViewSettings As List(Of RadGridViewSetting)
         Get
             If (Me._RadGridViewSettings Is Nothing) Then
