@@ -1077,7 +1077,7 @@ Public Class RENVIVANReference : Implements IComparable
             Me.strRuleType10 = objRef.RuleType10
             Me.strRule10 = objRef.Rule10
             Me.strRuleTip10 = objRef.RuleTip10
-            Me.OCRTemplateID = IntOCRTemplateID
+            Me.OCRTemplateID = objRef.OCRTemplateID
             MaxReferenceID = MaxReferenceID + 1
         Catch e As Exception
             Throw (e)
