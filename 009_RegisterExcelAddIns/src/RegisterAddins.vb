@@ -173,11 +173,15 @@ Module RegisterAddins
                 Return False
             End If
             ' An empty ValueName deletes SubKeyName and everything beneath it.
-            If ValueName.Length = 0 Then
-                Key.DeleteSubKeyTree(SubKeyName)
-            Else
-                RegKey.DeleteValue(ValueName)
-            End If
+            Try
+                If ValueName.Length = 0 Then
+                    Key.DeleteSubKeyTree(SubKeyName)
+                Else
+                    RegKey.DeleteValue(ValueName)
+                End If
+            Finally
+                RegKey.Close()
+            End Try
             Return True
         Catch ex As Exception
             WriteToErrorLog(ex.Message, ex.StackTrace, "GalleVik Installation Error")
@@ -211,7 +215,11 @@ Module RegisterAddins
                 ' CreateSubKey also creates any missing parent keys on the path.
                 RegKey = Key.CreateSubKey(SubKeyName)
             End If
-            RegKey.SetValue(ValueName, Value)
+            Try
+                RegKey.SetValue(ValueName, Value)
+            Finally
+                RegKey.Close()
+            End Try
             result = True
         Catch ex As Exception
             result = False
