@@ -115,18 +115,15 @@ Public Class PopListBox
     End Sub
 
     Public Sub ShowDropDownFromString(ByVal strDD As String)
-        ' A-102 Begin
         Dim arrDD() As String = Split(strDD, ",", , CompareMethod.Binary)
         For i = 0 To arrDD.Length - 1
             ' Each item loses its first and last character, so "'Yes','No'" lists Yes and No.
             ' Items shorter than two characters are listed as empty text.
             ListBox.Items.Add(Mid(arrDD(i), 2, Math.Max(arrDD(i).Length - 2, 0)))
         Next
-        ' A-102 End
     End Sub
 
     Public Sub ShowDropDownFromProforma(ByVal strDD As String)
-        ' A-102 Begin
         Dim arrDD() As String = Split(strDD, ",", , CompareMethod.Binary)
         For i = 0 To arrDD.Length - 1
             ' Starts at 1, so element 0 is never matched.
@@ -137,7 +134,6 @@ Public Class PopListBox
                 End If
             Next
         Next
-        ' A-102 End
     End Sub
 
 End Class

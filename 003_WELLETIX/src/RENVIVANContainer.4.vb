@@ -278,7 +278,7 @@ Partial Public Class RENVIVANContainer
         Dim intLength As Integer = UBound(arrRef)
         Dim blnFound As Boolean = False
         ' When validation has failed, nothing is searched or selected.
-        If objRENVIVAN.blnIsAnyValidationFailed = True Then 'Issue RENVIVAN-3213                
+        If objRENVIVAN.blnIsAnyValidationFailed = True Then
         ElseIf objRENVIVAN.blnPopulatevalue = True Then 'RENVIVAN-4880
             Exit Sub
         Else
@@ -336,7 +336,6 @@ Partial Public Class RENVIVANContainer
                             ' There are no uncertain references on any later page, so outside data
                             ' entry the engagement is submitted.
                             SubmitEngagement(False)
-                            'Code Added for issue number ICD-1599
                             'Set Focus Back To input form for enable Ctrl+V Short Cut. 
                         Else
                             objIF.ObjPicBx.Focus()

@@ -423,11 +423,9 @@ Partial Public Class RENVIVANContainer
     Private Sub GetTemplateData_Old()
     End Sub
 
-    ''Enhancement # 12390
     Private Sub WriteTemplateDataOnLocalMachine_Old(ByVal intTaxSoftwareID As Integer, ByVal strTemplateVersion As String)
     End Sub
 
-    ''Enhancement # 12390
     Private Sub ReadTemplateDataOnLocalMachine_Old(ByVal intTaxSoftwareID As Integer)
     End Sub
 

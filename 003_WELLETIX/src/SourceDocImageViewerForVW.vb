@@ -350,13 +350,11 @@ Public Class SourceDocImageViewerForVW
         CommonCode.objRENVIVAN.IntPermanentDelete = 0
         Dim intPageIndex As Integer
         For intPageIndex = 1 To UBound(CommonCode.objRENVIVAN.objEngagement.arrRENVIVANPage)
-            'Bug 4480
             If Not CommonCode.objRENVIVAN.objEngagement.arrRENVIVANPage(intPageIndex).IsDeleted = "Y" And Not CommonCode.objRENVIVAN.objEngagement.arrRENVIVANPage(intPageIndex).IsPermanentlyDeleted = "Y" Then
                 m_totalpages += 1
             ElseIf CommonCode.objRENVIVAN.objEngagement.arrRENVIVANPage(intPageIndex).IsPermanentlyDeleted = "Y" Then
                 CommonCode.objRENVIVAN.IntPermanentDelete = CommonCode.objRENVIVAN.IntPermanentDelete + 1
             End If
-            'Bug 4480
         Next
 
         ' UpdateMyNavigateCounter finds this label by its "NoOfPage" tag to refresh the total.

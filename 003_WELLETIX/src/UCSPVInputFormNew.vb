@@ -218,10 +218,8 @@ Public Class UCSPVInputFormNew
                             ' comes before this field in the template. The text box above is still
                             ' added to row 0 as well.
                             If blnBkMarkOnly And (LCase(arrRENVIVANTemplateFields(intTemplateFieldLoopCounter).FaxDWPCode) = LCase("Fax.K65.064") = True Or LCase(arrRENVIVANTemplateFields(intTemplateFieldLoopCounter).FaxDWPCode) = LCase("FAX.K20.037")) Then
-                                'Issue No : 823
                                 ObjRef = Nothing
                                 ObjRef = DirectCast(Me.GetReference(arrRENVIVANTemplateFields(intTemplateFieldLoopCounter).FaxDWPCode, arrRENVIVANTemplateFields(intTemplateFieldLoopCounter).GroupInstance), PVPLibrary.RENVIVANReference)
-                                'Issue No : 823 - Changes end here
                                 ObjDropDown = New UCSPVDropDown(ObjRef, arrRENVIVANTemplateFields(intTemplateFieldLoopCounter).Width, arrRENVIVANTemplateFields(intTemplateFieldLoopCounter).Height, False, arrRENVIVANTemplateFields(intTemplateFieldLoopCounter).DataType, arrRENVIVANTemplateFields(intTemplateFieldLoopCounter))
                                 ObjDropDown.Left = arrRENVIVANTemplateFields(intTemplateFieldLoopCounter).PositionX
                                 ObjDropDown.Top = arrRENVIVANTemplateFields(intTemplateFieldLoopCounter).PositionY

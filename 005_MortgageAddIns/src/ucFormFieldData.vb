@@ -360,7 +360,7 @@ Public Class ucFormFieldData
         OptTaxyear.ValueMember = "TaxYear"
         ' Selects the second row the service returns, or the only row when just one comes back.
         OptTaxyear.SelectedIndex = Math.Min(1, OptTaxyear.Items.Count - 1)
-        ' Changes to populate the loan Data --- ADDINS 25
+        ' Changes to populate the loan Data
         GenerateFaxFormTreeView(OptTaxyear.SelectedValue, TemplateDesignerData.intAccountid)
         blFill = True
     End Sub
@@ -1327,7 +1327,7 @@ Public Class ucFormFieldData
         ' tree. SelectedIndex is -1 when no year is selected.
         If blFill AndAlso OptTaxyear.SelectedIndex >= 0 Then
             Globals.ThisAddIn.Application.Cursor = Microsoft.Office.Interop.Excel.XlMousePointer.xlWait
-            ' Changes to populate the loan Data --- ADDINS 25
+            ' Changes to populate the loan Data
             GenerateFaxFormTreeView(OptTaxyear.SelectedValue, TemplateDesignerData.intAccountid)
             ' GenerateFaxFormTreeView catches its own errors, so a failed rebuild does not skip
             ' this reset.

@@ -166,7 +166,6 @@
         End Set
     End Property
 
-    'bug# 27225(1) BEGIN
     Public Property LockedBy() As Integer
         Get
             Return intLockedBy
@@ -175,8 +174,6 @@
             intLockedBy = Value
         End Set
     End Property
-    'bug# 27225(1) END
-    'bug# 27226 BEGIN
     Public Property DomainEngStatusId() As Integer
         Get
             Return intDomainStatusId
@@ -185,7 +182,6 @@
             intDomainStatusId = Value
         End Set
     End Property
-    'bug# 27226 END
     Public ReadOnly Property ID() As Integer
         Get
             Return intID
@@ -674,7 +670,6 @@
         End Set
     End Property
 
-    'bug 20370 begin
     Public Property ScheduleDExpOptionTrans() As Integer
         Get
             Return intScheduleDExpOptionTrans
@@ -683,8 +678,6 @@
             intScheduleDExpOptionTrans = Value
         End Set
     End Property
-    'bug 20370 end
-    'bug 20740 begin
     Public Property UseCase() As String
         Get
             Return strUseCase
@@ -693,7 +686,6 @@
             strUseCase = Value
         End Set
     End Property
-    'bug 20740 end
 
     Public Property InSPVerification() As String
         Get
@@ -704,7 +696,6 @@
         End Set
     End Property
 
-    'bug 19118 - begin
     Public Property NeedsSPVerification() As String
         Get
             Return strNeedsSPVerification
@@ -713,8 +704,6 @@
             strNeedsSPVerification = Value
         End Set
     End Property
-    'bug 19118 - end
-    'bug 20269:1967 - begin
     Public Property Is1040ScanReturn() As Boolean
         Get
             Return blnIs1040ScanReturn
@@ -732,7 +721,6 @@
             intIsPortingDone = Value
         End Set
     End Property
-    'bug 20269:1967 - end
     Public Property IsOffshore() As Boolean
         Get
             Return blnIsOffshore
@@ -1196,7 +1184,6 @@
             Throw ex
         End Try
     End Sub
-    'bug 20182 begin
     Public Sub New(ByVal intID As Integer, ByVal enmTaxSoftware As TaxSoftwareEnum, ByVal intDomainID As Integer, _
                    ByVal strDomain As String, ByVal strClientNumber As String, ByVal strClientName As String, _
                    ByVal intTaxYear As Integer, ByVal enmProcessingType As ProcessingTypeEnum, _
@@ -1389,7 +1376,6 @@
         End Try
     End Function
 
-    'BUG 11182 BEGIN:
     Public Sub AddDocumentInfo(ByVal oImgInfo As DocumentInfo)
         ' Same append rule. Both constructors give arrDocumentInfo its placeholder, so this is the
         ' one Add method that works after either constructor.
@@ -1402,7 +1388,6 @@
             Throw ex
         End Try
     End Sub
-    'BUG 11182 END
 #End Region
 
 End Class
