@@ -425,7 +425,7 @@ Public Module CommonCode
         Dim intDigits As Integer = Len(Replace(strForm, "/", ""))
         If blnAcceptVAR Then str = AutoConVarDate(str, intTaxSoftware, intYear)
         If CheckVarDate(str, intTaxSoftware, blnAcceptVAR) Then Return UCase(str)
-        Dim strSign As String = IIf(intTaxSoftware = 2 AndAlso str.StartsWith("-"), "-", "")
+        Dim strSign As String = IIf(intTaxSoftware = Engagement.TaxSoftwareEnum.Lacerte AndAlso str.StartsWith("-"), "-", "")
         str = DatePart(str)
         If IsNumeric(str) AndAlso Len(str) = intDigits Then
             str = str.Substring(0, 2) & "/" & str.Substring(2)

@@ -261,14 +261,12 @@ Partial Public Class RENVIVANContainer
         ' only while the engagement is not in RENVIVAN, so once IsEngagementInRENVIVAN returns True the
         ' autosave stays off for the rest of the session.
         Timer_AutoSave.Stop()
-        Dim autoSaveThread As Thread
         If IsEngagementInRENVIVAN() = False Then
             Try
 
                 If autoSaveWorker Is Nothing OrElse Not autoSaveWorker.IsAlive Then
-                    autoSaveThread = New Thread(AddressOf AutoSaveData)
-                    autoSaveThread.Start()
-                    autoSaveWorker = autoSaveThread
+                    autoSaveWorker = New Thread(AddressOf AutoSaveData)
+                    autoSaveWorker.Start()
                 End If
             Catch ex As Exception
             End Try

@@ -283,7 +283,7 @@ AddAsDropDown:
                                         blnBkMarkOnly = False
                                     End If
                                 End If
-                                If Not ObjRef Is Nothing AndAlso (ObjRef.DataType = 7 Or ObjRef.DataType = 14 Or ObjRef.DataType = 8) Then
+                                If Not ObjRef Is Nothing AndAlso (ObjRef.DataType = PVPLibrary.RENVIVANReference.DataTypeEnum.SSN Or ObjRef.DataType = PVPLibrary.RENVIVANReference.DataTypeEnum.SSNorEIN Or ObjRef.DataType = PVPLibrary.RENVIVANReference.DataTypeEnum.EIN) Then
                                     arrTempTaxVault.Add(ObjDropDown)
                                 End If
                                 ' The reference is cleared after reading the flag, so the
@@ -300,7 +300,7 @@ AddAsDropDown:
                                 oTempClpFrm.AddFieldToPanelFaxRow(0, ObjDropDown.objTemplateField, ObjRef, ObjDropDown, True)
                             End If
 
-                            If Not ObjRef Is Nothing AndAlso (ObjRef.DataType = 7 Or ObjRef.DataType = 14 Or ObjRef.DataType = 8) Then
+                            If Not ObjRef Is Nothing AndAlso (ObjRef.DataType = PVPLibrary.RENVIVANReference.DataTypeEnum.SSN Or ObjRef.DataType = PVPLibrary.RENVIVANReference.DataTypeEnum.SSNorEIN Or ObjRef.DataType = PVPLibrary.RENVIVANReference.DataTypeEnum.EIN) Then
                                 arrTempTaxVault.Add(ObjDropDown)
                             End If
                         Else
@@ -324,9 +324,9 @@ AddAsDropDown:
                                 ObjPicBx.Controls.Add(ObjDropDown)
                             End If
 
-                            ' Drop-downs whose reference has DataType 7, 14 or 8 are collected for
+                            ' Drop-downs whose reference holds an SSN, SSN or EIN, or EIN are collected for
                             ' the verified-value check after layout.
-                            If Not ObjRef Is Nothing AndAlso (ObjRef.DataType = 7 Or ObjRef.DataType = 14 Or ObjRef.DataType = 8) Then
+                            If Not ObjRef Is Nothing AndAlso (ObjRef.DataType = PVPLibrary.RENVIVANReference.DataTypeEnum.SSN Or ObjRef.DataType = PVPLibrary.RENVIVANReference.DataTypeEnum.SSNorEIN Or ObjRef.DataType = PVPLibrary.RENVIVANReference.DataTypeEnum.EIN) Then
                                 arrTempTaxVault.Add(ObjDropDown)
                             End If
                         End If

@@ -55,7 +55,7 @@ Public Class AddDocMessage
         '
         'AddDocMessage
         '
-        Me.BackColor = System.Drawing.Color.FromArgb(CType(CType(193, Byte), Integer), CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.BackColor = System.Drawing.Color.FromArgb(193, 219, 255)
         Me.ClientSize = New System.Drawing.Size(394, 92)
         Me.Controls.Add(Me.Button2)
         Me.Controls.Add(Me.Button1)

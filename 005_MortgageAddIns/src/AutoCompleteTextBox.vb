@@ -321,8 +321,7 @@ Public Class AutoCompleteTextbox
                     ' A List(Of String) raises no change notifications, so the currency
                     ' manager is refreshed after each refill to make the list box show the
                     ' refilled contents.
-                    Dim cm = DirectCast(listBox.BindingContext(CurrentAutoCompleteList), CurrencyManager)
-                    cm.Refresh()
+                    DirectCast(listBox.BindingContext(CurrentAutoCompleteList), CurrencyManager).Refresh()
                 End If
             Next
         End If

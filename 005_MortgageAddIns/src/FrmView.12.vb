@@ -135,7 +135,7 @@ Partial Public Class FrmView
                                                     Else
                                                         cellAddref = cellRefApli.[Address].Replace("$", "")
                                                     End If
-                                                    refMoves(CType(delformuladate.Item("Data").ToString, [String])) = cellAddref
+                                                    refMoves(delformuladate.Item("Data").ToString) = cellAddref
                                                 End If
                                             End If
                                         Next

@@ -32,7 +32,7 @@ Public Class frmNetworkFailedWindow
         'frmNetworkFailedWindow
         '
         Me.AcceptButton = Me.btnOK
-        Me.BackColor = System.Drawing.Color.FromArgb(CType(CType(193, Byte), Integer), CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.BackColor = System.Drawing.Color.FromArgb(193, 219, 255)
         Me.ClientSize = New System.Drawing.Size(354, 92)
         Me.Controls.Add(Me.btnOK)
         Me.Controls.Add(Me.lblMessage)
