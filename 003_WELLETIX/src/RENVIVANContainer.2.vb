@@ -429,12 +429,12 @@ Partial Public Class RENVIVANContainer
         Do While blnFlag = False
             blnFlag = objDataCache.WriteTemplateToLocalDisk(TempArea, objEngagement.arrSPVOCRSourceTemplate)
             If blnFlag = False Then
-                Dim temp1 As Object = strMessage & vbCrLf & "No. of times checked: " & intCount & " of 3"
-                Dim temp2 As Object = MessageBox.Show(CType(temp1, String), "GalleVik", MessageBoxButtons.YesNo, MessageBoxIcon.Error)
-                If intCount = 3 Or temp2 = MsgBoxResult.No Then
+                Dim strRetryMessage As String = strMessage & vbCrLf & "No. of times checked: " & intCount & " of 3"
+                Dim dlgAnswer As Object = MessageBox.Show(strRetryMessage, "GalleVik", MessageBoxButtons.YesNo, MessageBoxIcon.Error)
+                If intCount = 3 Or dlgAnswer = MsgBoxResult.No Then
                     blnFlag = False
                     intCount = 3
-                    If temp2 <> MsgBoxResult.No Then
+                    If dlgAnswer <> MsgBoxResult.No Then
                         MessageBox.Show("Could not write template data...possible errors are network connection failed..application will quit now", "GalleVik", MessageBoxButtons.OK)
                     End If
 
@@ -465,12 +465,12 @@ Partial Public Class RENVIVANContainer
         If IsNothing(objEngagement.arrSPVOCRTemplate) Then
             For intCount = 1 To 3
                 If blnFlag = False Then
-                    Dim temp1 As Object = strErrorMessage & vbCrLf & "No. of times checked: " & intCount & " of 3"
-                    Dim temp2 As Object = MessageBox.Show(CType(temp1, String), "GalleVik", MessageBoxButtons.YesNo)
-                    If intCount = 3 Or temp2 = MsgBoxResult.No Then
+                    Dim strRetryMessage As String = strErrorMessage & vbCrLf & "No. of times checked: " & intCount & " of 3"
+                    Dim dlgAnswer As Object = MessageBox.Show(strRetryMessage, "GalleVik", MessageBoxButtons.YesNo)
+                    If intCount = 3 Or dlgAnswer = MsgBoxResult.No Then
                         blnFlag = False
                         intCount = 3
-                        If temp2 <> MsgBoxResult.No Then
+                        If dlgAnswer <> MsgBoxResult.No Then
                             MessageBox.Show("Could not read template data...possible errors are network connection failed..application will quit now", "GalleVik", MessageBoxButtons.OK)
                         End If
                         Me.Close()

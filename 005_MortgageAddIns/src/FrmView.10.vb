@@ -23,19 +23,19 @@ Partial Public Class FrmView
             Dim form As New FaxForm
             form = keyval.Key
             For Each field As FaxFormField In form.arrobjfields
-                Dim strstr As String
+                Dim strLBFormula As String
                 ' OriginalYr picks the .CY or .PY suffix, so the same FaxCode matches different
                 ' cells for the current and prior year.
                 If form.OriginalYr = FaxForm.TaxYearTypeEnum.CurrentYear Then
-                    strstr = field.FaxCode & ".CY"
+                    strLBFormula = field.FaxCode & ".CY"
                 Else
-                    strstr = field.FaxCode & ".PY"
+                    strLBFormula = field.FaxCode & ".PY"
                 End If
                 ' The match is an exact string compare with the cell's formula text. For example,
                 ' FaxCode W2_1 on a current-year form gives LB("W2_1.CY").
-                strstr = "LB(" & ControlChars.Quote & strstr & ControlChars.Quote & ")"
+                strLBFormula = "LB(" & ControlChars.Quote & strLBFormula & ControlChars.Quote & ")"
 
-                If strstr = CellData Then
+                If strLBFormula = CellData Then
                     ' This branch runs whenever the running total is exactly zero, so it sets val
                     ' instead of adding to it. That includes the point after earlier amounts have
                     ' cancelled out.

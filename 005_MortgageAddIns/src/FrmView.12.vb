@@ -34,10 +34,10 @@ Partial Public Class FrmView
                         ' part 0 leaves the sheet name.
                         Dim objnameArr() As String = objname.Name.ToString.Split("!")
                         Dim objRange() As String = objname.RefersTo.ToString.Split("!")
-                        ' rwss and cls are the top-left row and column of the named range. They
-                        ' are the base from which moved cells are computed.
-                        Dim rwss As Integer = Globals.ThisAddIn.Application.Worksheets(objRange(0).Replace("=", "").Replace("'", "")).Range(objRange(1)).Row
-                        Dim cls As Integer = Globals.ThisAddIn.Application.Worksheets(objRange(0).Replace("=", "").Replace("'", "")).Range(objRange(1)).Column
+                        ' The top-left row and column of the named range are the base from which moved cells are
+                        ' computed.
+                        Dim intRangeRow As Integer = Globals.ThisAddIn.Application.Worksheets(objRange(0).Replace("=", "").Replace("'", "")).Range(objRange(1)).Row
+                        Dim intRangeColumn As Integer = Globals.ThisAddIn.Application.Worksheets(objRange(0).Replace("=", "").Replace("'", "")).Range(objRange(1)).Column
                         Dim objRpto As String
 
                         If objnameArr.Length > 1 Then
@@ -119,7 +119,7 @@ Partial Public Class FrmView
                                                 Dim startcoulmn As Integer
                                                 startrow = Globals.ThisAddIn.Application.Worksheets(orientationSheet).[Range](designedFormula).Row
                                                 startcoulmn = Globals.ThisAddIn.Application.Worksheets(orientationSheet).[Range](designedFormula).Column
-                                                NewCellAddress(row.Item("startRow"), row.Item("StartColumn"), row.Item("EndRow"), row.Item("EndColumn"), startrow, startcoulmn, rwss, cls, orientaion)
+                                                NewCellAddress(row.Item("startRow"), row.Item("StartColumn"), row.Item("EndRow"), row.Item("EndColumn"), startrow, startcoulmn, intRangeRow, intRangeColumn, orientaion)
                                                 ' Comparing an Integer with Nothing compares it with
                                                 ' 0, so a row or column of 0 means no new position.
                                                 If AppendCellRow <> Nothing AndAlso AppendCellColumn <> Nothing Then
@@ -160,7 +160,7 @@ Partial Public Class FrmView
                                         currentyrcy = ".PY"
                                     End If
                                     If row.Item("CellData").ToString.Contains(currentyrcy) Then
-                                        NewCellAddress(row.Item("startRow"), row.Item("StartColumn"), row.Item("EndRow"), row.Item("EndColumn"), row.Item("CellRow"), row.Item("CellColumn"), rwss, cls, orientaion)
+                                        NewCellAddress(row.Item("startRow"), row.Item("StartColumn"), row.Item("EndRow"), row.Item("EndColumn"), row.Item("CellRow"), row.Item("CellColumn"), intRangeRow, intRangeColumn, orientaion)
                                         If AppendCellRow <> Nothing AndAlso AppendCellColumn <> Nothing Then
                                             Dim cellRefApli As Microsoft.Office.Interop.Excel.Range
                                             cellRefApli = Globals.ThisAddIn.Application.Worksheets(objRange(0).Replace("=", "").Replace("'", "")).cells(AppendCellRow, AppendCellColumn)
@@ -229,7 +229,7 @@ Partial Public Class FrmView
                             Next
                             ' This runs once per matching name, after all of its formula rows are
                             ' handled, and only when the group has formula rows.
-                            EditAppendedDataFormula(keyobject, rowRepetable(0).Item("StartRow").ToString, rowRepetable(0).Item("StartColumn").ToString, rowRepetable(0).Item("EndRow").ToString, rowRepetable(0).Item("EndColumn").ToString, rwss, cls, objnameArrPara(5), dsApplictionRepetableGroupData.Tables(3).Select(strGroupParaId), objRange(0).Replace("=", "").Replace("'", ""))
+                            EditAppendedDataFormula(keyobject, rowRepetable(0).Item("StartRow").ToString, rowRepetable(0).Item("StartColumn").ToString, rowRepetable(0).Item("EndRow").ToString, rowRepetable(0).Item("EndColumn").ToString, intRangeRow, intRangeColumn, objnameArrPara(5), dsApplictionRepetableGroupData.Tables(3).Select(strGroupParaId), objRange(0).Replace("=", "").Replace("'", ""))
                         End If
                     End If
 

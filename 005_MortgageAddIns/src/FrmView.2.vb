@@ -8,7 +8,7 @@ Partial Public Class FrmView
     Private Sub FrmView_HelpButtonClicked(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.HelpButtonClicked
        System.Diagnostics.Process.Start("https://www.lbhelp.example/HelpEM/LBHlp/!SSL!/FlashHlp/View_Forms.htm")
     End Sub
-    Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FrmView_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
 
             Globals.ThisAddIn.Application.Cursor = Microsoft.Office.Interop.Excel.XlMousePointer.xlWait

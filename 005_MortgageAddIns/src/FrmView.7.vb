@@ -96,13 +96,13 @@ Partial Public Class FrmView
                                             ' 1!B4".
                                             Dim strCellName As String = nm.RefersTo.ToString.Replace("=", "").Replace("'", "").Replace("$", "")
 
-                                            Dim Ext_Temp1 As String = GetNonUserDefinedComment(objcomment.Text, strCellName, True)
+                                            Dim strSystemComment As String = GetNonUserDefinedComment(objcomment.Text, strCellName, True)
                                             Dim strFullCmt As String = objcomment.Text()
 
                                             ' No part was extracted, so the full existing text is
                                             ' kept and the new entry is appended under its header,
                                             ' if any.
-                                            If Ext_Temp1 = String.Empty Then
+                                            If strSystemComment = String.Empty Then
 
                                                 Try
                                                     intNewCommentWidth = Convert.ToDouble(objFaxFormFlds.amount + 2)
@@ -136,7 +136,7 @@ Partial Public Class FrmView
                                                     ' removed counts a CRLF as one break and drops blank
                                                     ' lines. The rebuilt comment therefore never keeps
                                                     ' blank lines.
-                                                    Dim strArr As String() = Ext_Temp1.Split((vbLf & vbCr).ToCharArray(), StringSplitOptions.RemoveEmptyEntries)
+                                                    Dim strArr As String() = strSystemComment.Split((vbLf & vbCr).ToCharArray(), StringSplitOptions.RemoveEmptyEntries)
                                                     ' The line-count parity decides whether the comment
                                                     ' has a leading header line. Entries are removed
                                                     ' four lines at a time further down, so an odd count

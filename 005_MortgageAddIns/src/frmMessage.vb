@@ -144,11 +144,11 @@ Public Class frmMessage
     Globals.ThisAddIn.Application.ActiveWorkbook.CustomDocumentProperties("SampleGeneration").delete()
   End Sub
   Private Sub GenerateSampleOutput()
-    For Each xlw11 In Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets
-      Dim rangeNames As Microsoft.Office.Interop.Excel.Range = xlw11.UsedRange
+    For Each objSheet In Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets
+      Dim rangeNames As Microsoft.Office.Interop.Excel.Range = objSheet.UsedRange
       ' RepeatableGroupSheet is left unchanged; cell indexes are relative to the top-left of
       ' UsedRange.
-      If (xlw11.name <> "RepeatableGroupSheet") Then
+      If (objSheet.name <> "RepeatableGroupSheet") Then
         For row As Integer = 1 To rangeNames.Rows.Count
           For col As Integer = 1 To rangeNames.Columns.Count
 

@@ -295,7 +295,6 @@ Public Class ucAddFIelds
         Else
             MsgBox("success")
         End If
-        Dim xtst As String
 
     End Sub
     ''' <summary>

@@ -424,9 +424,9 @@ Public Class ucFormFieldData
             ' mixed-type columns as text. The file at FullName is read, so only the saved state of
             ' the workbook is seen.
             Dim Constr As String = "Provider=Microsoft.ACE.OLEDB.12.0;Data Source=" + str + ";Extended Properties=" + "'Excel 12.0;HDR=NO;IMEX=1;'"
-            Dim cpmStr As String = "SELECT * FROM [RepeatableGroupSheet$]".ToCharArray()
+            Dim strQuery As String = "SELECT * FROM [RepeatableGroupSheet$]"
             Dim excelCon As New OleDb.OleDbConnection(Constr)
-            Dim Dadp As New OleDb.OleDbDataAdapter(cpmStr, excelCon)
+            Dim Dadp As New OleDb.OleDbDataAdapter(strQuery, excelCon)
             ' Fill opens and closes the connection itself. If anything fails, the function returns
             ' Nothing.
             Dadp.Fill(ds)

@@ -133,13 +133,13 @@ Partial Public Class ucRefreshToolbar
                 'Getting data by again parsing formula to fetch data -- < fax repeatable grid has different case for different application. we ae saving only in form
                 ' setting case >
                 Dim formulaSheet() As String
-                For Each KPLB As KeyValuePair(Of String, String) In dctAppendedFormula
-                    formulaSheet = KPLB.Key.Split("!")
+                For Each kvpAppendedFormula As KeyValuePair(Of String, String) In dctAppendedFormula
+                    formulaSheet = kvpAppendedFormula.Key.Split("!")
                     strKey = formulaSheet(0)
-                    strFinalFormula = KPLB.Value
+                    strFinalFormula = kvpAppendedFormula.Value
                     ' FormulaParsing refills dtDesignerData with the LB("FAX.…") references found
                     ' in this formula. A formula with no such references is stored unchanged.
-                    Me.FormulaParsing(KPLB.Value)
+                    Me.FormulaParsing(kvpAppendedFormula.Value)
                     For Each drDesignerData As DataRow In dtDesignerData.Rows
                         ' strKey is set to the current sheet just above, so this test only checks
                         ' whether the cell address has changed. In effect, comments are fetched

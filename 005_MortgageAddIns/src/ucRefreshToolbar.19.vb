@@ -29,7 +29,6 @@ Partial Public Class ucRefreshToolbar
             Dim Index As Integer = 0
             Dim dd() As DataRow
             Dim newstring As String = Nothing
-            Dim fdddd() As String
             Dim dr As DataRow
             Dim FormulaCellRowindex As Integer, FormulaCellColumnindex As Integer, FormulaSheetName As String
             Dim strcellAoffset As String
@@ -131,7 +130,6 @@ Partial Public Class ucRefreshToolbar
             Dim Index As Integer = 0
             Dim dd() As DataRow
             Dim newstring As String = Nothing
-            Dim fdddd() As String
             Dim dr As DataRow
             Dim FormulaCellRowindex As Integer, FormulaCellColumnindex As Integer, FormulaSheetName As String
             Dim strcellAoffset As String
@@ -233,7 +231,6 @@ Partial Public Class ucRefreshToolbar
             Dim Index As Integer = 0
             Dim dd() As DataRow
             Dim newstring As String = Nothing
-            Dim fdddd() As String
             Dim dr As DataRow
             Dim FormulaCellRowindex As Integer, FormulaCellColumnindex As Integer, FormulaSheetName As String
             Dim strcellAoffset As String

@@ -26,12 +26,12 @@ Partial Public Class ucRefreshToolbar
                 CreateSheet(objField.SheetName)
                 ' Set the sheet name based on the field selected.
                 ' Check each named range to see if the LBWRITTENDATA exists in the LB Template
-                For Each mynm As Name In Globals.ThisAddIn.Application.Names
-                    If mynm.Name.Contains(objField.LBNamedRange) = True Then
+                For Each objName As Name In Globals.ThisAddIn.Application.Names
+                    If objName.Name.Contains(objField.LBNamedRange) = True Then
 
                         ' Only names with exactly three underscore-separated parts are
                         ' written; Contains above is a substring match.
-                        Dim NMSplitValue As String() = (mynm.Name.ToString).Split("_"c)
+                        Dim NMSplitValue As String() = (objName.Name.ToString).Split("_"c)
                         ' NMSplitValue validate the LBWRITTENDARA in the LB Template
                         If NMSplitValue.Length = 3 Then
                             'Write the value exists from the LB and G2G to LB Template
@@ -89,7 +89,7 @@ Partial Public Class ucRefreshToolbar
                                     If objField.DataType = "1" Then
                                         Dim Breaktesting() As Char = New [Char]() {Chr(10), Chr(13)}
                                         Dim st As String
-                                        st = mynm.RefersTo.ToString.Replace("=", "").Replace("'", "").Replace("$", "")
+                                        st = objName.RefersTo.ToString.Replace("=", "").Replace("'", "").Replace("$", "")
 
                                         ' The target is RefersTo with "=", quotes and "$"
                                         ' removed, e.g. "='Sheet 1'!$B$4" becomes "Sheet
