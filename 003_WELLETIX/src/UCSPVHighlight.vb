@@ -13,8 +13,8 @@ Public Class UCSPVHighlight
     Private objPictureClose As PictureBox
     Public objPictureResize As PictureBox
     Private objPicture As PictureBox
-    Public objLabelone As Label
-    Private objLabeltwo As Label
+    Public objHighlightLabel As Label
+    Private objTickLabel As Label
     Private t As New ToolTip
     Private blnIncreaseSize As Boolean = False
     Private blnTickSizeAdded As Boolean = False
@@ -65,27 +65,27 @@ Public Class UCSPVHighlight
     Private Sub DrawHighlight(ByVal objPic As PictureBox)
         Try
 
-            objLabelone = New Label
-            objLabelone.Left = 0
-            objLabelone.Width = Me.intWidth
-            objLabelone.Height = Me.intHeight
+            objHighlightLabel = New Label
+            objHighlightLabel.Left = 0
+            objHighlightLabel.Width = Me.intWidth
+            objHighlightLabel.Height = Me.intHeight
 
-            objPic.Width = objLabelone.Width
-            objPic.Height = objLabelone.Height
+            objPic.Width = objHighlightLabel.Width
+            objPic.Height = objHighlightLabel.Height
 
             ' Me.Tag must already hold an RENVIVANReference when Load runs, since it is cast here and
             ' read late-bound below. On a locked reference no handlers are attached, so the
             ' highlight cannot be clicked, dragged, resized or hovered.
             If CommonCode.objRENVIVAN.ReferenceNeedsLock(CType(Me.Tag, RENVIVANReference)) = False Then
 
-                AddHandler objLabelone.MouseClick, AddressOf objLabelone_Click
-                AddHandler objLabelone.MouseHover, AddressOf objLabelone_MouseHover
-                AddHandler objLabelone.MouseUp, AddressOf objLabelone_MouseUp
-                AddHandler objLabelone.MouseMove, AddressOf objLabelone_MouseMove
-                AddHandler objLabelone.MouseDown, AddressOf objLabelone_MouseDown
-                AddHandler objLabelone.QueryContinueDrag, AddressOf objlabelone_QueryContinueDrag
+                AddHandler objHighlightLabel.MouseClick, AddressOf objLabelone_Click
+                AddHandler objHighlightLabel.MouseHover, AddressOf objLabelone_MouseHover
+                AddHandler objHighlightLabel.MouseUp, AddressOf objLabelone_MouseUp
+                AddHandler objHighlightLabel.MouseMove, AddressOf objLabelone_MouseMove
+                AddHandler objHighlightLabel.MouseDown, AddressOf objLabelone_MouseDown
+                AddHandler objHighlightLabel.QueryContinueDrag, AddressOf objlabelone_QueryContinueDrag
             End If
-            objPic.Controls.Add(objLabelone)
+            objPic.Controls.Add(objHighlightLabel)
 
             ' Resize handle in the corner of the highlight
             objPictureResize = New PictureBox
@@ -103,7 +103,7 @@ Public Class UCSPVHighlight
             End If
             ' For a label 100 wide the handle starts at 95. The picture is widened by the handle
             ' width so the handle is not clipped.
-            objPictureResize.Left = objLabelone.Right - intResizeWidth
+            objPictureResize.Left = objHighlightLabel.Right - intResizeWidth
             objPic.Width = objPic.Width + intResizeWidth
             If CommonCode.objRENVIVAN.ReferenceNeedsLock(CType(Me.Tag, RENVIVANReference)) = False Then
                 AddHandler objPictureResize.MouseDown, AddressOf HighlightResize_MouseDown
@@ -115,12 +115,12 @@ Public Class UCSPVHighlight
             objPic.Controls.Add(objPictureResize)
             objPictureResize.BringToFront()
 
-            objLabeltwo = New Label
-            objLabeltwo.Top = objLabelone.Top - objLabeltwo.Height - 1
-            objLabeltwo.Left = objLabelone.Right + 2
-            objLabeltwo.BackColor = System.Drawing.Color.Transparent
-            objLabeltwo.Width = 13
-            objPic.Controls.Add(Me.objLabeltwo)
+            objTickLabel = New Label
+            objTickLabel.Top = objHighlightLabel.Top - objTickLabel.Height - 1
+            objTickLabel.Left = objHighlightLabel.Right + 2
+            objTickLabel.BackColor = System.Drawing.Color.Transparent
+            objTickLabel.Width = 13
+            objPic.Controls.Add(Me.objTickLabel)
 
             'this block of code adds the tick mark image on the corner of the highlight,
             'if verified or autoverified.
@@ -131,81 +131,81 @@ Public Class UCSPVHighlight
                Me.Tag.UncertainChar = 0 Then
 
                 If (Me.Tag.EngFormFieldID > 0 And Not Me.Tag.DataEntryDone = 1) Then
-                    objLabelone.BackColor = Color.FromArgb(100, Color.Aqua)
+                    objHighlightLabel.BackColor = Color.FromArgb(100, Color.Aqua)
                 Else
-                    objLabelone.BackColor = Color.FromArgb(100, Color.LightGreen)
+                    objHighlightLabel.BackColor = Color.FromArgb(100, Color.LightGreen)
                 End If
                 ' This is checked after the aqua test so that a duplicate shows dark green. It
                 ' requires EngFormFieldID = 0, so it never overlaps the aqua case.
                 If (Me.Tag.DuplicatePageID <> 0 And Me.Tag.ISDuplicate = "Y" And Me.Tag.PSIdentifier <> "" And Me.Tag.EngFormFieldID = 0) Then
-                    objLabelone.BackColor = Color.FromArgb(210, Color.DarkGreen)
+                    objHighlightLabel.BackColor = Color.FromArgb(210, Color.DarkGreen)
                 End If
 
                 If Me.Tag.AutoVerified.ToUpper() = "Y" Then
-                    objLabeltwo.Image = New Bitmap(Me.GetType.Assembly.GetManifestResourceStream("WELLETIX.AutoTick.gif"))
-                    objLabeltwo.Width = objLabeltwo.Image.Width
-                    objLabeltwo.Height = objLabeltwo.Image.Height
+                    objTickLabel.Image = New Bitmap(Me.GetType.Assembly.GetManifestResourceStream("WELLETIX.AutoTick.gif"))
+                    objTickLabel.Width = objTickLabel.Image.Width
+                    objTickLabel.Height = objTickLabel.Image.Height
                 ElseIf (Me.Tag.Verified.ToUpper() = "Y") Then
                 End If
 
             Else
                 If blnPageReviewed = False Then
                     If Not CommonCode.objRENVIVAN.IsSupercededPage Then
-                        objLabelone.BackColor = Color.FromArgb(100, Color.Gold)
+                        objHighlightLabel.BackColor = Color.FromArgb(100, Color.Gold)
                     Else
-                        objLabelone.BackColor = Color.FromArgb(100, Color.LightGreen)
+                        objHighlightLabel.BackColor = Color.FromArgb(100, Color.LightGreen)
                     End If
-                    objLabelone.Top = 0
+                    objHighlightLabel.Top = 0
                 End If
             End If
             ' Together with the subtraction further down, the net width is unchanged when the
             ' reference is not auto-verified. For intWidth 100 with no tick image, 100 + 5 for the
             ' handle + 13 - 1 = 117, then - 13 = 104, and Load then sets the control to 103.
-            objPic.Width = objPic.Width + objLabeltwo.Width - 1
+            objPic.Width = objPic.Width + objTickLabel.Width - 1
             ' This always evaluates to 2, whatever the height, so the label sits 2 pixels down and
             ' the tick label 2 pixels below that.
-            objLabelone.Top = objPic.Height - (objPic.Height - 2)
-            objLabeltwo.Top = objLabelone.Top + 2
-            objLabeltwo.BringToFront()
+            objHighlightLabel.Top = objPic.Height - (objPic.Height - 2)
+            objTickLabel.Top = objHighlightLabel.Top + 2
+            objTickLabel.BringToFront()
             ' On a reviewed page the colour is worked out again from the data-entry and duplicate
             ' state, overriding the pending colour chosen above.
             If blnPageReviewed = True Then
                 If ((Me.Tag.EngFormFieldID > 0) And (Not Me.Tag.DataEntryDone = 1)) Then
-                    objLabelone.BackColor = Color.FromArgb(100, Color.Aqua)
+                    objHighlightLabel.BackColor = Color.FromArgb(100, Color.Aqua)
                 Else
                     If (Me.Tag.DuplicatePageID <> 0 And Me.Tag.ISDuplicate = "Y" And Me.Tag.PSIdentifier <> "" And Me.Tag.EngFormFieldID = 0) Then
-                        objLabelone.BackColor = Color.FromArgb(210, Color.DarkGreen)
+                        objHighlightLabel.BackColor = Color.FromArgb(210, Color.DarkGreen)
                     Else
-                        objLabelone.BackColor = Color.FromArgb(100, Color.LightGreen)
+                        objHighlightLabel.BackColor = Color.FromArgb(100, Color.LightGreen)
                     End If
                 End If
 
-                If IsNothing(objLabeltwo) Then
-                    objLabeltwo = New Label
+                If IsNothing(objTickLabel) Then
+                    objTickLabel = New Label
 
-                    objLabeltwo.Top = 0
-                    objLabeltwo.Left = objLabelone.Right - 1
+                    objTickLabel.Top = 0
+                    objTickLabel.Left = objHighlightLabel.Right - 1
 
-                    objLabeltwo.Width = objLabeltwo.Image.Width
-                    objLabeltwo.Height = objLabeltwo.Image.Height
-                    objPic.Width = objPic.Width + objLabeltwo.Width - 1
+                    objTickLabel.Width = objTickLabel.Image.Width
+                    objTickLabel.Height = objTickLabel.Image.Height
+                    objPic.Width = objPic.Width + objTickLabel.Width - 1
 
-                    objPic.Controls.Add(Me.objLabeltwo)
-                    objLabeltwo.BringToFront()
+                    objPic.Controls.Add(Me.objTickLabel)
+                    objTickLabel.BringToFront()
                 End If
             End If
             If Me.Tag.AutoVerified.ToUpper() <> "Y" Then
-                objPic.Width = objPic.Width - objLabeltwo.Width
+                objPic.Width = objPic.Width - objTickLabel.Width
             End If
 
             ' This runs after all other colour rules, so "S" always ends up opaque light green,
             ' overriding duplicate and aqua.
             If Me.Tag.Verified.ToUpper() = "S" Then
-                objLabelone.BackColor = Color.LightGreen
+                objHighlightLabel.BackColor = Color.LightGreen
             End If
             ' The handle copies the final label colour, so it must stay after every colour
             ' assignment.
-            objPictureResize.BackColor = objLabelone.BackColor
+            objPictureResize.BackColor = objHighlightLabel.BackColor
         Catch ex As Exception
             CommonCode.WriteErrorInFile(ex, True, 0)
         End Try
@@ -238,9 +238,9 @@ Public Class UCSPVHighlight
         '0. Deselect
         Select Case intSelect
             Case 1
-                If Not IsNothing(Me.objLabelone) Then
+                If Not IsNothing(Me.objHighlightLabel) Then
 
-                    Me.objLabelone.BorderStyle = BorderStyle.FixedSingle
+                    Me.objHighlightLabel.BorderStyle = BorderStyle.FixedSingle
 
                     Me.BringToFront()
 
@@ -248,41 +248,41 @@ Public Class UCSPVHighlight
                      Me.Tag.Verified.ToUpper() = "Y" Then
 
                         If Me.Tag.AutoVerified.ToUpper() = "Y" Then
-                            If objLabeltwo.Image Is Nothing Then objLabeltwo.Image = New Bitmap(Me.GetType.Assembly.GetManifestResourceStream("WELLETIX.AutoTick.gif"))
-                            objLabeltwo.Width = objLabeltwo.Image.Width
-                            objLabeltwo.Height = objLabeltwo.Image.Height
+                            If objTickLabel.Image Is Nothing Then objTickLabel.Image = New Bitmap(Me.GetType.Assembly.GetManifestResourceStream("WELLETIX.AutoTick.gif"))
+                            objTickLabel.Width = objTickLabel.Image.Width
+                            objTickLabel.Height = objTickLabel.Image.Height
                         ElseIf (Me.Tag.Verified.ToUpper() = "Y") Then
                         End If
                         ' Sizes are added to the current size rather than set, so they are added
                         ' only on the first select call on a verified reference.
                         If Not blnTickSizeAdded Then
-                            objPicture.Width = objPicture.Width + objLabeltwo.Width - 1
+                            objPicture.Width = objPicture.Width + objTickLabel.Width - 1
                             ' Height / 2 is floating-point division rounded back to an Integer with
                             ' banker's rounding. With a height of 100 and a tick height of 13, 100 +
                             ' 6.5 - 3 = 103.5, which becomes 104.
-                            objPicture.Height = objPicture.Height + objLabeltwo.Height / 2 - 3
+                            objPicture.Height = objPicture.Height + objTickLabel.Height / 2 - 3
                             blnTickSizeAdded = True
                         End If
-                        objLabeltwo.BringToFront()
+                        objTickLabel.BringToFront()
 
-                        objLabelone.Top = objPicture.Height - (objPicture.Height - 2)
-                        objLabeltwo.Top = objLabelone.Top + 2
+                        objHighlightLabel.Top = objPicture.Height - (objPicture.Height - 2)
+                        objTickLabel.Top = objHighlightLabel.Top + 2
                     Else
-                        objLabelone.Top = 0
+                        objHighlightLabel.Top = 0
                     End If
                 End If
             Case 0
                 If blnIncreaseSize = True Then
                 End If
-                If Not IsNothing(Me.objLabelone) Then
-                    Me.objLabelone.BorderStyle = BorderStyle.None
+                If Not IsNothing(Me.objHighlightLabel) Then
+                    Me.objHighlightLabel.BorderStyle = BorderStyle.None
 
                     If Me.Tag.EngFormFieldID > 0 Then
                         If (Not Me.Tag.DataEntryDone = 1) Then
-                            Me.objLabelone.BackColor = Color.FromArgb(100, Color.Aqua)
+                            Me.objHighlightLabel.BackColor = Color.FromArgb(100, Color.Aqua)
                             Me.objPictureResize.BackColor = Color.FromArgb(100, Color.Aqua)
                         Else
-                            Me.objLabelone.BackColor = Color.FromArgb(100, Color.LightGreen)
+                            Me.objHighlightLabel.BackColor = Color.FromArgb(100, Color.LightGreen)
                             Me.objPictureResize.BackColor = Color.FromArgb(100, Color.LightGreen)
                         End If
                     Else
@@ -290,15 +290,15 @@ Public Class UCSPVHighlight
                          Me.Tag.Verified.ToUpper() = "Y" Or _
                          Me.Tag.Verified.ToUpper() = "S" Or _
                          Me.Tag.UnCertainChar = 0 Then
-                            Me.objLabelone.BackColor = Color.FromArgb(100, Color.LightGreen)
+                            Me.objHighlightLabel.BackColor = Color.FromArgb(100, Color.LightGreen)
                             Me.objPictureResize.BackColor = Color.FromArgb(100, Color.LightGreen)
 
                         Else
                             If CommonCode.objRENVIVAN.IsSupercededPage Then
-                                Me.objLabelone.BackColor = Color.FromArgb(100, Color.LightGreen)
+                                Me.objHighlightLabel.BackColor = Color.FromArgb(100, Color.LightGreen)
                                 Me.objPictureResize.BackColor = Color.FromArgb(100, Color.LightGreen)
                             Else
-                                Me.objLabelone.BackColor = Color.FromArgb(100, Color.Gold)
+                                Me.objHighlightLabel.BackColor = Color.FromArgb(100, Color.Gold)
                                 Me.objPictureResize.BackColor = Color.FromArgb(100, Color.Gold)
                             End If
 
@@ -309,7 +309,7 @@ Public Class UCSPVHighlight
                     ' The duplicate rule is applied last, so it overrides every colour chosen
                     ' above.
                     If (Me.Tag.DuplicatePageID <> 0 And Me.Tag.isDuplicate = "Y" And Me.Tag.PSIdentifier <> "" And Me.Tag.EngFormFieldID = 0) Then
-                        Me.objLabelone.BackColor = Color.FromArgb(210, Color.DarkGreen)
+                        Me.objHighlightLabel.BackColor = Color.FromArgb(210, Color.DarkGreen)
                         Me.objPictureResize.BackColor = Color.FromArgb(210, Color.DarkGreen)
                     End If
                 End If
@@ -380,15 +380,15 @@ Public Class UCSPVHighlight
     Public Sub ChangeColor(ByVal intReview As Integer)
         If intReview = 1 Then
             If (Me.Tag.EngFormFieldID > 0 And Not Me.Tag.DataEntryDone = 1) Then
-                objLabelone.BackColor = Color.FromArgb(100, Color.Aqua)
+                objHighlightLabel.BackColor = Color.FromArgb(100, Color.Aqua)
             Else
-                objLabelone.BackColor = Color.FromArgb(100, Color.LightGreen)
+                objHighlightLabel.BackColor = Color.FromArgb(100, Color.LightGreen)
             End If
         Else
             If (Me.Tag.EngFormFieldID > 0 And Not Me.Tag.DataEntryDone = 1) Then
-                objLabelone.BackColor = Color.FromArgb(100, Color.Aqua)
+                objHighlightLabel.BackColor = Color.FromArgb(100, Color.Aqua)
             Else
-                objLabelone.BackColor = Color.FromArgb(100, Color.Gold)
+                objHighlightLabel.BackColor = Color.FromArgb(100, Color.Gold)
             End If
         End If
     End Sub
@@ -461,7 +461,7 @@ Public Class UCSPVHighlight
                 intLeft = e.X
                 intTop = e.Y
             Else
-                If objLabelone.Right - e.X < 10 And objLabelone.Bottom - e.Y < 10 Then
+                If objHighlightLabel.Right - e.X < 10 And objHighlightLabel.Bottom - e.Y < 10 Then
                     blnDoResize = True
                     System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.SizeNWSE
                 End If
@@ -480,13 +480,13 @@ Public Class UCSPVHighlight
                 Dim intNewWidth As Integer = Me.Parent.PointToClient(Control.MousePosition).X - Me.Left
                 Dim intNewHeight As Integer = Me.Parent.PointToClient(Control.MousePosition).Y - Me.Top
 
-                objLabelone.Width = intNewWidth
-                objLabelone.Height = intNewHeight
-                objPicture.Width = objLabelone.Width
-                objPicture.Height = objLabelone.Height
-                If Not objLabeltwo Is Nothing Then
-                    objPicture.Width = objPicture.Width + objLabeltwo.Width
-                    objLabeltwo.Left = objLabelone.Right - 1
+                objHighlightLabel.Width = intNewWidth
+                objHighlightLabel.Height = intNewHeight
+                objPicture.Width = objHighlightLabel.Width
+                objPicture.Height = objHighlightLabel.Height
+                If Not objTickLabel Is Nothing Then
+                    objPicture.Width = objPicture.Width + objTickLabel.Width
+                    objTickLabel.Left = objHighlightLabel.Right - 1
                 End If
 
                 Me.Width = objPicture.Width
@@ -565,9 +565,9 @@ Public Class UCSPVHighlight
                 If objPicTemp1 Is Nothing Then Exit Sub
                 ' Each side must come out at more than 10 pixels, so a highlight cannot be shrunk
                 ' below 11 x 11.
-                If objPicTemp1.Parent.PointToClient(mPoint).X - objLabelone.Left > 10 And objLabelone.Parent.PointToClient(mPoint).Y - objLabelone.Top > 10 Then
-                    Dim intNewWidth As Integer = objPicTemp1.Parent.PointToClient(mPoint).X - objLabelone.Left
-                    Dim intNewheight As Integer = objPicTemp1.Parent.PointToClient(mPoint).Y - objLabelone.Top
+                If objPicTemp1.Parent.PointToClient(mPoint).X - objHighlightLabel.Left > 10 And objHighlightLabel.Parent.PointToClient(mPoint).Y - objHighlightLabel.Top > 10 Then
+                    Dim intNewWidth As Integer = objPicTemp1.Parent.PointToClient(mPoint).X - objHighlightLabel.Left
+                    Dim intNewheight As Integer = objPicTemp1.Parent.PointToClient(mPoint).Y - objHighlightLabel.Top
                     ' The size is clamped to the source picture minus 2 only when it exceeds the
                     ' picture. For an 800 wide picture, 850 becomes 798, while exactly 800 is
                     ' kept.
@@ -579,16 +579,16 @@ Public Class UCSPVHighlight
                         intNewheight = CommonCode.objRENVIVAN.objSD.PictureBox1.Height - 2
                     End If
 
-                    objLabelone.Width = intNewWidth
-                    objLabelone.Height = intNewheight
-                    If IsNothing(objLabeltwo) Then
-                        objPicTemp1.Width = objLabelone.Width + 2 - 1
-                        objPicTemp1.Height = objLabelone.Height
+                    objHighlightLabel.Width = intNewWidth
+                    objHighlightLabel.Height = intNewheight
+                    If IsNothing(objTickLabel) Then
+                        objPicTemp1.Width = objHighlightLabel.Width + 2 - 1
+                        objPicTemp1.Height = objHighlightLabel.Height
                     Else
-                        objPicTemp1.Width = objLabelone.Width + 2 + objLabeltwo.Width - 1
+                        objPicTemp1.Width = objHighlightLabel.Width + 2 + objTickLabel.Width - 1
                         ' As in selection, the half tick height is rounded with banker's rounding.
-                        objPicTemp1.Height = objLabelone.Height + objLabeltwo.Height / 2 - 3
-                        objLabeltwo.Left = objLabelone.Right + 2
+                        objPicTemp1.Height = objHighlightLabel.Height + objTickLabel.Height / 2 - 3
+                        objTickLabel.Left = objHighlightLabel.Right + 2
                     End If
                     ' to ensure that corner is visible even on very short highlights
                     If intFooterHeight < intNewheight Then
@@ -601,12 +601,12 @@ Public Class UCSPVHighlight
                     Me.Width = objPicTemp1.Width
                     Me.Height = objPicTemp1.Height - 2
 
-                    objPictureResize.Left = objLabelone.Right - intResizeWidth - 1
+                    objPictureResize.Left = objHighlightLabel.Right - intResizeWidth - 1
                 End If
             End If
             ' The border is cleared and the resize cursor shown on every move over the handle,
             ' even when no resize is in progress.
-            objLabelone.BorderStyle = BorderStyle.None
+            objHighlightLabel.BorderStyle = BorderStyle.None
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.SizeNWSE
         Catch ex As Exception
             CommonCode.WriteErrorInFile(ex, True, 0)
@@ -640,9 +640,9 @@ Public Class UCSPVHighlight
                 ' zoom. Right and bottom come from the label size, not the control size, because
                 ' the control also includes the tick label and the resize handle.
                 Me.Tag.Left = CommonCode.objRENVIVAN.objSD.ZoomCorrectionReverse(Me.Left)
-                Me.Tag.right = CommonCode.objRENVIVAN.objSD.ZoomCorrectionReverse(Me.Left + objLabelone.Width)
+                Me.Tag.right = CommonCode.objRENVIVAN.objSD.ZoomCorrectionReverse(Me.Left + objHighlightLabel.Width)
                 Me.Tag.top = CommonCode.objRENVIVAN.objSD.ZoomCorrectionReverse(Me.Top)
-                Me.Tag.bottom = CommonCode.objRENVIVAN.objSD.ZoomCorrectionReverse(Me.Top + objLabelone.Height)
+                Me.Tag.bottom = CommonCode.objRENVIVAN.objSD.ZoomCorrectionReverse(Me.Top + objHighlightLabel.Height)
 
             End If
 
@@ -665,7 +665,7 @@ Public Class UCSPVHighlight
                 CommonCode.objRENVIVAN.objSD.blnResize = False
                 CommonCode.objRENVIVAN.AddTemplateField = Nothing
             End If
-            objLabelone.BorderStyle = BorderStyle.FixedSingle
+            objHighlightLabel.BorderStyle = BorderStyle.FixedSingle
         Catch ex As Exception
             CommonCode.WriteErrorInFile(ex, True, 0)
         End Try
@@ -682,7 +682,7 @@ Public Class UCSPVHighlight
                 Dim objRef As RENVIVANReference = CType(Me.Tag, RENVIVANReference)
                 Dim strValueToDisplay As String = "Field Value : " & objRef.VerifiedValue & "  "
 
-                t.SetToolTip(Me.objLabelone, strValueToDisplay)
+                t.SetToolTip(Me.objHighlightLabel, strValueToDisplay)
             End If
 
 

@@ -70,7 +70,7 @@ Public Class UncertainFieldsTests
     ''' <summary>The page shown and the reference selected on it, as "page:ID"; the focused field holds the same one.</summary>
     Private Function Selected() As String
         Wait()
-        Dim hl As UCSPVHighlight = frm.objSD.Controls.Find("PictureBox1", True)(0).Controls.OfType(Of UCSPVHighlight)().Single(Function(h) h.objLabelone.BorderStyle = BorderStyle.FixedSingle)
+        Dim hl As UCSPVHighlight = frm.objSD.Controls.Find("PictureBox1", True)(0).Controls.OfType(Of UCSPVHighlight)().Single(Function(h) h.objHighlightLabel.BorderStyle = BorderStyle.FixedSingle)
         Assert.Same(hl.Tag, Focused().Parent.Tag)
         Return frm.SelectedPageIndex & ":" & CType(hl.Tag, PVPLibrary.RENVIVANReference).ID
     End Function
