@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Municipal-bond rules built on the master tables the verification service returns
-''' (RENVIVANContainer.8 fills MasterTables when the tables come back): the first table lists the
-''' states, by code (first column) and name (second column), with the exempt share in percent.
+''' (RENVIVANContainer.GetMunibondMaster fills MasterTables when the tables come back): the first
+''' table lists the states, by code (first column) and name (second column), with the exempt share in percent.
 ''' </summary>
 Public Class MuniBondLogic
     Public MasterTables As DataSet
