@@ -1,4 +1,4 @@
-' Stand-in for the outside library ImageManagerClass, which can't be had here. 004_EvriFen only
+' Stand-in for the outside library ImageManagerClass, which can't be had here. EvriFen only
 ' creates these two classes (New) and sends them to spImageservice.asmx and back packed with the
 ' BinaryFormatter (DORLEVIKMarshalling), so they are serializable and hold nothing the callers
 ' don't read.

@@ -1,4 +1,4 @@
-' Stand-in for VelroNex.clsGeneral (outside code of 003_WELLETIX): only the service-type enum it reads.
+' Stand-in for VelroNex.clsGeneral (outside code of WELLETIX): only the service-type enum it reads.
 Namespace VelroNex
     Public Class clsGeneral
         ''' <summary>

@@ -1,4 +1,4 @@
-' Stand-in for AddInsService.svc (IAddInsService of 002_AddInsHelper): the operations AddInsSupport calls, working on
+' Stand-in for AddInsService.svc (IAddInsService of AddInsHelper): the operations AddInsSupport calls, working on
 ' the Store's tables; uploaded templates, files and pages are written under the Store's data folder. Objects come as
 ' BinaryFormatter bytes (006's LoanApplication, Page, FileDetails, SubmissionProcessParams) and are read with 002's
 ' Marshalling, which also writes the chunks (each chunk carries one byte more than its data, as the add-in sends it).

@@ -1,4 +1,4 @@
-' Stand-in for UserService.svc (IUserService of 002_AddInsHelper): the operation the add-in calls, LoginAuthentication.
+' Stand-in for UserService.svc (IUserService of AddInsHelper): the operation the add-in calls, LoginAuthentication.
 
 Public Class UserServiceHandler
     ''' <summary>

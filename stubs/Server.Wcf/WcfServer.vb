@@ -1,4 +1,4 @@
-' Stand-in for the WCF services AddInsService.svc and UserService.svc that 002_AddInsHelper's clients call, and for
+' Stand-in for the WCF services AddInsService.svc and UserService.svc that AddInsHelper's clients call, and for
 ' the page that the add-in's CommonFunction.IsValidUrl fetches. An HttpListener over HTTPS on the names the add-in
 ' uses (mapped to 127.0.0.1 and given a certificate by setup.sh) reads the SOAP envelope, finds the operation of
 ' 002's contract (IAddInsService, IUserService) whose Action the request carries, reads its arguments and writes

@@ -1,4 +1,4 @@
-' The SOAP stand-in server's start (stubs/Server): serves the .asmx services of 004_EvriFen's proxies on
+' The SOAP stand-in server's start (stubs/Server): serves the .asmx services of EvriFen's proxies on
 ' http://localhost:PORT/ (PORT from the command line, 8085 when none is given), seeded from seed.xml beside it,
 ' and prints the session GUID it hands out; then starts the WCF stand-in (stubs/Server.Wcf) in the same program.
 Imports System.IO

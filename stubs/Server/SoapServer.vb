@@ -1,4 +1,4 @@
-' Stand-in for the SOAP (.asmx) web services that 004_EvriFen's generated proxies call. An HttpListener on
+' Stand-in for the SOAP (.asmx) web services that EvriFen's generated proxies call. An HttpListener on
 ' localhost reads the SOAP 1.1 envelope, finds the proxy method that declares the request's SOAPAction, reads
 ' its arguments and writes its reply with the XML serializer, so the proxy methods themselves are the contract.
 ' ServiceHandlers does the work; an unknown SOAPAction, or an error in the work, is answered with a SOAP fault.

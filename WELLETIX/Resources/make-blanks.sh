@@ -1,5 +1,5 @@
 #!/bin/sh
-# Makes the blank placeholder images of 003_WELLETIX (ImageMagick), named as the code loads them: the .vbproj embeds
+# Makes the blank placeholder images of WELLETIX (ImageMagick), named as the code loads them: the .vbproj embeds
 # each file here as WELLETIX.<name>; Forms/ holds the ones the form .resx files point at.
 cd "$(dirname "$0")"
 for n in RefPlus RefMinus ErrInf Date snclose linkMeDup AutoTick resize VerTick UnLinkedNoDup SupersededNew \
