@@ -89,7 +89,7 @@ Partial Public Class ucRefreshToolbar
                             Else
                                 strAppendFormula = dctAppendedFormula(rowAppendFormula("SheetName") & "!" & SheetRepeat_Range.Address.Replace("$", ""))
                             End If
-                            Dim strNewFormula As String = System.Text.RegularExpressions.Regex.Replace(strAppendFormula, "(?<![A-Za-z0-9])" & System.Text.RegularExpressions.Regex.Escape(rowAppendFormula("CellAddress").ToString()) & "(?![0-9])", strRangeAddress)
+                            Dim strNewFormula As String = ReplaceCellAddress(strAppendFormula, rowAppendFormula("CellAddress").ToString(), strRangeAddress)
                             ' Removing and then adding acts as an overwrite of the stored formula
                             ' for this key.
                             If dctAppendedFormula.ContainsKey(rowAppendFormula("SheetName") & "!" & SheetRepeat_Range.Address.Replace("$", "")) Then

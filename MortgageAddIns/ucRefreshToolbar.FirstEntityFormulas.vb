@@ -194,7 +194,7 @@ Partial Public Class ucRefreshToolbar
                     ' A formula whose cell did not move is left out of the dictionary.
                     If (dr("CellAddress").ToString().ToUpper <> strcellAoffset.ToUpper) Then
                         ' Example: CellAddress "B5" moved to "B9" turns "=B5*2" into "B9*2".
-                        newstring = System.Text.RegularExpressions.Regex.Replace(newstring, "(?<![A-Za-z0-9])" & System.Text.RegularExpressions.Regex.Escape(dr("CellAddress").ToString()) & "(?![0-9])", strcellAoffset)
+                        newstring = ReplaceCellAddress(newstring, dr("CellAddress").ToString(), strcellAoffset)
                         ' This removes every "=", not only the leading one.
                         newstring = newstring.Replace("=", "")
                         If dctAppendedFormula.ContainsKey(strFormula) Then dctAppendedFormula.Remove(strFormula)

@@ -246,9 +246,7 @@ Partial Public Class ucRefreshToolbar
                             OldFormula = dctAppendedFormula(row("SheetName") & "!" & rgAppend.Address(, , XlReferenceStyle.xlA1, , ).Replace("$", ""))
                         End If
 
-                        ' Every whole reference to the CellAddress in the formula is substituted;
-                        ' longer references that merely start or end with its text are kept.
-                        strNewFormula = Regex.Replace(OldFormula, "(?<![A-Za-z0-9])" & Regex.Escape(row("CellAddress").ToString) & "(?![0-9])", OldAddress3)
+                        strNewFormula = ReplaceCellAddress(OldFormula, row("CellAddress").ToString, OldAddress3)
                         If dctAppendedFormula.ContainsKey(row("SheetName") & "!" & rgAppend.Address(, , XlReferenceStyle.xlA1, , ).Replace("$", "")) Then
                             dctAppendedFormula.Remove(row("SheetName") & "!" & rgAppend.Address(, , XlReferenceStyle.xlA1, , ).Replace("$", ""))
 
@@ -279,5 +277,13 @@ Partial Public Class ucRefreshToolbar
 
 #End Region
 
+
+    ''' <summary>
+    ''' Substitutes every whole reference to strCellAddress in the formula; longer references that
+    ''' merely start or end with its text are kept. Example: B4 moved to C9 turns "=B4+B40" into "=C9+B40".
+    ''' </summary>
+    Private Shared Function ReplaceCellAddress(ByVal strFormula As String, ByVal strCellAddress As String, ByVal strNewAddress As String) As String
+        Return Regex.Replace(strFormula, "(?<![A-Za-z0-9])" & Regex.Escape(strCellAddress) & "(?![0-9])", strNewAddress)
+    End Function
 
 End Class

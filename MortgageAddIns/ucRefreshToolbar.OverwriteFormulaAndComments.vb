@@ -78,9 +78,7 @@ Partial Public Class ucRefreshToolbar
                             Else 'the same cell is modified twice in the iteration then choose the last modified formula
                                 NewFormula = dctAppendedFormula.Item(drDataEntryFormula("SheetName") & "!" & OldFormulaCellAddress.Address().Replace("$", ""))
                             End If
-                            ' Every whole reference to the source address is swapped for the new cell
-                            ' address; longer references that merely start or end with its text are kept.
-                            TargetFormula = System.Text.RegularExpressions.Regex.Replace(NewFormula, "(?<![A-Za-z0-9])" & System.Text.RegularExpressions.Regex.Escape(drDataEntryFormula("CellAddress").ToString) & "(?![0-9])", TargetCellAddressX)
+                            TargetFormula = ReplaceCellAddress(NewFormula, drDataEntryFormula("CellAddress").ToString, TargetCellAddressX)
                             If dctAppendedFormula.ContainsKey(drDataEntryFormula("SheetName") & "!" & OldFormulaCellAddress.Address().Replace("$", "")) = True Then
                                 dctAppendedFormula.Remove(drDataEntryFormula("SheetName") & "!" & OldFormulaCellAddress.Address().Replace("$", ""))
                             End If
