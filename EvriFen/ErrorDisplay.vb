@@ -175,7 +175,6 @@ Public Class ErrorDisplay
             w.WriteLine(strErrorMessage)
             w.WriteLine("-------------")
             w.Flush()
-            w.Close()
         Catch exp As Exception
 
         Finally

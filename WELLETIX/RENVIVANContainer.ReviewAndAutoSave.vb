@@ -368,7 +368,7 @@ Partial Public Class RENVIVANContainer
 
                 ' Only non-deleted references with DataType 1 whose non-empty FaxDWPCode equals one
                 ' entry of the comma-joined StrForeignTax are added.
-                If Array.IndexOf(objRENVIVAN.StrForeignTax.Split(","c), objRENVIVAN.objEngagement.arrRENVIVANPage(i).arrRENVIVANReference(ii).FaxDWPCode) >= 0 And objRENVIVAN.objEngagement.arrRENVIVANPage(i).arrRENVIVANReference(ii).FaxDWPCode <> "" And objRENVIVAN.objEngagement.arrRENVIVANPage(i).arrRENVIVANReference(ii).Operation <> RENVIVANReference.OperationEnum.Deleted And objRENVIVAN.objEngagement.arrRENVIVANPage(i).arrRENVIVANReference(ii).DataType = 1 And objRENVIVAN.StrForeignTax.Contains(objRENVIVAN.objEngagement.arrRENVIVANPage(i).arrRENVIVANReference(ii).FaxDWPCode) Then
+                If Array.IndexOf(objRENVIVAN.StrForeignTax.Split(","c), objRENVIVAN.objEngagement.arrRENVIVANPage(i).arrRENVIVANReference(ii).FaxDWPCode) >= 0 And objRENVIVAN.objEngagement.arrRENVIVANPage(i).arrRENVIVANReference(ii).FaxDWPCode <> "" And objRENVIVAN.objEngagement.arrRENVIVANPage(i).arrRENVIVANReference(ii).Operation <> RENVIVANReference.OperationEnum.Deleted And objRENVIVAN.objEngagement.arrRENVIVANPage(i).arrRENVIVANReference(ii).DataType = 1 Then
 
                     If IIf(IsDBNull(objRENVIVAN.objEngagement.arrRENVIVANPage(i).arrRENVIVANReference(ii).VerifiedValue), "", objRENVIVAN.objEngagement.arrRENVIVANPage(i).arrRENVIVANReference(ii).VerifiedValue) <> "" Then
                         objRENVIVAN.IntForeignTax = objRENVIVAN.IntForeignTax + objRENVIVAN.objEngagement.arrRENVIVANPage(i).arrRENVIVANReference(ii).VerifiedValue
