@@ -49,7 +49,7 @@ Public Class Marshalling
     Public Function UnPackAuthentication_ByteArray(ByVal bytearray As Byte()) As Authentication
 
         Dim fs As New System.IO.MemoryStream
-        Dim bf As New Runtime.Serialization.Formatters.Binary.BinaryFormatter
+        Dim bf As New Runtime.Serialization.Formatters.Binary.BinaryFormatter With {.Binder = New MessageTypesBinder()}
 
         fs.Write(bytearray, 0, bytearray.Length)
         fs.Seek(0, SeekOrigin.Begin)
@@ -99,7 +99,7 @@ Public Class Marshalling
         Dim res As T
 
         Using fs As New MemoryStream
-            Using bf As New ObjectDisposer(Of BinaryFormatter)(New BinaryFormatter)
+            Using bf As New ObjectDisposer(Of BinaryFormatter)(New BinaryFormatter With {.Binder = New MessageTypesBinder()})
                 fs.Write(bytes, 0, bytes.Length)
                 fs.Seek(0, SeekOrigin.Begin)
                 res = CType(bf.content.Deserialize(fs), T)
@@ -296,5 +296,27 @@ Public Class Marshalling
     End Function
 
 #End Region
+
+    ''' <summary>
+    ''' The unpacked messages may build only AlriDor's and this library's classes, the generic
+    ''' collections and array lists that hold them, and plain values; any other type stops the
+    ''' unpacking.
+    ''' </summary>
+    Private Class MessageTypesBinder
+        Inherits Runtime.Serialization.SerializationBinder
+
+        Public Overrides Function BindToType(ByVal assemblyName As String, ByVal typeName As String) As Type
+            Dim objType As Type = Type.GetType(typeName & ", " & assemblyName, True)
+            If Not IsMessageType(objType) Then Throw New Runtime.Serialization.SerializationException("A received message holds a type it may not carry: " & typeName)
+            Return objType
+        End Function
+
+        Private Shared Function IsMessageType(ByVal objType As Type) As Boolean
+            If objType.IsArray Then Return IsMessageType(objType.GetElementType())
+            If objType.IsGenericType Then Return objType.Namespace = "System.Collections.Generic" AndAlso objType.GetGenericArguments().All(AddressOf IsMessageType)
+            Return objType.IsPrimitive OrElse objType.IsEnum OrElse objType Is GetType(String) OrElse objType Is GetType(DateTime) OrElse objType Is GetType(ArrayList) OrElse
+                objType.Assembly Is GetType(Authentication).Assembly OrElse objType.Assembly Is GetType(MessageTypesBinder).Assembly
+        End Function
+    End Class
 
 End Class

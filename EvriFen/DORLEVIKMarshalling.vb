@@ -12,7 +12,7 @@ Public Class DORLEVIKMarshalling
     Friend Function UnpackByte_Engagement(ByVal bytearray() As Byte) As Engagement
         Dim objengagement As Engagement
         Dim memStream As New IO.MemoryStream()
-        Dim FmtStream As New BinaryFormatter()
+        Dim FmtStream As New BinaryFormatter() With {.Binder = New MessageTypesBinder()}
         memStream.Write(bytearray, 0, bytearray.Length)
         memStream.Seek(0, SeekOrigin.Begin)
         objengagement = DirectCast(FmtStream.Deserialize(memStream), PVPLibrary.Engagement)
@@ -40,7 +40,7 @@ Public Class DORLEVIKMarshalling
     Friend Function UnpackByte_WSReturn(ByVal bytearray As Byte()) As WSReturn
         Try
             Dim memStream As New IO.MemoryStream()
-            Dim FmtStream As New BinaryFormatter()
+            Dim FmtStream As New BinaryFormatter() With {.Binder = New MessageTypesBinder()}
             Dim dswsreturn As New WSReturn
 
             memStream.Write(bytearray, 0, bytearray.Length)
@@ -73,7 +73,7 @@ Public Class DORLEVIKMarshalling
     Public Function UnpackByte_Dataset(ByVal bytearray() As Byte) As DataSet
         Dim DsdataSet As DataSet
         Dim memStream As New IO.MemoryStream()
-        Dim FmtStream As New BinaryFormatter()
+        Dim FmtStream As New BinaryFormatter() With {.Binder = New MessageTypesBinder()}
         memStream.Write(bytearray, 0, bytearray.Length)
         memStream.Seek(0, SeekOrigin.Begin)
         DsdataSet = DirectCast(FmtStream.Deserialize(memStream), DataSet)
@@ -116,7 +116,7 @@ Public Class DORLEVIKMarshalling
     ''' </summary>
     Friend Function UnpackByte_EngagementDocInfo(ByVal bytearray() As Byte) As DocumentInfo
         Dim memStream As New IO.MemoryStream()
-        Dim FmtStream As New BinaryFormatter()
+        Dim FmtStream As New BinaryFormatter() With {.Binder = New MessageTypesBinder()}
         Dim objdocinfo As DocumentInfo
 
         memStream.Write(bytearray, 0, bytearray.Length)
@@ -148,7 +148,7 @@ Public Class DORLEVIKMarshalling
     Public Function UnpackByte_Image(ByVal bytearray() As Byte) As Image
         Dim ImgObj As Image
         Dim memStream As New IO.MemoryStream()
-        Dim FmtStream As New BinaryFormatter()
+        Dim FmtStream As New BinaryFormatter() With {.Binder = New MessageTypesBinder()}
 
         memStream.Write(bytearray, 0, bytearray.Length)
         memStream.Seek(0, SeekOrigin.Begin)
@@ -175,7 +175,7 @@ Public Class DORLEVIKMarshalling
     ''' </summary>
     Public Function UnpackByte_Checker(ByVal bytearray() As Byte) As Class1040ScanChecker
         Dim memStream As New IO.MemoryStream()
-        Dim FmtStream As New BinaryFormatter()
+        Dim FmtStream As New BinaryFormatter() With {.Binder = New MessageTypesBinder()}
         Dim objchecker As Class1040ScanChecker
 
         memStream.Write(bytearray, 0, bytearray.Length)
@@ -205,7 +205,7 @@ Public Class DORLEVIKMarshalling
     ''' </summary>
     Public Function UnpackEngByte(ByVal bytearray() As Byte) As ImageManagerClass.EngInfo
         Dim memStream As New IO.MemoryStream()
-        Dim FmtStream As New BinaryFormatter()
+        Dim FmtStream As New BinaryFormatter() With {.Binder = New MessageTypesBinder()}
         Dim objEngInfo As ImageManagerClass.EngInfo
         memStream.Write(bytearray, 0, bytearray.Length)
         memStream.Seek(0, SeekOrigin.Begin)
@@ -235,7 +235,7 @@ Public Class DORLEVIKMarshalling
     ''' </summary>
     Public Function UnPackDomainInfoByte(ByVal bytearray() As Byte) As ImageManagerClass.Domaininfo
         Dim memStream As New IO.MemoryStream()
-        Dim FmtStream As New BinaryFormatter()
+        Dim FmtStream As New BinaryFormatter() With {.Binder = New MessageTypesBinder()}
         Dim objDomain As ImageManagerClass.Domaininfo
         memStream.Write(bytearray, 0, bytearray.Length)
         memStream.Seek(0, SeekOrigin.Begin)
@@ -307,7 +307,7 @@ Public Class DORLEVIKMarshalling
         End Using
     End Function
     Public Function DecompressArrayList(ByVal data As Byte()) As ArrayList
-        Dim bFormatter As New BinaryFormatter
+        Dim bFormatter As New BinaryFormatter() With {.Binder = New MessageTypesBinder()}
         Using Stream As New IO.MemoryStream(Uncompress(data))
             Dim alObject As New ArrayList
             If Stream.Length > 0 Then
@@ -325,7 +325,7 @@ Public Class DORLEVIKMarshalling
     End Function
 
     Public Function DecompressDataSet(ByVal data As Byte()) As DataSet
-        Dim bFormatter As New BinaryFormatter
+        Dim bFormatter As New BinaryFormatter() With {.Binder = New MessageTypesBinder()}
         Using Stream As New IO.MemoryStream(Uncompress(data))
             Dim dsObject As New DataSet
             If Stream.Length > 0 Then
@@ -350,7 +350,7 @@ Public Class DORLEVIKMarshalling
     ''' Uncompress Engagement
     ''' </summary>
     Public Function DecompressEngagement(ByVal data As Byte()) As Engagement
-        Dim bFormatter As New BinaryFormatter
+        Dim bFormatter As New BinaryFormatter() With {.Binder = New MessageTypesBinder()}
         Using Stream As New IO.MemoryStream(Uncompress(data))
             Dim objEng As New Engagement(0)
             If Stream.Length > 0 Then
@@ -382,5 +382,31 @@ Public Class DORLEVIKMarshalling
         PackByte_ArrayList = dataByteArray
         mStream.Flush()
     End Function
+
+    ''' <summary>
+    ''' The received messages may build only the types they carry: PVPLibrary's, ImageManagerClass's
+    ''' and this library's classes, data sets, images, lists and plain values. Any other type stops the unpacking.
+    ''' </summary>
+    Private Class MessageTypesBinder
+        Inherits SerializationBinder
+
+        Private Shared ReadOnly FrameworkTypes() As String = {"System.String", "System.Decimal", "System.DateTime", "System.TimeSpan", "System.Guid", "System.DBNull", "System.Version",
+            "System.Collections.ArrayList", "System.Collections.Hashtable", "System.Collections.Generic.List`1", "System.Collections.Generic.Dictionary`2",
+            "System.Collections.Generic.KeyValuePair`2", "System.Collections.Generic.GenericEqualityComparer`1", "System.Collections.Generic.ObjectEqualityComparer`1",
+            "System.Data.DataSet", "System.Data.DataTable", "System.Drawing.Bitmap"}
+
+        Public Overrides Function BindToType(ByVal assemblyName As String, ByVal typeName As String) As Type
+            Dim objType As Type = Type.GetType(typeName & ", " & assemblyName, True)
+            If Not IsMessageType(objType) Then Throw New SerializationException("A received message holds a type it may not carry: " & typeName)
+            Return objType
+        End Function
+
+        Private Shared Function IsMessageType(ByVal objType As Type) As Boolean
+            If objType.IsArray Then Return IsMessageType(objType.GetElementType())
+            If objType.IsGenericType AndAlso Not objType.GetGenericArguments().All(AddressOf IsMessageType) Then Return False
+            If objType.IsPrimitive OrElse objType.IsEnum OrElse objType.Assembly Is GetType(Engagement).Assembly OrElse objType.Assembly Is GetType(MessageTypesBinder).Assembly OrElse objType.Assembly Is GetType(ImageManagerClass.EngInfo).Assembly Then Return True
+            Return Array.IndexOf(FrameworkTypes, If(objType.IsGenericType, objType.GetGenericTypeDefinition().FullName, objType.FullName)) >= 0
+        End Function
+    End Class
 
 End Class

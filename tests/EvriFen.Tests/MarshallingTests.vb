@@ -55,4 +55,12 @@ Public Class MarshallingTests
         Assert.ThrowsAny(Of Exception)(Function() New EvriFen.DORLEVIKMarshalling().DecompressEngagement(New Byte() {1, 2, 3, 4}))
     End Sub
 
+    <Fact>
+    Public Sub AReceivedMessageHoldingATypeNoMessageCarriesIsRefusedBeforeItIsBuilt()
+        Dim objMarshal As New EvriFen.DORLEVIKMarshalling
+        Dim arrData() As Byte = objMarshal.PackByte_ArrayList(New ArrayList From {New DirectoryInfo(Path.GetTempPath())})
+
+        Assert.Throws(Of Runtime.Serialization.SerializationException)(Function() objMarshal.UnpackByte_Dataset(arrData))
+    End Sub
+
 End Class
