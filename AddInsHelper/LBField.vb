@@ -2,7 +2,7 @@
 ''' One worksheet field, holding its fax form source, its target cell, and its repeatable and
 ''' formula memberships.
 ''' </summary>
-Public Class LBField
+<Serializable()> Public Class LBField
     Private _Index As Integer
     Private _ApplicationFieldID As Long = 0
     Private _FaxFormID As Integer

@@ -1,7 +1,7 @@
 ''' <summary>
 ''' A worksheet formula and the fields it references.
 ''' </summary>
-Public Class LBFormula
+<Serializable()> Public Class LBFormula
     Private _FormulaID As Integer
     Private _Formula As String
     Private _CellAddress As String

@@ -1,7 +1,7 @@
 ''' <summary>
 ''' A repeating block of fields, where each fax form set becomes one numbered entity.
 ''' </summary>
-Public Class LBRepeatable
+<Serializable()> Public Class LBRepeatable
     Private _RepeatableGroupID As Integer
     Private _RepeatableRangeName As String
 

@@ -36,6 +36,28 @@ Public Class MarshallingTests
     End Sub
 
     <Fact>
+    Public Sub PopulationDataWithItsRepeatablesAndFormulasSurvivesPackAndUnpack()
+        Dim sent As New LBExcelPopulationData
+        sent.RepeatbleList.Add(1, New LBRepeatable With {.RepeatableRangeName = "Wages"})
+        sent.FormulaList.Add(2, New LBFormula With {.Formula = "=SUM(B2:B3)"})
+        sent.Add(New LBField With {.RepeatableGroupID = 1, .FormulaID = New ArrayList From {2}})
+
+        Dim got = marshalling.UnPack_ByteArray(Of LBExcelPopulationData)(marshalling.Pack_ByteArray(sent))
+
+        Assert.Equal("Wages", got.RepeatbleList(1).RepeatableRangeName)
+        Assert.Equal("=SUM(B2:B3)", got.FormulaList(2).Formula)
+        Assert.Single(got.FormulaList(2).FormulaFields)
+    End Sub
+
+    <Fact>
+    Public Sub AnUnpackedMessageHoldingATypeNoMessageCarriesIsRefused()
+        Dim bytes = marshalling.Pack_ByteArray(New DirectoryInfo(Path.GetTempPath()))
+
+        Assert.Throws(Of Runtime.Serialization.SerializationException)(Function() marshalling.UnPack_ByteArray(Of Object)(bytes))
+        Assert.Throws(Of Runtime.Serialization.SerializationException)(Function() marshalling.UnPackAuthentication_ByteArray(bytes))
+    End Sub
+
+    <Fact>
     Public Sub ChunksAsUploadedRebuildTheFile()
         ' The uploads size each chunk array one byte longer than its data (New Byte(len) {}), and
         ' ConvertBytesToFile leaves that last byte out.
