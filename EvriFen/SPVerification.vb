@@ -176,13 +176,13 @@ Public Class SPVerification
 
     Private Function SyncronizeReferences(ByVal arrOldReferences() As PVPLibrary.RENVIVANReference, ByVal arrNewReferences() As PVPLibrary.RENVIVANReference) As PVPLibrary.RENVIVANReference()
         Dim i As Integer
-        ' j moves only past references that were live, because the server returns only what was
-        ' sent. For example, if old references 1 to 4 are kept except 2, then old 1, 3 and 4 pair
-        ' with new 1, 2 and 3.
+        ' j moves only past references that FilterReferences sent, because the server returns only
+        ' what was sent. For example, if old references 1 to 4 are sent except 2, then old 1, 3 and
+        ' 4 pair with new 1, 2 and 3.
         Dim j As Integer = 1
         Try
             For i = 1 To UBound(arrOldReferences)
-                If arrOldReferences(i).Operation <> PVPLibrary.RENVIVANReference.OperationEnum.Deleted And arrOldReferences(i).DeleteFlag = PVPLibrary.RENVIVANReference.DeletedEnum.NotDeleted Then
+                If (arrOldReferences(i).Operation <> PVPLibrary.RENVIVANReference.OperationEnum.Deleted Or arrOldReferences(i).DupOperation = PVPLibrary.RENVIVANReference.OperationEnum.eKeepOriginal) And arrOldReferences(i).DeleteFlag = PVPLibrary.RENVIVANReference.DeletedEnum.NotDeleted Then
                     ReplaceReference(arrOldReferences(i), arrNewReferences(j))
                     j = j + 1
                 End If

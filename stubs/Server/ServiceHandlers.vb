@@ -140,9 +140,9 @@ Public Class ServiceHandlers
     End Function
 
     ''' <summary>
-    ''' Keeps the engagement as sent, less the references marked deleted, with every page and reference
-    ''' marked saved; the reply is what was kept, so its references pair by position with the live ones
-    ''' the client holds.
+    ''' Keeps the engagement as sent, less the references marked deleted (but for a duplicate that keeps
+    ''' its original, which the client sends too), with every page and reference marked saved; the reply
+    ''' is what was kept, so its references pair by position with the ones the client sent.
     ''' </summary>
     Public Function SaveEngagement(ByVal strguid As String, ByVal arrbyteEngagement() As Byte, ByVal intUserID As Integer, ByVal blnIsSubmitted As Boolean) As Byte()
         Dim objEng As Engagement = objMarshal.DecompressEngagement(arrbyteEngagement)
@@ -152,7 +152,7 @@ Public Class ServiceHandlers
                 If objPage.Operation <> RENVIVANPage.OperationEnum.Deleted Then objPage.Operation = RENVIVANPage.OperationEnum.Unaffected
                 Dim lstRefs As New List(Of RENVIVANReference) From {Nothing}
                 For Each objRef As RENVIVANReference In objPage.arrRENVIVANReference
-                    If Not objRef Is Nothing AndAlso objRef.Operation <> RENVIVANReference.OperationEnum.Deleted Then
+                    If Not objRef Is Nothing AndAlso (objRef.Operation <> RENVIVANReference.OperationEnum.Deleted OrElse objRef.DupOperation = RENVIVANReference.OperationEnum.eKeepOriginal) Then
                         objRef.Operation = RENVIVANReference.OperationEnum.Unaffected
                         objEng.MaxReferenceID = Math.Max(objEng.MaxReferenceID, objRef.ID)
                         lstRefs.Add(objRef)

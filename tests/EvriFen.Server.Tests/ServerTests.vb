@@ -59,6 +59,9 @@ Public Class ServerTests
         changed.VerifiedValue = "1,205.75"
         changed.Operation = RENVIVANReference.OperationEnum.Modified
         eng.arrRENVIVANPage(2).arrRENVIVANReference(1).Operation = RENVIVANReference.OperationEnum.Deleted
+        ' Sent and answered though deleted, so the references after it still pair with their replies.
+        eng.arrRENVIVANPage(1).arrRENVIVANReference(1).Operation = RENVIVANReference.OperationEnum.Deleted
+        eng.arrRENVIVANPage(1).arrRENVIVANReference(1).DupOperation = RENVIVANReference.OperationEnum.eKeepOriginal
 
         Dim saved As Engagement = ws.SaveEngagement(Guid, eng, 7)
 
