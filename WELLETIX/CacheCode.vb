@@ -424,9 +424,15 @@ Public Class DataCache
             strFolderPath = GetFolderPath(TempArea)
             strDataStatus = GetDataToBeStoredAs(TempArea)
 
-            strTempFilePath = strFolderPath & "LBData_Template_" & strDataStatus & ".bin"
+            strTempFilePath = strFolderPath & "LBData_Template_" & strDataStatus
 
-            Return CType(DataDeSerialize(strTempFilePath), SPVOCRTemplate())
+            ' WriteTemplateToLocalDisk writes one file a template, from index 1; slot 0 stays empty.
+            Dim arrFiles() As String = Directory.GetFiles(strTempFilePath, "LBData_Template_*.bin")
+            Dim arrTemplates(arrFiles.Length) As SPVOCRTemplate
+            For i As Integer = 1 To arrFiles.Length
+                arrTemplates(i) = CType(DataDeSerialize(arrFiles(i - 1)), SPVOCRTemplate)
+            Next
+            Return arrTemplates
         Catch ex As Exception
             Return Nothing
         End Try

@@ -18,7 +18,7 @@ Public Class EngDataSet
     Dim lngEngId As Long
     Public Sub LoadData()
         Try
-            lngEngId = 47770
+            lngEngId = CommonCode.intEngagementID
             ' LoadEngagement creates a new DataSet, so it must run first, and calling LoadData
             ' again replaces the set rather than adding duplicate tables.
             LoadEngagement()

@@ -320,9 +320,9 @@ Partial Public Class RENVIVANContainer
             CommonCode.strCaption = "Referencing Application"
         End If
         CommonCode.StrUser = strUserName
-        ' This appends "/~" and the caching key on every call. With TempArea "C:\T" and key "K"
-        ' the result is "C:\T/~K", and a second call gives "C:\T/~K/~K".
-        TempArea = TempArea & "/~" & CachingKey
+        ' The caching key is appended to the temp area given at the start, so with "C:\T" and key
+        ' "K" every call gives "C:\T/~K".
+        TempArea = strTempArea & "/~" & CachingKey
         LoadScreenSettings()
         CommonCode.SetLoadingMessage("Retrieving verification data...")
         If OperationType = RENVIVANContainer.OperationTypeEnum.SPVerification Then

@@ -132,6 +132,7 @@ Public Class VerificationJobsTests
             Enter(frm, New Dictionary(Of String, String) From {{"INT_EIN", "12-3456789"}, {"INT_AMT", "1250.75"}})
             frm.objTB.GetType().GetMethod("RefreshEMA", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm.objTB, Nothing)
             Assert.Equal("1250.75", frm.objEngagement.arrRENVIVANPage(1).arrRENVIVANReference(3).VerifiedValue)
+            Assert.Equal(frm.strTempArea & "/~" & frm.CachingKey, frm.TempArea)
             Assert.Equal(1, frm.objSD.SourceDocCurPageIndex)
             Assert.Same(frm.objIF, Ctl(Of Panel)(frm, "pnlInputForm").Controls.Cast(Of Control)().Single())
             Assert.Same(frm.objTB, Ctl(Of Panel)(frm, "pnlToolbar").Controls.Cast(Of Control)().Single())
