@@ -211,7 +211,9 @@ Public Class UCSPVDropDown
                 ObjComboBox.AutoCompleteMode = AutoCompleteMode.Suggest
                 ObjComboBox.AutoCompleteSource = AutoCompleteSource.ListItems
                 ObjComboBox.DrawMode = DrawMode.OwnerDrawVariable
+                RemoveHandler ObjComboBox.DrawItem, AddressOf ComboBox_DrawItem
                 AddHandler ObjComboBox.DrawItem, AddressOf ComboBox_DrawItem
+                RemoveHandler ObjComboBox.SelectedIndexChanged, AddressOf ComboBox_SelectedIndexChanged
                 AddHandler ObjComboBox.SelectedIndexChanged, AddressOf ComboBox_SelectedIndexChanged
             End If
             If (Not CommonCode.objRENVIVAN.IsSupercededPage) Then
@@ -352,6 +354,7 @@ Public Class UCSPVDropDown
         AddHandler objRefButton.MouseLeave, AddressOf RefButton_MouseLeave
         AddHandler ObjComboBox.GotFocus, AddressOf ObjComboBox_GotFocus
         AddHandler ObjComboBox.LostFocus, AddressOf ObjComboBox_LostFocus
+        RemoveHandler ObjComboBox.SelectedIndexChanged, AddressOf ComboBox_SelectedIndexChanged
         AddHandler ObjComboBox.SelectedIndexChanged, AddressOf ComboBox_SelectedIndexChanged
         AddHandler ObjComboBox.KeyDown, AddressOf DetectKeyPress
         AddHandler ObjComboBox.KeyUp, AddressOf ObjComboBox_KeyUp
@@ -1188,8 +1191,11 @@ Public Class UCSPVDropDown
             ' re-enabled. Data types 6, 9, 11 and 12 enable the date button, and 5 enables the
             ' drop button.
             AddHandler objRefButton.Click, AddressOf RemoveReference
+            RemoveHandler ObjComboBox.GotFocus, AddressOf ObjComboBox_GotFocus
             AddHandler ObjComboBox.GotFocus, AddressOf ObjComboBox_GotFocus
+            RemoveHandler ObjComboBox.SelectedIndexChanged, AddressOf ComboBox_SelectedIndexChanged
             AddHandler ObjComboBox.SelectedIndexChanged, AddressOf ComboBox_SelectedIndexChanged
+            RemoveHandler ObjComboBox.KeyDown, AddressOf DetectKeyPress
             AddHandler ObjComboBox.KeyDown, AddressOf DetectKeyPress
             ObjComboBox.Enabled = True
             ObjComboBox.TabStop = True

@@ -682,8 +682,8 @@ SkipThisField:
     Private Sub CheckFieldsInThisContainer(ByVal objContainer As Panel, ByVal blnStatus As Boolean)
         With objContainer
             For Each objControl As Control In .Controls
-                ' Only direct children are visited: labels are skipped, and fields inside collapse
-                ' panels are not reached.
+                ' Labels are skipped. A collapse panel stays enabled, and the controls of its header
+                ' and of each of its rows are set here one by one.
                 If Not objControl.GetType().Name.ToLower = "mylabel".ToLower Then
                     Dim blnHasPS As Boolean = False
                     Select Case objControl.GetType().Name.ToUpper()
@@ -706,6 +706,12 @@ SkipThisField:
                                     blnHasPS = True
                                 End If
                             End If
+                        Case "UCSPVCOLLAPSEPANELNEW"
+                            CheckFieldsInThisContainer(objControl.Controls(1).Controls(0), blnStatus)
+                            For Each objRow As Control In objControl.Controls(1).Controls(1).Controls
+                                CheckFieldsInThisContainer(objRow, blnStatus)
+                            Next
+                            blnHasPS = True
                     End Select
 
                     If blnHasPS Then

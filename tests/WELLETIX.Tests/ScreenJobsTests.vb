@@ -184,6 +184,35 @@ Public Class ScreenJobsTests
         Assert.Equal(1, intFiltered)
     End Sub
 
+    <Fact>
+    Public Sub AReferenceAddedToADropDownLeavesEachOfItsHandlersOnce()
+        Dim acct As UCSPVDropDown = AllControls(frm.objIF).OfType(Of UCSPVDropDown)().Single(Function(d) d.objTemplateField.FaxDWPCode = "INT_ACCT")
+        GetType(UCSPVDropDown).GetMethod("AddReference", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(acct, {acct, EventArgs.Empty})
+        Dim objPB As Control = frm.objSD.Controls.Find("PictureBox1", True)(0)
+        Raise(objPB, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 150, 600, 0))
+        Raise(objPB, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 150, 600, 0))
+        Assert.Equal("INT_ACCT", CType(acct.Tag, PVPLibrary.RENVIVANReference).FaxDWPCode)
+        ' Mono's keys of the combo box's events; the combo box adds a handler of its own to some.
+        Dim combo As ComboBox = acct.Controls.OfType(Of ComboBox)().Single()
+        Dim events = CType(GetType(Component).GetProperty("Events", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(combo), EventHandlerList)
+        For Each key In {GetType(ComboBox).GetField("SelectedIndexChangedEvent", BindingFlags.NonPublic Or BindingFlags.Static), GetType(Control).GetField("GotFocusEvent", BindingFlags.NonPublic Or BindingFlags.Static), GetType(Control).GetField("KeyDownEvent", BindingFlags.NonPublic Or BindingFlags.Static)}
+            Assert.Single(events(key.GetValue(Nothing)).GetInvocationList(), Function(d) d.Target Is acct)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub FieldsOfACollapsePanelAreDisabledOneByOneAsAnIncorrectSsnDisablesThePage()
+        frm.GoToPage(3)
+        Dim panel As UCSPVCollapsePanelNew = AllControls(frm.objIF).OfType(Of UCSPVCollapsePanelNew)().First()
+        Dim amount As UCSPVTextBox = AllControls(panel).OfType(Of UCSPVTextBox)().First()
+        frm.objIF.ToggleTemplateFieldsVisibility(False)
+        Assert.True(panel.Enabled)
+        Assert.False(amount.Enabled)
+        Assert.True(Field(frm.objIF, "W2_SSN").Enabled)
+        frm.objIF.ToggleTemplateFieldsVisibility(True)
+        Assert.True(amount.Enabled)
+    End Sub
+
     Private Shared Function AllControls(ByVal ctl As Control) As IEnumerable(Of Control)
         Return ctl.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(AllControls(c)))
     End Function
