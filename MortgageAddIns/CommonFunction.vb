@@ -255,8 +255,7 @@ Public Class CommonFunction
         End If
         Try
             For Each drCodeValue In drCode
-                ' A row that throws is skipped; rows processed before it still count toward the
-                ' result.
+                ' A row that throws ends the loop, and the handler below logs and shows the error.
                 Try
                     Dim Comment As String
                     If drCodeValue("DataType").ToString = "1" Or drCodeValue("DataType").ToString = "2" Then
@@ -318,6 +317,7 @@ Public Class CommonFunction
                         End If
                     End If
                 Catch
+                    Throw
                 End Try
             Next
         Catch ex As Exception

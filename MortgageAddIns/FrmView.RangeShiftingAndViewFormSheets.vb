@@ -193,9 +193,9 @@ Partial Public Class FrmView
             Dim intCounter As Integer = 0
             Dim strNameParts() As String
             For Each itemname As Microsoft.Office.Interop.Excel.Name In Globals.ThisAddIn.Application.Names
-                ' Contains matches substrings, so a name that merely includes strNameRange is
-                ' counted too.
-                If itemname.Name.Contains(strNameRange) Then
+                ' strNameRange must be followed by "_" or end the name, so a group whose name only
+                ' begins with it is not counted.
+                If (itemname.Name & "_").Contains(strNameRange & "_") Then
                     ' Holds the match with the highest counter.
                     strNameParts = itemname.Name.Split("_"c)
                     ' The sixth "_"-separated part must be numeric. A matching name with fewer

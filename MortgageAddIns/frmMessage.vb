@@ -132,6 +132,9 @@ Public Class frmMessage
       Globals.ThisAddIn.Application.Workbooks.Open(destinationFolder)
       Globals.ThisAddIn.Application.DisplayAlerts = True
     Catch ex As Exception
+      CommonFnct.WriteToErrorLog(ex.Message, ex.StackTrace, "GalleVik AddinsError")
+      MsgBox(ex.Message.ToString())
+      Globals.ThisAddIn.Application.DisplayAlerts = True
       DeleteSampleGenarationCustomProperty()
       Globals.ThisAddIn.Application.ActiveWorkbook.Save()
     End Try

@@ -57,6 +57,15 @@ Public Class ValidateTests
                 Dim sheet As XL.Worksheet = book.ActiveSheet
                 sheet.Range("B2").Value = "LB(""W2.001.CY"")"
                 sheet.Range("B3").Formula = "=LB(""W2.002.CY"")*2"
+                ' A folder where the copy goes: the copy can't be saved, so the error is shown and alerts are on again.
+                Directory.CreateDirectory(sample)
+                Dim shown = f.PlayUser(Sub() f.Host.Click(f.Host.RibbonControl("Validate")),
+                                       Sub(form, messages)
+                                           If form.Name = "frmMessage" AndAlso f.Once(form) Then JobsFixture.Press(form, "Button1")
+                                       End Sub)
+                Assert.Single(shown)
+                Assert.True(f.Host.ExcelApplication.DisplayAlerts)
+                Directory.Delete(sample, True)
                 Assert.StartsWith("Data is Valid.", Validate("Button1"))
                 Dim opened = f.Host.ExcelApplication.ActiveWorkbook
                 Assert.Equal(sample, opened.FullName)
