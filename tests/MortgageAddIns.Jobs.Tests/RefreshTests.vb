@@ -60,6 +60,11 @@ Public Class RefreshTests
                     Assert.Equal("=Sheet1!$A$12:$B$12", book.Names.Item("LB_RG_Interest_20_3_3").RefersTo)
                     Assert.True(refresh.Enabled)
                     Assert.Equal(CStr(added(0)("SubmissionQueueID")), CStr(book.CustomDocumentProperties("SubmissionQueueID").Value))
+                    ' A value that is no number: the formula cell's sum says so too, rather than writing what it summed before it.
+                    added.AddRange(AddSubmission("n/a"))
+                    f.IntervalTick()
+                    Dim notANumber = Assert.Throws(Of FormatException)(Function() Convert.ToDecimal("n/a")).Message
+                    Assert.Contains(notANumber, f.PlayUser(Sub() refresh.PerformClick()))
                 Finally
                     For Each row In added
                         row.Delete()
@@ -70,8 +75,8 @@ Public Class RefreshTests
     End Sub
 
     ''' <summary>A newer submission of application 501 reaches the stand-in with its output: submission 2's fields and
-    ''' one more 1099-INT (3.00) read from a file of its own. Its rows are returned, the submission's first.</summary>
-    Private Function AddSubmission() As List(Of DataRow)
+    ''' one more 1099-INT (3.00, or the value given) read from a file of its own. Its rows are returned, the submission's first.</summary>
+    Private Function AddSubmission(Optional value As String = "3.00") As List(Of DataRow)
         Dim store = f.Server.Store
         Dim added As New List(Of DataRow)
         SyncLock store
@@ -91,7 +96,7 @@ Public Class RefreshTests
             added.Last()("ApplicationFaxFormID") = 204
             added.Last()("ApplicationFaxFormSetID") = 3
             added.Last()("ApplicationFileID") = file
-            added.Last()("FFValue") = "3.00"
+            added.Last()("FFValue") = value
         End SyncLock
         Return added
     End Function
