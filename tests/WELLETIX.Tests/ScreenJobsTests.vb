@@ -152,10 +152,7 @@ Public Class ScreenJobsTests
         ' Add: the field's add-reference button, then a click on the page image.
         frm.GoToPage(3)
         Dim ssn As UCSPVTextBox = Field(frm.objIF, "W2_SSN")
-        GetType(UCSPVTextBox).GetMethod("AddReference", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ssn, {ssn, EventArgs.Empty})
-        Dim objPB As Control = frm.objSD.Controls.Find("PictureBox1", True)(0)
-        Raise(objPB, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 150, 600, 0))
-        Raise(objPB, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 150, 600, 0))
+        PlaceReference(ssn, 150, 600)
         Dim objNew As PVPLibrary.RENVIVANReference = frm.objEngagement.arrRENVIVANPage(3).arrRENVIVANReference.Last()
         Assert.Equal("W2_SSN", objNew.FaxDWPCode)
         Assert.True(objNew.ID > 9008 AndAlso objNew.Left > 0)
@@ -187,10 +184,7 @@ Public Class ScreenJobsTests
     <Fact>
     Public Sub AReferenceAddedToADropDownLeavesEachOfItsHandlersOnce()
         Dim acct As UCSPVDropDown = AllControls(frm.objIF).OfType(Of UCSPVDropDown)().Single(Function(d) d.objTemplateField.FaxDWPCode = "INT_ACCT")
-        GetType(UCSPVDropDown).GetMethod("AddReference", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(acct, {acct, EventArgs.Empty})
-        Dim objPB As Control = frm.objSD.Controls.Find("PictureBox1", True)(0)
-        Raise(objPB, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 150, 600, 0))
-        Raise(objPB, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 150, 600, 0))
+        PlaceReference(acct, 150, 600)
         Assert.Equal("INT_ACCT", CType(acct.Tag, PVPLibrary.RENVIVANReference).FaxDWPCode)
         ' Mono's keys of the combo box's events; the combo box adds a handler of its own to some.
         Dim combo As ComboBox = acct.Controls.OfType(Of ComboBox)().Single()
@@ -245,8 +239,8 @@ Public Class ScreenJobsTests
     End Sub
 
     ''' <summary>Points a field of the row at a place on the page image, as its add-reference button and a click do.</summary>
-    Private Sub PlaceReference(ByVal txt As UCSPVTextBox, ByVal x As Integer, ByVal y As Integer)
-        GetType(UCSPVTextBox).GetMethod("AddReference", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(txt, {txt, EventArgs.Empty})
+    Private Sub PlaceReference(ByVal ctl As Control, ByVal x As Integer, ByVal y As Integer)
+        ctl.GetType().GetMethod("AddReference", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, {ctl, EventArgs.Empty})
         Dim objPB As Control = frm.objSD.Controls.Find("PictureBox1", True)(0)
         Raise(objPB, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, x, y, 0))
         Raise(objPB, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, x, y, 0))
