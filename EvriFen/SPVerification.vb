@@ -181,6 +181,9 @@ Public Class SPVerification
         ' 4 pair with new 1, 2 and 3.
         Dim j As Integer = 1
         Try
+            ' A page without a reference array, which FilterReferences sends as an empty one, has
+            ' nothing to sync.
+            If IsNothing(arrOldReferences) Then Return arrOldReferences
             For i = 1 To UBound(arrOldReferences)
                 If (arrOldReferences(i).Operation <> PVPLibrary.RENVIVANReference.OperationEnum.Deleted Or arrOldReferences(i).DupOperation = PVPLibrary.RENVIVANReference.OperationEnum.eKeepOriginal) And arrOldReferences(i).DeleteFlag = PVPLibrary.RENVIVANReference.DeletedEnum.NotDeleted Then
                     ReplaceReference(arrOldReferences(i), arrNewReferences(j))

@@ -139,12 +139,9 @@ Partial Public Class FrmView
                                 End If
                                 dctAppendedFormula.Add(dr("FormulaSheet").ToString() & "!" & dr("FormulaID").ToString(), Formula)
                             Else
-                                ' A field whose name lacks the current year suffix drops the whole
-                                ' entry, so replacements already made for this formula in this
-                                ' pass are discarded with it.
-                                If dctAppendedFormula.ContainsKey(dr("FormulaSheet").ToString() & "!" & dr("FormulaID").ToString()) Then
-                                    dctAppendedFormula.Remove(dr("FormulaSheet").ToString() & "!" & dr("FormulaID").ToString())
-                                End If
+                                ' A field whose name lacks the current year suffix is left for its
+                                ' own year. The replacements already made for this formula in this
+                                ' pass stay, whatever the order of its fields.
                             End If
                         End If
                     Next

@@ -126,7 +126,9 @@ Partial Public Class FrmView
                         If UsedRange.Cells(i, 30).value = 1 Then
                         ElseIf UsedRange.Cells(i, 30).value = 2 Then
                         End If
-                        arrobjFaxForms.Add(objFaxform)
+                        ' A form whose fields could not be read comes back as Nothing and is not
+                        ' listed.
+                        If Not objFaxform Is Nothing Then arrobjFaxForms.Add(objFaxform)
                     End If
                 Next
             End If

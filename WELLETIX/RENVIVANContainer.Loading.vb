@@ -573,12 +573,13 @@ Partial Public Class RENVIVANContainer
 
     ''' <summary>
     ''' Walks depth-first, so grandchildren are disposed before their parent. Any exception ends the
-    ''' walk silently.
+    ''' walk silently. The walk goes over a copy of the children, since a disposed child leaves its
+    ''' parent's collection.
     ''' </summary>
     Public Sub DisposeAllControls(ByVal objControl As Control)
         Try
             If Not objControl Is Nothing Then
-                For Each objChild As Control In objControl.Controls
+                For Each objChild As Control In New ArrayList(objControl.Controls)
                     DisposeAllControls(objChild)
                     objChild.Dispose()
                 Next

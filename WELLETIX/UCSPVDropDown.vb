@@ -925,14 +925,15 @@ Public Class UCSPVDropDown
             End If
             'Only in When reference is being created CreateReference() code should be getting executed. 
             'And reference should not be getting created when Shift + Tab is pressed.
+            ' The Shift and Tab keys alone change no value, so they make no reference.
             If CommonCode.objRENVIVAN.objEngagement.NeedsReference = PVPLibrary.Engagement.ReferenceSetting.AmountFields Then
                 If Not intDataType = 1 Then
-                    If Me.Tag Is Nothing Then
+                    If Me.Tag Is Nothing And e.KeyCode <> Keys.ShiftKey And e.KeyCode <> Keys.Tab Then
                         CreateReference()
                     End If
                 End If
             ElseIf CommonCode.objRENVIVAN.objEngagement.NeedsReference = PVPLibrary.Engagement.ReferenceSetting.NoFields Then
-                If Me.Tag Is Nothing Then
+                If Me.Tag Is Nothing And e.KeyCode <> Keys.ShiftKey And e.KeyCode <> Keys.Tab Then
                     CreateReference()
                 End If
             End If
@@ -1497,7 +1498,8 @@ Public Class UCSPVDropDown
                 Else
                     myBrush = Brushes.White
                 End If
-                Dim CurrentItem As String = CType(sender, ComboBox).Items(e.Index)
+                ' GetItemText gives a bound lookup row's display column, and a plain item's text.
+                Dim CurrentItem As String = CType(sender, ComboBox).GetItemText(CType(sender, ComboBox).Items(e.Index))
                 e.Graphics.DrawString(CurrentItem, e.Font, myBrush, e.Bounds, StringFormat.GenericDefault)
             End If
         Catch ex As Exception

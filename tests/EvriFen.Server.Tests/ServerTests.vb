@@ -62,6 +62,8 @@ Public Class ServerTests
         ' Sent and answered though deleted, so the references after it still pair with their replies.
         eng.arrRENVIVANPage(1).arrRENVIVANReference(1).Operation = RENVIVANReference.OperationEnum.Deleted
         eng.arrRENVIVANPage(1).arrRENVIVANReference(1).DupOperation = RENVIVANReference.OperationEnum.eKeepOriginal
+        ' A page without a reference array is sent, and synced, as one with none.
+        eng.arrRENVIVANPage(3).arrRENVIVANReference = Nothing
 
         Dim saved As Engagement = ws.SaveEngagement(Guid, eng, 7)
 

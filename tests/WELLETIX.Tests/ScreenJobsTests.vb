@@ -94,7 +94,10 @@ Public Class ScreenJobsTests
         frm.GoToPage(1)
         Dim intWidth As Integer = objPB.Image.Width
         Dim intHeight As Integer = objPB.Image.Height
+        Dim overlays As Control() = objPB.Controls.Cast(Of Control)().ToArray()
         frm.ResetZoom(120)
+        ' The zoom draws the page's marks anew; each old one is disposed.
+        Assert.All(overlays, Sub(c) Assert.True(c.IsDisposed))
         Assert.Equal(CInt(intWidth * 1.2), objPB.Image.Width)
         frm.ResetZoom(100)
         Assert.Equal(intWidth, objPB.Image.Width)
@@ -182,12 +185,15 @@ Public Class ScreenJobsTests
     End Sub
 
     <Fact>
-    Public Sub AReferenceAddedToADropDownLeavesEachOfItsHandlersOnce()
+    Public Sub ADropDownGetsNoReferenceFromShiftTabAndOneAddedLeavesEachOfItsHandlersOnce()
         Dim acct As UCSPVDropDown = AllControls(frm.objIF).OfType(Of UCSPVDropDown)().Single(Function(d) d.objTemplateField.FaxDWPCode = "INT_ACCT")
+        Dim combo As ComboBox = acct.Controls.OfType(Of ComboBox)().Single()
+        Raise(combo, "OnKeyDown", New KeyEventArgs(Keys.ShiftKey Or Keys.Shift))
+        Raise(combo, "OnKeyDown", New KeyEventArgs(Keys.Tab Or Keys.Shift))
+        Assert.Null(acct.Tag)
         PlaceReference(acct, 150, 600)
         Assert.Equal("INT_ACCT", CType(acct.Tag, PVPLibrary.RENVIVANReference).FaxDWPCode)
         ' Mono's keys of the combo box's events; the combo box adds a handler of its own to some.
-        Dim combo As ComboBox = acct.Controls.OfType(Of ComboBox)().Single()
         Dim events = CType(GetType(Component).GetProperty("Events", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(combo), EventHandlerList)
         For Each key In {GetType(ComboBox).GetField("SelectedIndexChangedEvent", BindingFlags.NonPublic Or BindingFlags.Static), GetType(Control).GetField("GotFocusEvent", BindingFlags.NonPublic Or BindingFlags.Static), GetType(Control).GetField("KeyDownEvent", BindingFlags.NonPublic Or BindingFlags.Static)}
             Assert.Single(events(key.GetValue(Nothing)).GetInvocationList(), Function(d) d.Target Is acct)
